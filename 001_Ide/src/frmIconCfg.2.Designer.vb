@@ -1,0 +1,52 @@
+Partial Class frmIconCfg
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents btnOK As System.Windows.Forms.Button
+    Friend WithEvents btnCancel As System.Windows.Forms.Button
+    Friend WithEvents grpGenericModules As System.Windows.Forms.GroupBox
+    Friend WithEvents optAO As System.Windows.Forms.RadioButton
+    Friend WithEvents optDO As System.Windows.Forms.RadioButton
+    Friend WithEvents optAI As System.Windows.Forms.RadioButton
+    Friend WithEvents optDI As System.Windows.Forms.RadioButton
+    Friend WithEvents grpSpecificModules As System.Windows.Forms.GroupBox
+    Friend WithEvents optDFTP As RadioButton
+    Friend WithEvents optDFCC As RadioButton
+    Friend WithEvents optClock As RadioButton
+    Friend WithEvents grpMisc As GroupBox
+    Friend WithEvents optOpenMap As RadioButton
+    Friend WithEvents grpAttributes As GroupBox
+    Friend WithEvents pctALT As PictureBox
+    Friend WithEvents pctON As PictureBox
+    Friend WithEvents pctOFF As PictureBox
+    Friend WithEvents btnLibraryOFF As Button
+    Friend WithEvents btnLibraryON As Button
+    Friend WithEvents btnLibraryALT As Button
+    Friend WithEvents chkImage As CheckBox
+    Friend WithEvents chkText As CheckBox
+    Friend WithEvents grpID As GroupBox
+    Friend WithEvents txtPoint As TextBox
+    Friend WithEvents txtAddress As TextBox
+    Friend WithEvents lblAddress As Label
+    Friend WithEvents lblDescription As Label
+    Friend WithEvents txtDescription As TextBox
+    Friend WithEvents lblPoint As Label
+    Friend WithEvents btnTextAttributes As Button
+    Friend WithEvents txtALT As TextBox
+    Friend WithEvents txtON As TextBox
+    Friend WithEvents txtOFF As TextBox
+    Friend WithEvents grpCommand As GroupBox
+    Friend WithEvents optReset As RadioButton
+    Friend WithEvents optSet As RadioButton
+    Friend WithEvents optTemporary As RadioButton
+    Friend WithEvents optToggle As RadioButton
+    Friend WithEvents optClose As RadioButton
+    Friend WithEvents optOpen As RadioButton
+    Friend WithEvents optNoComm As RadioButton
+    Friend WithEvents optPreset As RadioButton
+    Friend WithEvents optDecrement As RadioButton
+    Friend WithEvents optIncrement As RadioButton
+    Friend WithEvents optManClose As RadioButton
+    Friend WithEvents optManOpen As RadioButton
+    Friend WithEvents optStop As RadioButton
+    Friend WithEvents txtValue As TextBox
+End Class

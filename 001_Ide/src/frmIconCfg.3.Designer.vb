@@ -1,0 +1,50 @@
+Partial Class frmIconCfg
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents lblZero As System.Windows.Forms.Label
+    Friend WithEvents txtFullScale As System.Windows.Forms.TextBox
+    Friend WithEvents txtZero As System.Windows.Forms.TextBox
+    Friend WithEvents lblFullScale As System.Windows.Forms.Label
+    Friend WithEvents optDFDV As System.Windows.Forms.RadioButton
+    Friend WithEvents dlgFont As System.Windows.Forms.FontDialog
+    Friend WithEvents lblALT As System.Windows.Forms.Label
+    Friend WithEvents lblON As System.Windows.Forms.Label
+    Friend WithEvents lblOFF As System.Windows.Forms.Label
+    Friend WithEvents txtFieldFullScale As System.Windows.Forms.TextBox
+    Friend WithEvents lblFieldFullScale As System.Windows.Forms.Label
+    Friend WithEvents txtFieldZero As System.Windows.Forms.TextBox
+    Friend WithEvents lblFieldZero As System.Windows.Forms.Label
+    Friend WithEvents grpRange As System.Windows.Forms.GroupBox
+    Friend WithEvents txtMask As System.Windows.Forms.TextBox
+    Friend WithEvents lblMask As System.Windows.Forms.Label
+    Friend WithEvents optDFCT As System.Windows.Forms.RadioButton
+    Friend WithEvents optText As System.Windows.Forms.RadioButton
+    Friend WithEvents lblDecimals As System.Windows.Forms.Label
+    Friend WithEvents txtDecimals As System.Windows.Forms.TextBox
+    Friend WithEvents optDFTR As System.Windows.Forms.RadioButton
+    Friend WithEvents dlgOpen As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents grpMaster As System.Windows.Forms.GroupBox
+    Friend WithEvents optRegister As System.Windows.Forms.RadioButton
+    Friend WithEvents optVirtual As System.Windows.Forms.RadioButton
+    Friend WithEvents txtChannel As System.Windows.Forms.TextBox
+    Friend WithEvents lblCommon As System.Windows.Forms.Label
+    Friend WithEvents btnRemoveALT As System.Windows.Forms.Button
+    Friend WithEvents btnRemoveON As System.Windows.Forms.Button
+    Friend WithEvents btnRemoveOFF As System.Windows.Forms.Button
+    Friend WithEvents lblFileALT As System.Windows.Forms.Label
+    Friend WithEvents lblFileON As System.Windows.Forms.Label
+    Friend WithEvents lblFileOFF As System.Windows.Forms.Label
+    Friend WithEvents chkCloseMap As System.Windows.Forms.CheckBox
+    Friend WithEvents optPresetDlg As System.Windows.Forms.RadioButton
+    Friend WithEvents chkExecute As System.Windows.Forms.CheckBox
+    Friend WithEvents btnBuiltIn As System.Windows.Forms.Button
+    Friend WithEvents lblBuiltin As System.Windows.Forms.Label
+    Friend WithEvents optScene As System.Windows.Forms.RadioButton
+    Friend WithEvents optPulse As System.Windows.Forms.RadioButton
+    Friend WithEvents optAuxCommand As System.Windows.Forms.RadioButton
+    Friend WithEvents btnAuxCommand As System.Windows.Forms.Button
+    Friend WithEvents lblDigits As System.Windows.Forms.Label
+    Friend WithEvents txtDigits As System.Windows.Forms.TextBox
+    Friend WithEvents optNOP As System.Windows.Forms.RadioButton
+    Friend WithEvents txtALTDefaultFont As System.Windows.Forms.TextBox
+End Class

@@ -1,0 +1,4 @@
+Partial Public Class mdiGraphics
+    Inherits System.Windows.Forms.Form
+
+End Class
