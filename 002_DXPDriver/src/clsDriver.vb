@@ -602,7 +602,7 @@ Public Class clsDriver
   End Sub
   Public Shared Sub FXPRamRead(ByVal madd As Integer, ByVal n As Integer)
     frmDRV.WaitRx()
-    QFXPRamRead(madd:=madd, n:=n)
+    QFXPRamRead(a:=madd, n:=n)
     SendAndReceive()
   End Sub
 
@@ -653,9 +653,10 @@ Public Class clsDriver
     Return l
   End Function
 
-  Public Shared Sub Process()
+  Public Shared Function Process() As Boolean
     frmDRV.tmrDXP_Tick(frmDRV.tmrDXP, Nothing)
-  End Sub
+    Return Logging
+  End Function
 
   Public Shared Sub ShowDriver()
     frmDRV.UpdateCOM()
