@@ -51,7 +51,7 @@ Public Class frmDFTouchPPF
         If MNUDir = Nothing Or MNUDir = "" Then Exit Sub
 
         'Get the list of file in the MNU directory
-        strDirList = Directory.GetFiles(MNUDir)
+        strDirList = IO.Directory.GetFiles(MNUDir)
 
         'sort directory list so that folder.mnu is first alphabetically
         Do

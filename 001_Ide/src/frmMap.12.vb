@@ -585,7 +585,7 @@ Partial Public Class frmMap
         If (Control.ModifierKeys And Keys.Control) <> Keys.Control Then
 
             s.Picking = True
-            c = s.PickedColor(e.X, e.Y)
+            c = s.GetPixel(e.X, e.Y)
 
         End If
 
@@ -606,7 +606,7 @@ Partial Public Class frmMap
         ' drag.
         If s.Picking Then
 
-            c = s.PickedColor(e.X, e.Y)
+            c = s.GetPixel(e.X, e.Y)
 
         Else
 
@@ -644,7 +644,7 @@ Partial Public Class frmMap
         If (Control.ModifierKeys And Keys.Control) <> Keys.Control Then
 
             s.Picking = True
-            c = s.PickedColor(e.X, e.Y)
+            c = s.GetPixel(e.X, e.Y)
 
         End If
 
@@ -664,7 +664,7 @@ Partial Public Class frmMap
         ' While picking, moves stay with the picker and are not forwarded.
         If s.Picking Then
 
-            c = s.PickedColor(e.X, e.Y)
+            c = s.GetPixel(e.X, e.Y)
 
         Else
 

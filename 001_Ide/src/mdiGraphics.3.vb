@@ -242,7 +242,7 @@ Partial Public Class mdiGraphics
         ' passed in is cleared.
         For Each frmSheet In Me.MdiChildren
 
-            If frmSheet.UsedID(a, t) = True Then Exit Sub
+            If frmSheet.ModuleIsPresent(a, t) = True Then Exit Sub
 
         Next
 

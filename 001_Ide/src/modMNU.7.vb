@@ -447,7 +447,7 @@ resetDOUT:
 				Exit Function
 			End If
 
-			rc = UpdatePagesINC(fName)
+			UpdatePagesINC(fName)
 
 			UpdateTextStyles(fName)
 			UpdateBarStyles(fName)
