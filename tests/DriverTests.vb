@@ -1,0 +1,256 @@
+Imports System.Net
+Imports System.Net.Security
+Imports System.Net.Sockets
+Imports System.Security.Cryptography.X509Certificates
+Imports NUnit.Framework
+Imports DXPDriver
+
+''' <summary>
+''' The driver as the IDE drives it: settings through clsDriver, then Transmit / DXPPRead / ... and
+''' DataAvailable, Ack, RxData. The interface is a scripted peer on 127.0.0.1.
+''' </summary>
+<TestFixture()> _
+Public Class DriverTests
+    Private P As Peer
+
+    <OneTimeSetUp()> _
+    Public Sub StartDriver()
+        clsDriver.Initialize()
+        clsDriver.ComTimeout = 500
+        clsDriver.InterfaceAddress = 0
+    End Sub
+
+    <TearDown()> _
+    Public Sub Disconnect()
+        clsDriver.RemoteIPEnabled = False
+        If P IsNot Nothing Then P.Stop()
+        P = Nothing
+    End Sub
+
+    Private Sub Connect(ByVal Interf As String, Optional ByVal Https As Boolean = False)
+        P = New Peer(Https)
+        clsDriver.DFInterface = Interf
+        clsDriver.RemoteIP = "127.0.0.1"
+        clsDriver.RemotePort = P.Port
+        clsDriver.RemoteIPEnabled = True
+    End Sub
+
+    Private Shared Function B(ByVal ParamArray v() As Integer) As Byte()
+        Return Array.ConvertAll(v, Function(x) CByte(x))
+    End Function
+
+    <Test()> _
+    Public Sub DFRS_SendsDXPFrameAndReadsAnswer()
+        Connect("DFRS")
+        Assert.IsTrue(clsDriver.IPStatus)
+        P.Replies.Enqueue(B(&H55, &H82, &HB0, 5, 0, 1, &H72))
+        clsDriver.Transmit(&H30, 5, &H33, &H33)
+        Assert.AreEqual(B(&H55, &H82, &H30, 5, &H33, &H33, &H8D), P.Request())
+        Assert.IsTrue(clsDriver.DataAvailable)
+        Assert.IsFalse(clsDriver.Busy)
+        Assert.IsTrue(clsDriver.Ack)
+        Assert.AreEqual(&HB0, clsDriver.RxData(0))
+        Assert.AreEqual(1, clsDriver.RxData(3))
+        Assert.IsTrue(clsDriver.ComOnLine)
+    End Sub
+
+    <Test()> _
+    Public Sub GetAck_NakStatuses()
+        Connect("DFRS")
+        P.Replies.Enqueue(B(&H55, &H82, 0, 0, 0, &HF0, &H38))
+        clsDriver.Transmit(&H30, 5, &H33, &H33)
+        Assert.IsFalse(clsDriver.Ack)
+        StringAssert.EndsWith("5", clsDriver.AckErrorDescription)   ' module address of the request
+
+        P.Replies.Enqueue(B(&H55, &H82, 0, 0, 0, &HA, &H1E))
+        clsDriver.Transmit(&H30, 5, &H33, &H33)
+        Assert.IsFalse(clsDriver.Ack)
+        StringAssert.EndsWith("A !", clsDriver.AckErrorDescription)  ' unknown status in hex
+
+        P.Replies.Enqueue(B(&H55, &H82, 0, 0, 0, &HFF, &H29))
+        clsDriver.Transmit(&H30, 5, &H33, &H33)
+        Assert.IsFalse(clsDriver.Ack)
+        Assert.IsFalse(clsDriver.AckErrorDescription Like "*A !")     ' TX error text, no status
+
+        P.Replies.Enqueue(B(&H55, &H82, &HB0, 5, 0, 1, &H71))        ' checksum off by one
+        clsDriver.Transmit(&H30, 5, &H33, &H33)
+        Assert.IsFalse(clsDriver.Ack)
+    End Sub
+
+    <Test()> _
+    Public Sub NoAnswer_TimesOut()
+        Connect("DFRS")
+        clsDriver.Transmit(&H30, 5, &H33, &H33)
+        Assert.IsFalse(clsDriver.Busy)
+        Assert.IsFalse(clsDriver.DataAvailable)
+        Assert.IsFalse(clsDriver.ComOnLine)
+    End Sub
+
+    <Test()> _
+    Public Sub DFCP_SendsDXPPAndFXPFrames()
+        Connect("DFCP")
+        P.Replies.Enqueue(B(0, &H92, 4, &HB0, 5, 0, 1, &HB3))
+        clsDriver.Transmit(&H30, 5, &H33, &H33)
+        Assert.AreEqual(B(0, &H92, 4, &H30, 5, &H33, &H33, &HCE), P.Request())
+        Assert.IsTrue(clsDriver.Ack)
+        Assert.AreEqual(&HB0, clsDriver.RxData(0))
+
+        P.Replies.Enqueue(B(0, &H92, 4, 0, 0, 0, &HF0, &H79))
+        clsDriver.Transmit(&H30, 5, &H33, &H33)
+        P.Request()
+        Assert.IsFalse(clsDriver.Ack)
+
+        clsDriver.DXPPRead(0, &HF00, 14)
+        Assert.AreEqual(B(0, &H98, 4, 0, &HF, 0, &HE, &H46), P.Request())
+
+        clsDriver.FXPSetVirtual(0, 20, 1)                            ' FXP frame, 2-byte checksum
+        Assert.AreEqual(B(0, &H78, 3, 0, &H14, 1, &HFF, &H6F), P.Request())
+    End Sub
+
+    <Test()> _
+    Public Sub Whois_KeepsTheDataOffsetOfDFCP()
+        Connect("DFCP")
+        P.Replies.Enqueue(B(&H55, &H80, &H7F, 1, 0, 0, &HAA))
+        clsDriver.DXPWhois()
+        Assert.AreEqual(B(&H55, &H80, 0, 0, 0, 0, &H2A), P.Request())
+        Assert.IsTrue(clsDriver.Ack)
+        P.Replies.Enqueue(B(0, &H92, 4, &HB0, 5, 0, 1, &HB3))
+        clsDriver.Transmit(&H30, 5, &H33, &H33)
+        Assert.AreEqual(&HB0, clsDriver.RxData(0))
+    End Sub
+
+    <Test()> _
+    Public Sub DFH_SendsFXPOverHttps()
+        Connect("DFH", True)
+        P.Replies.Enqueue(B(0, &H41, 5, &H82, &HB0, 5, 0, 1, &HFE, &H81))
+        clsDriver.Transmit(&H30, 5, &H33, &H33)
+        Assert.AreEqual(B(0, &H41, 5, &H82, &H30, 5, &H33, &H33, &HFE, &H9C), P.Request())
+        Assert.IsTrue(clsDriver.Ack)                                 ' FXP answer reframed as DXP
+        Assert.AreEqual(&HB0, clsDriver.RxData(0))
+        Assert.AreEqual(1, clsDriver.RxData(3))
+        Assert.IsTrue(clsDriver.IPStatus)
+    End Sub
+
+    <Test()> _
+    Public Sub DFInterface_SetsOneInterface()
+        clsDriver.DFInterface = "DFCP"
+        Assert.AreEqual("DFCP", clsDriver.DFInterface)
+        Assert.AreEqual(&H7F, clsDriver.SerialInterface)
+        clsDriver.DFInterface = "WEBCON"
+        Assert.AreEqual("WEBCON", clsDriver.DFInterface)
+        clsDriver.DFInterface = "-"
+        Assert.AreEqual("DFRS", clsDriver.DFInterface)               ' no interface reads as DFRS
+        Assert.AreEqual(0, clsDriver.SerialInterface)
+    End Sub
+End Class
+
+''' <summary>
+''' Scripted interface for the tests on 127.0.0.1: records each frame the driver sends and answers
+''' it with the next queued reply (none queued: no answer). With Https it answers as the DFH/WEBCON
+''' link expects: the frame is the last query field in Base64, the reply body is Base64.
+''' </summary>
+Friend Class Peer
+    Public Port As Integer
+    Public Replies As New Concurrent.ConcurrentQueue(Of Byte())
+    Private Requests As New Concurrent.BlockingCollection(Of Byte())
+    Private L As TcpListener
+    Private Cert As X509Certificate2
+
+    Public Sub New(ByVal Https As Boolean)
+        If Https Then Cert = TestCertificate()
+        L = New TcpListener(IPAddress.Loopback, 0)
+        L.Start()
+        Port = CType(L.LocalEndpoint, IPEndPoint).Port
+        Dim t As New Threading.Thread(AddressOf Run)
+        t.IsBackground = True
+        t.Start()
+    End Sub
+
+    Public Function Request() As Byte()
+        Dim r() As Byte = Nothing
+        Requests.TryTake(r, 2000)
+        Return r
+    End Function
+
+    Public Sub [Stop]()
+        L.Stop()
+    End Sub
+
+    Private Function NextReply() As Byte()
+        Dim r() As Byte = Nothing
+        If Replies.TryDequeue(r) Then Return r
+        Return New Byte() {}
+    End Function
+
+    Private Sub Run()
+        Try
+            Do
+                Dim c As TcpClient = L.AcceptTcpClient()
+                If Cert Is Nothing Then Serve(c) Else ServeHttps(c)
+            Loop
+        Catch
+        End Try
+    End Sub
+
+    Private Sub Serve(ByVal c As TcpClient)
+        Dim s As NetworkStream = c.GetStream()
+        Dim b(299) As Byte
+        Dim n As Integer
+        Do
+            n = s.Read(b, 0, b.Length)
+            If n <= 0 Then Exit Do
+            Dim f(n - 1) As Byte
+            Array.Copy(b, f, n)
+            Requests.Add(f)
+            Dim r() As Byte = NextReply()
+            s.Write(r, 0, r.Length)
+        Loop
+        c.Close()
+    End Sub
+
+    Private Sub ServeHttps(ByVal c As TcpClient)
+        Using ssl As New SslStream(c.GetStream())
+            ssl.AuthenticateAsServer(Cert)
+            Dim rd As New IO.StreamReader(ssl)
+            Dim q As String = rd.ReadLine().Split(" "c)(1)               ' GET /?pw&io&frame HTTP/1.1
+            Do While rd.ReadLine() <> ""
+            Loop
+            Requests.Add(Convert.FromBase64String(q.Substring(q.LastIndexOf("&") + 1)))
+            Dim body As String = Convert.ToBase64String(NextReply())
+            Dim h() As Byte = Text.Encoding.ASCII.GetBytes("HTTP/1.1 200 OK" & vbCrLf & "Content-Length: " & body.Length & vbCrLf & "Connection: close" & vbCrLf & vbCrLf & body)
+            ssl.Write(h)
+            ssl.Flush()
+        End Using
+        c.Close()
+    End Sub
+
+    ''' <summary>
+    ''' Self-signed test certificate for 127.0.0.1 (RSA 1024, PKCS#12 without password), as a
+    ''' device serves HTTPS.
+    ''' </summary>
+    Private Shared Function TestCertificate() As X509Certificate2
+        Return New X509Certificate2(Convert.FromBase64String( _
+            "MIIGAQIBAzCCBccGCSqGSIb3DQEHAaCCBbgEggW0MIIFsDCCAq8GCSqGSIb3DQEHBqCCAqAwggKcAgEAMIIClQYJKoZIhvcN" & _
+            "AQcBMBwGCiqGSIb3DQEMAQMwDgQIiRUgS552SiYCAggAgIICaKuI23XgV8i25j8cSrWqsipEdb2wJWHdsn+VsdYZLf4xOWQm" & _
+            "X+bB5Ftmv0PT2uoqGsR5jjj11536lgy//WpTRsgsTD/4rlKTRbU4KokHu8MCvuIvDxkUokT/75pESSdxs9SMeot8O0tYKMq6" & _
+            "t3NAtIG0fPSktMCwN27V1zy5VEQspUpUXhNWz7xwh75xrz5fyTlSYTH5j4JlhPHLpeDD1XS4KOUkfMOnlIpwoQvu85Qa8IiE" & _
+            "8KIwCOIMGfLi57BakoLqyWcUqKUTzwkktYX3U0YWerk3fUNyWdrrd+Sn6t21456MXXY+pxw/tOAczD2NN1wmnxfaDo3I5HsH" & _
+            "wui3GINWgX5GqZIbQ1yLZQW/Hbb5vIv0KEcJoDHVJ6q8tJaV1zT3K4j8Y/J78g9ul5cuoJfMy4xCBzeeuTLsOWKd54awnyz4" & _
+            "cgp6xA0CPGw6IFqUcoW2NbrYvWKeu6SU0BezmyrJIcCEjXhkcIsvcSmwXZa0pQytKdzfY3sehwPavuUwYFcVtM3q+dv1cnBT" & _
+            "6diB1lXLTWaAiFa/NgoQaM5ff72MHW50Qe8/Tnk5CVw1nj95s16IjFLX2XVeTCie3a6B3Oru2zPDCLH5fkdm+bM+nRRaiW61" & _
+            "GmUTtS8D/FvkiePsZzFgOLP3h63abDu+Kee+KO9oVRWaHH1uJsyEEI6wYgw0U/Sgs3GBeetOnxqCfMWLedVhBgOt7NoooZpb" & _
+            "tc5vmMjoC6pk+HWXCvHPrcllC3kGgcqiu5sv9KhGdzTuFTbOJYGVnHwPgOuYcxIIRqgKPu8jyC9YO3VESNZxJzIPO+jU5ITM" & _
+            "o9izhLIwggL5BgkqhkiG9w0BBwGgggLqBIIC5jCCAuIwggLeBgsqhkiG9w0BDAoBAqCCAqYwggKiMBwGCiqGSIb3DQEMAQMw" & _
+            "DgQI6QMT5YMeG7sCAggABIICgKLB2DFH032VH9+Xdan4ctvrTYUrKrEC4iM6o9W5pU+jkni9cbmgHgVVqhaOidE96O0IfKxt" & _
+            "68Lz8im0bBbxsc/0HAuXoA/m5cmyj5T/K+eh6jNN+BvPGtE+VIiNA/olwXuFBpJUiXiAVTAmTk+xiyVu+DK5W3KgZFQy3dfr" & _
+            "16pXYRy7GRDyozvQyP9zAXMQq/asWmrmy4uRJWUNeKh0UXCxyo2Qt1WCFbaVZUppypW0zFM4VRMqcvUEAs7qXlc2KUw+8aUs" & _
+            "JjdjVOpTHdnj8jI/iUVzEjEbWR6CcI3XcfaUdO3mVfEd4J/BJjoV+xVuOftNcRd7kbcAJG3pwBrCNUhlyKn5l/o7xOlIOa1T" & _
+            "B17Po0eIKme25t/nY9SJNCbSjYzv8ThRKb0NDUScpyb4eY2HsCgysTGX9LdlzkxBpEv52+IfHTewS5FbsDIUB4MGxyzgkbj4" & _
+            "IvUfNorV8Icg2B7JWs3TwQWPJsP/8nRJTYWyVchyH0wRIq5rmoSEnduYMlHelcCOBUpWFdcc0p+qtxiRHuDJMXVM6D9R0MfW" & _
+            "6WGeO2WrpuXnm67Fg3DO0EJ9fO20hn7hPR7uthXoiMvWFWyXJBAu6EJUUExIJmroMKXV2qkn79ERmsVVMXRHHOs6KhLPocjM" & _
+            "M109T5IOM+Hlf4zkgZ2+ITAyONnN1oLKHHlNEjdOYtGVdahzr8saCGDBJ64RtMGpJdihT+ItdbBX7P67hbPIabfcGBFkEiZY" & _
+            "Xf040vxolrlH025DTAgUFDNdGcVQdmgMvf1Gi6TrzFsMWzsHIqh5cCB0/y0FGSHbvWQItCK5UyxAJ1gviwQyGUukqO3GKnPu" & _
+            "k5TOHhIm/thN5IoxJTAjBgkqhkiG9w0BCRUxFgQUUrMqz09Cv+/h5gg7UcP/2BvEM+8wMTAhMAkGBSsOAwIaBQAEFLgbltOC" & _
+            "aiUMktul2M5NmMXRUyVMBAiLMtwil2GNaAICCAA="), "", X509KeyStorageFlags.Exportable)
+    End Function
+End Class
