@@ -59,11 +59,11 @@ Public Class frmWEB
     End Function
 
     ''' <summary>
-    ''' Puts the files and folders of dir into consecutive entries, then the contents of each
-    ''' sub-folder after them. Names that do not fit the entry are skipped and listed.
+    ''' Puts the folders and files of dir into consecutive entries, then the contents of each
+    ''' sub-folder after them. Folders come first: frmReverseSite creates the site folder only
+    ''' while making a sub-folder. Names that do not fit the entry are skipped and listed.
     ''' </summary>
     Private Function AddFolder(ByVal dir As String, ByVal depth As Integer) As Boolean
-        Dim items As New List(Of String)
         Dim slots As New List(Of Integer)
         Dim folders As New List(Of String)
         Dim name As String
@@ -76,6 +76,17 @@ Public Class frmWEB
         Array.Sort(files, StringComparer.OrdinalIgnoreCase)
         Array.Sort(subs, StringComparer.OrdinalIgnoreCase)
 
+        For Each d As String In subs
+            name = Path.GetFileName(d)
+            If Len(name) > 52 Or depth >= MAXDEPTH Then
+                lstFiles.Items.Add("- " & Mid(d, Len(WebsDir()) + 2) & "\")
+                Continue For
+            End If
+            n = NewEntry(1)
+            StringToByteArray(name, FATRecord(n).FileName)
+            slots.Add(n)
+            folders.Add(d)
+        Next
         For Each f As String In files
             name = Path.GetFileName(f)
             ext = ""
@@ -113,17 +124,6 @@ Public Class frmWEB
             lstFiles.Items.Add(Mid(f, Len(WebsDir()) + 2) & "   " & Format(raw.Length) & " > " & Format(stored.Length) & IIf(FATRecord(n).Flag = 2, "   ZIP", IIf(FATRecord(n).Flag = 4, "   DYN", "")))
         Next
 
-        For Each d As String In subs
-            name = Path.GetFileName(d)
-            If Len(name) > 52 Or depth >= MAXDEPTH Then
-                lstFiles.Items.Add("- " & Mid(d, Len(WebsDir()) + 2) & "\")
-                Continue For
-            End If
-            n = NewEntry(1)
-            StringToByteArray(name, FATRecord(n).FileName)
-            slots.Add(n)
-            folders.Add(d)
-        Next
         NewEntry(255)
 
         For i = 0 To folders.Count - 1
