@@ -244,7 +244,6 @@ Public Class frmSceneCfg
         End If
         SaveScenes()
         Me.DialogResult = Windows.Forms.DialogResult.OK
-        Me.Close()
     End Sub
 
     Private Sub btnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose.Click

@@ -15,7 +15,6 @@ Public Class frmSnap
         UserSnapX = nudSnapX.Value
         UserSnapY = nudSnapY.Value
         Me.DialogResult = Windows.Forms.DialogResult.OK
-        Me.Close()
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click

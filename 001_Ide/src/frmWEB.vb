@@ -193,8 +193,11 @@ Public Class frmWEB
 
         SetLanguage("BDGraph", Me, Nothing, Nothing, Nothing, Nothing, Nothing)
         txtSource.Text = WebsDir()
-        root = ChangeDir(GetProjectDir(UserMAPDir), "\Maps", "")
-        txtFile.Text = root & "\Bin\" & RightStr(root, Len(root) - InStrRev(root, "\")) & ".bin"
+        ' The image is named after the project folder: C:\Home\Maps gives C:\Home\Bin\Home.bin.
+        If InStr(GetProjectDir(UserMAPDir), "\Maps") <> 0 Then
+            root = ChangeDir(GetProjectDir(UserMAPDir), "\Maps", "")
+            txtFile.Text = root & "\Bin\" & RightStr(root, Len(root) - InStrRev(root, "\")) & ".bin"
+        End If
         lblStatus.Text = ""
     End Sub
 
