@@ -228,7 +228,7 @@ Friend Class Peer
     ''' Self-signed test certificate for 127.0.0.1 (RSA 1024, PKCS#12 without password), as a
     ''' device serves HTTPS.
     ''' </summary>
-    Private Shared Function TestCertificate() As X509Certificate2
+    Friend Shared Function TestCertificate() As X509Certificate2
         Return New X509Certificate2(Convert.FromBase64String( _
             "MIIGAQIBAzCCBccGCSqGSIb3DQEHAaCCBbgEggW0MIIFsDCCAq8GCSqGSIb3DQEHBqCCAqAwggKcAgEAMIIClQYJKoZIhvcN" & _
             "AQcBMBwGCiqGSIb3DQEMAQMwDgQIiRUgS552SiYCAggAgIICaKuI23XgV8i25j8cSrWqsipEdb2wJWHdsn+VsdYZLf4xOWQm" & _

@@ -13,14 +13,12 @@ Public Class DeviceServer
     Private Certificate As X509Certificate2
 
     ''' <summary>
-    ''' Port 0 takes a free port (see Port/HttpsPort). With no certificate file, no HTTPS.
+    ''' Port 0 takes a free port (see Port/HttpsPort). With no certificate, no HTTPS.
     ''' </summary>
-    Public Sub New(ByVal port As Integer, Optional ByVal httpsPort As Integer = -1, Optional ByVal certFile As String = "")
+    Public Sub New(ByVal port As Integer, Optional ByVal httpsPort As Integer = 0, Optional ByVal cert As X509Certificate2 = Nothing)
         Tcp = New TcpListener(IPAddress.Loopback, port)
-        If httpsPort >= 0 And certFile <> "" Then
-            Certificate = New X509Certificate2(certFile, "")
-            Https = New TcpListener(IPAddress.Loopback, httpsPort)
-        End If
+        Certificate = cert
+        If cert IsNot Nothing Then Https = New TcpListener(IPAddress.Loopback, httpsPort)
     End Sub
 
     Public ReadOnly Property Port() As Integer
