@@ -18,17 +18,22 @@ Public Class frmDFTouchSkin
         If pctSkin.Image IsNot Nothing Then pctSkin.Image.Dispose()
         pctSkin.Image = Nothing
         If lstSkin.SelectedIndex < 0 Then Exit Sub
-        ' A copy is shown, so the file stays free to be deleted or replaced.
-        bm = New Bitmap(SkinDir() & "\" & lstSkin.Text)
-        pctSkin.Image = New Bitmap(bm)
-        bm.Dispose()
+        ' A copy is shown, so the file stays free to be deleted or replaced. The file is read
+        ' through a stream: GDI+ under Mono does not map backslash paths.
+        Using fs As New FileStream(SkinDir() & "\" & lstSkin.Text, FileMode.Open, FileAccess.Read)
+            bm = New Bitmap(fs)
+            pctSkin.Image = New Bitmap(bm)
+            bm.Dispose()
+        End Using
     End Sub
 
     Private Sub ListSkins()
         lstSkin.Items.Clear()
         lblFolder.Text = SkinDir()
         If Directory.Exists(SkinDir()) Then
-            For Each f As String In Directory.GetFiles(SkinDir(), "*.bmp")
+            Dim files() As String = Directory.GetFiles(SkinDir(), "*.bmp")
+            Array.Sort(files, StringComparer.OrdinalIgnoreCase)
+            For Each f As String In files
                 lstSkin.Items.Add(Path.GetFileName(f))
             Next
         End If
@@ -63,10 +68,15 @@ Public Class frmDFTouchSkin
 
         ' The panel shows bitmaps, so every skin is stored as .bmp.
         dest = SkinDir() & "\" & Path.GetFileNameWithoutExtension(dlgOpen.FileName) & ".bmp"
-        bm = New Bitmap(dlgOpen.FileName)
-        Dim skin As New Bitmap(bm)
-        bm.Dispose()
-        skin.Save(dest, ImageFormat.Bmp)
+        Dim skin As Bitmap
+        Using fs As New FileStream(dlgOpen.FileName, FileMode.Open, FileAccess.Read)
+            bm = New Bitmap(fs)
+            skin = New Bitmap(bm)
+            bm.Dispose()
+        End Using
+        Using fs As New FileStream(dest, FileMode.Create, FileAccess.Write)
+            skin.Save(fs, ImageFormat.Bmp)
+        End Using
         skin.Dispose()
         ListSkins()
         lstSkin.SelectedItem = Path.GetFileName(dest)
