@@ -11,6 +11,9 @@ Public Class ThreadExceptionHandler
         ' btnQuit carries DialogResult Abort and btnContinue Ignore.
         If frm.ShowDialog() = DialogResult.Abort Then
             Application.Exit()
+            ' From inside a modal dialog's loop Exit only closes the forms (mdiGraphics saves its
+            ' settings); End then stops the program, as mdiGraphics_FormClosed does.
+            End
         End If
         frm.Dispose()
     End Sub
