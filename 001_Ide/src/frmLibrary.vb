@@ -55,17 +55,17 @@ Public Class frmLibrary
                     ' Mount the icon
                     pctLibrary(g, p) = New PictureBox
                     Try
-                        tmpImageList = New Bitmap(tmpImagePath(v))
+                        tmpImageList = New Bitmap(PictureFile(tmpImagePath(v)))
                         If ProjectTarget = 1 Then tmpImageList.MakeTransparent(Color.Magenta)
                         ' The copy is shown and the loaded bitmap is disposed, so the image file
                         ' itself is not held open and can still be deleted from this dialog.
                         pctLibrary(g, p).Image = New Bitmap(tmpImageList)
                         tmpImageList.Dispose()
 
-                        ' AccessibleName holds the bare file name after the last "\",
+                        ' AccessibleName holds the bare file name,
                         ' AccessibleDescription holds the row number and Tag holds the file size
                         ' in bytes.
-                        pctLibrary(g, p).AccessibleName = RightStr(tmpImagePath(v), Len(tmpImagePath(v)) - InStrRev(tmpImagePath(v), "\"))
+                        pctLibrary(g, p).AccessibleName = Path.GetFileName(tmpImagePath(v))
                         pctLibrary(g, p).AccessibleDescription = CStr(g)
                         pctLibrary(g, p).Tag = FileIO.FileSystem.GetFileInfo(tmpImagePath(v)).Length
                         pctLibrary(g, p).Top = 0
@@ -141,12 +141,12 @@ Public Class frmLibrary
                         ' Mount the icon
                         pctLibrary(g, p) = New PictureBox
                         Try
-                            tmpImageList = New Bitmap(tmpImagePath(v))
+                            tmpImageList = New Bitmap(PictureFile(tmpImagePath(v)))
                             If ProjectTarget = 1 Then tmpImageList.MakeTransparent(Color.Magenta)
                             pctLibrary(g, p).Image = New Bitmap(tmpImageList)
                             tmpImageList.Dispose()
 
-                            pctLibrary(g, p).AccessibleName = RightStr(tmpImagePath(v), Len(tmpImagePath(v)) - InStrRev(tmpImagePath(v), "\"))
+                            pctLibrary(g, p).AccessibleName = Path.GetFileName(tmpImagePath(v))
                             pctLibrary(g, p).AccessibleDescription = CStr(g)
                             pctLibrary(g, p).Tag = FileIO.FileSystem.GetFileInfo(tmpImagePath(v)).Length
                             pctLibrary(g, p).Top = 0

@@ -55,7 +55,7 @@ Partial Public Class frmMap
                 Case 0
                     PicturePath = ImgPath & ByteArrayToString(Animation(i).IconOffName)
                     If (FileIO.FileSystem.FileExists(PicturePath)) Then
-                        Dim PictureBmp As New Bitmap(PicturePath)
+                        Dim PictureBmp As New Bitmap(PictureFile(PicturePath))
                         ' Magenta becomes transparent only for project target 1.
                         If ProjectTarget = 1 Then
                             PictureBmp.MakeTransparent(Color.Magenta)
@@ -65,7 +65,7 @@ Partial Public Class frmMap
                         PicturePath = My.Application.Info.DirectoryPath & ImageLocation(Animation(i).IconOffPtr)
                         PicturePath = PicturePath & ByteArrayToString(Animation(i).IconOffName)
                         If (FileIO.FileSystem.FileExists(PicturePath)) Then
-                            Dim PictureBmp As New Bitmap(PicturePath)
+                            Dim PictureBmp As New Bitmap(PictureFile(PicturePath))
                             If ProjectTarget = 1 Then
                                 PictureBmp.MakeTransparent(Color.Magenta)
                             End If
@@ -75,7 +75,7 @@ Partial Public Class frmMap
                 Case 1
                     PicturePath = ImgPath & ByteArrayToString(Animation(i).IconOnName)
                     If (FileIO.FileSystem.FileExists(PicturePath)) Then
-                        Dim PictureBmp As New Bitmap(PicturePath)
+                        Dim PictureBmp As New Bitmap(PictureFile(PicturePath))
                         If ProjectTarget = 1 Then
                             PictureBmp.MakeTransparent(Color.Magenta)
                         End If
@@ -84,7 +84,7 @@ Partial Public Class frmMap
                         PicturePath = My.Application.Info.DirectoryPath & ImageLocation(Animation(i).IconOnPtr)
                         PicturePath = PicturePath & ByteArrayToString(Animation(i).IconOnName)
                         If (FileIO.FileSystem.FileExists(PicturePath)) Then
-                            Dim PictureBmp As New Bitmap(PicturePath)
+                            Dim PictureBmp As New Bitmap(PictureFile(PicturePath))
                             If ProjectTarget = 1 Then
                                 PictureBmp.MakeTransparent(Color.Magenta)
                             End If
@@ -94,7 +94,7 @@ Partial Public Class frmMap
                 Case 2
                     PicturePath = ImgPath & ByteArrayToString(Animation(i).IconAltName)
                     If (FileIO.FileSystem.FileExists(PicturePath)) Then
-                        Dim PictureBmp As New Bitmap(PicturePath)
+                        Dim PictureBmp As New Bitmap(PictureFile(PicturePath))
                         If ProjectTarget = 1 Then
                             PictureBmp.MakeTransparent(Color.Magenta)
                         End If
@@ -103,7 +103,7 @@ Partial Public Class frmMap
                         PicturePath = My.Application.Info.DirectoryPath & ImageLocation(Animation(i).IconAltPtr)
                         PicturePath = PicturePath & ByteArrayToString(Animation(i).IconAltName)
                         If (FileIO.FileSystem.FileExists(PicturePath)) Then
-                            Dim PictureBmp As New Bitmap(PicturePath)
+                            Dim PictureBmp As New Bitmap(PictureFile(PicturePath))
                             If ProjectTarget = 1 Then
                                 PictureBmp.MakeTransparent(Color.Magenta)
                             End If
@@ -166,13 +166,13 @@ Partial Public Class frmMap
         Try
             ' First try the picture directly in the map folder, then in the project image folder.
             ' If both fail, a message is shown and a 640 by 480 area is used.
-            pnlBackground.BackgroundImage = New Bitmap(FilePathName & "\" & BackGroundPicture)
+            pnlBackground.BackgroundImage = New Bitmap(PictureFile(FilePathName & "\" & BackGroundPicture))
             BackGroundPicturePath = FilePathName
             BackSize.Width = pnlBackground.BackgroundImage.Width
             BackSize.Height = pnlBackground.BackgroundImage.Height
         Catch
             Try
-                pnlBackground.BackgroundImage = New Bitmap(GetProjectDir(FilePathName) & ImageLocation(6) & BackGroundPicture)
+                pnlBackground.BackgroundImage = New Bitmap(PictureFile(GetProjectDir(FilePathName) & ImageLocation(6) & BackGroundPicture))
                 BackGroundPicturePath = FilePathName & ImageLocation(6)
                 ' The last character of the stored folder path is dropped.
                 BackGroundPicturePath = LeftStr(BackGroundPicturePath, Len(BackGroundPicturePath) - 1)

@@ -72,7 +72,7 @@ Partial Public Class frmMap
                     ' shown.
                     Path = GetProjectDir(FilePathName) & ImageLocation(eFolderName.ButtonFolderName) & Path
                     If FileIO.FileSystem.FileExists(Path) Then
-                        Icon = New Bitmap(Path)
+                        Icon = New Bitmap(PictureFile(Path))
                         ' Magenta is made transparent only for the MAP target.
                         If ProjectTarget = eProjectTarget.MAP Then Icon.MakeTransparent(Color.Magenta)
                         .pctOFF.Image = Icon
@@ -80,7 +80,7 @@ Partial Public Class frmMap
                         Path = ByteArrayToString(NewAnimation.IconOffName)
                         Path = My.Application.Info.DirectoryPath & ImageLocation(NewAnimation.IconOffPtr) & Path
                         If FileIO.FileSystem.FileExists(Path) Then
-                            Icon = New Bitmap(Path)
+                            Icon = New Bitmap(PictureFile(Path))
                             If ProjectTarget = eProjectTarget.MAP Then Icon.MakeTransparent(Color.Magenta)
                             .pctOFF.Image = Icon
                         Else
@@ -99,14 +99,14 @@ Partial Public Class frmMap
                 If Path <> "" Then
                     Path = GetProjectDir(FilePathName) & ImageLocation(eFolderName.ButtonFolderName) & Path
                     If FileIO.FileSystem.FileExists(Path) Then
-                        Icon = New Bitmap(Path)
+                        Icon = New Bitmap(PictureFile(Path))
                         If ProjectTarget = eProjectTarget.MAP Then Icon.MakeTransparent(Color.Magenta)
                         .pctON.Image = Icon
                     Else
                         Path = ByteArrayToString(NewAnimation.IconOnName)
                         Path = My.Application.Info.DirectoryPath & ImageLocation(NewAnimation.IconOnPtr) & Path
                         If FileIO.FileSystem.FileExists(Path) Then
-                            Icon = New Bitmap(Path)
+                            Icon = New Bitmap(PictureFile(Path))
                             If ProjectTarget = eProjectTarget.MAP Then Icon.MakeTransparent(Color.Magenta)
                             .pctON.Image = Icon
                         Else
@@ -123,14 +123,14 @@ Partial Public Class frmMap
                 If Path <> "" Then
                     Path = GetProjectDir(FilePathName) & ImageLocation(eFolderName.ButtonFolderName) & Path
                     If FileIO.FileSystem.FileExists(Path) Then
-                        Icon = New Bitmap(Path)
+                        Icon = New Bitmap(PictureFile(Path))
                         If ProjectTarget = eProjectTarget.MAP Then Icon.MakeTransparent(Color.Magenta)
                         .pctALT.Image = Icon
                     Else
                         Path = ByteArrayToString(NewAnimation.IconAltName)
                         Path = My.Application.Info.DirectoryPath & ImageLocation(NewAnimation.IconAltPtr) & Path
                         If FileIO.FileSystem.FileExists(Path) Then
-                            Icon = New Bitmap(Path)
+                            Icon = New Bitmap(PictureFile(Path))
                             If ProjectTarget = eProjectTarget.MAP Then Icon.MakeTransparent(Color.Magenta)
                             .pctALT.Image = Icon
                         Else

@@ -35,7 +35,7 @@ Public Class frmWaitImage
 
                 ' Copying into a second Bitmap and disposing the first releases the lock GDI+
                 ' holds on the file.
-                bm = New Bitmap(CPath)
+                bm = New Bitmap(PictureFile(CPath))
                 grpCurrent.BackgroundImage = New Bitmap(bm)
                 bm.Dispose()
                 UseWaitImage = True
@@ -94,7 +94,7 @@ Public Class frmWaitImage
             CPath = WebDataDir & "\img\" & WaitImage
 
             If FileIO.FileSystem.FileExists(CPath) Then
-                bm = New Bitmap(CPath)
+                bm = New Bitmap(PictureFile(CPath))
                 grpCurrent.BackgroundImage = New Bitmap(bm)
                 bm.Dispose()
             End If
@@ -120,7 +120,7 @@ Public Class frmWaitImage
                 CPath = WebDataDir & "\img\" & WaitImage
 
                 If FileIO.FileSystem.FileExists(CPath) Then
-                    bm = New Bitmap(CPath)
+                    bm = New Bitmap(PictureFile(CPath))
                     grpCurrent.BackgroundImage = New Bitmap(bm)
                     bm.Dispose()
                     UseWaitImage = True

@@ -1011,6 +1011,19 @@ Module modCommon
 
 #End Region
 
+#Region " Immagine da file "
+
+ ''' <summary>
+ ''' The picture file read whole into memory, for New Bitmap(): the file is not held open (it can be
+ ''' copied or deleted at once), and a path with backslashes is read through the file system, which
+ ''' maps it under Mono, where the image loader itself does not.
+ ''' </summary>
+ Public Function PictureFile(ByVal path As String) As Stream
+  Return New MemoryStream(File.ReadAllBytes(path))
+ End Function
+
+#End Region
+
 #Region " Cambia dir "
 
  ''' <summary>

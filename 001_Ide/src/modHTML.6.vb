@@ -43,9 +43,9 @@ Partial Module modHTML
         ' The background is looked up in the project "img" folder first, then in FilePathName
         ' itself. Its size drives the viewport, the wrappers and the loader position.
         If FileIO.FileSystem.FileExists(GetProjectDir(FilePathName) & "\img\" & Trim(BackGroundPicture)) Then
-            pBack.Image = New Bitmap(GetProjectDir(FilePathName) & "\img\" & Trim(BackGroundPicture))
+            pBack.Image = New Bitmap(PictureFile(GetProjectDir(FilePathName) & "\img\" & Trim(BackGroundPicture)))
         ElseIf FileIO.FileSystem.FileExists(FilePathName & "\" & Trim(BackGroundPicture)) Then
-            pBack.Image = New Bitmap(FilePathName & "\" & Trim(BackGroundPicture))
+            pBack.Image = New Bitmap(PictureFile(FilePathName & "\" & Trim(BackGroundPicture)))
         Else
             ' PageData is still empty here, so the caller receives "".
             MsgBox(LMsg(38) & FilePathName & BackGroundPicture, vbCritical, "BDGraph")

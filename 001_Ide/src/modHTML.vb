@@ -93,9 +93,9 @@ Partial Module modHTML
 			' The img subfolder of the project is tried first, then FilePathName itself, and
 			' pBack's picture is the last resort.
 			If FileIO.FileSystem.FileExists(modPublic.GetProjectDir(FilePathName) & "\img\" & Trim(SourceName)) Then
-				pic.Image = New System.Drawing.Bitmap(modPublic.GetProjectDir(FilePathName) & "\img\" & Trim(SourceName))
+				pic.Image = New System.Drawing.Bitmap(PictureFile(modPublic.GetProjectDir(FilePathName) & "\img\" & Trim(SourceName)))
 			ElseIf FileIO.FileSystem.FileExists(FilePathName & "\" & Trim(SourceName)) Then
-				pic.Image = New System.Drawing.Bitmap(FilePathName & "\" & Trim(SourceName))
+				pic.Image = New System.Drawing.Bitmap(PictureFile(FilePathName & "\" & Trim(SourceName)))
 			Else
 				pic.Image = pBack.Image
 			End If

@@ -524,7 +524,7 @@ resetDOUT:
 					Return False
 				End If
 
-				img = New System.Drawing.Bitmap(file)
+				img = New System.Drawing.Bitmap(PictureFile(file))
 
 				' The bitmap is rebuilt only when it is missing or older than the source, so
 				' unchanged images are not converted again.
@@ -593,7 +593,7 @@ resetDOUT:
 					Return False
 				End If
 
-				img = New System.Drawing.Bitmap(file)
+				img = New System.Drawing.Bitmap(PictureFile(file))
 
 				If Not FileIO.FileSystem.FileExists(imgPath & ImageFile) Then
 					For i = 0 To img.Width - 1
