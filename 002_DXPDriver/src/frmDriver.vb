@@ -505,22 +505,21 @@ Public Class frmDriver
     End Sub
 
     ''' <summary>
-    ''' Serial fields while IP is off, IP fields while on; host name or IP address as chosen;
-    ''' password and IO server only for the HTTPS interfaces.
+    ''' Serial fields while IP is off; host name or IP address as chosen (typed before IP is
+    ''' turned on, which connects); password and IO server only for the HTTPS interfaces.
     ''' </summary>
     Private Sub ShowFields()
         Dim Web As Boolean = optDFH.Checked Or optWEBCON.Checked
 
         grpSerial.Enabled = Not chkIP.Checked
-        txtIP0.Enabled = chkIP.Checked And Not chkServerName.Checked
+        txtIP0.Enabled = Not chkServerName.Checked
         txtIP1.Enabled = txtIP0.Enabled
         txtIP2.Enabled = txtIP0.Enabled
         txtIP3.Enabled = txtIP0.Enabled
         txtIPPort.Enabled = txtIP0.Enabled
-        chkServerName.Enabled = chkIP.Checked
-        txtServerName.Enabled = chkIP.Checked And chkServerName.Checked
-        mtbPassword.Enabled = chkIP.Checked And Web
-        txtIOServer.Enabled = chkIP.Checked And Web
+        txtServerName.Enabled = chkServerName.Checked
+        mtbPassword.Enabled = Web
+        txtIOServer.Enabled = Web
     End Sub
 #End Region
 
