@@ -135,6 +135,7 @@ Public Class frmClimaCfg
         dlgSave.DefaultExt = ".mnu"
         dlgSave.FileName = "syszones.mnu"
         If dlgSave.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            dlgSave.FileName = dlgSave.FileName.Replace("/", "\")
             ' Only the part after the last backslash is compared, without regard to case.
             sName = RightStr(dlgSave.FileName, Len(dlgSave.FileName) - InStrRev(dlgSave.FileName, "\"))
             If LCase(sName) = "syszones.mnu" Then

@@ -51,7 +51,7 @@ Public Class frmDFTouchPPF
         If MNUDir = Nothing Or MNUDir = "" Then Exit Sub
 
         'Get the list of file in the MNU directory
-        strDirList = IO.Directory.GetFiles(MNUDir)
+        strDirList = Array.ConvertAll(IO.Directory.GetFiles(MNUDir), Function(f) f.Replace("/", "\"))
 
         'sort directory list so that folder.mnu is first alphabetically
         Do

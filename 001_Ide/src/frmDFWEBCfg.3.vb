@@ -363,6 +363,7 @@ NexIndex:
         dlgOpen.FilterIndex = 1
 
         If dlgOpen.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+            dlgOpen.FileName = dlgOpen.FileName.Replace("/", "\")
             ' The chosen folder, without its trailing backslash, becomes the start folder next
             ' time. The defaults above apply only while InitialDirectory is empty.
             dlgOpen.InitialDirectory = LeftStr(dlgOpen.FileName, InStrRev(dlgOpen.FileName, "\") - 1)
@@ -414,6 +415,7 @@ NexIndex:
         dlgSave.FilterIndex = 1
 
         If dlgSave.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+            dlgSave.FileName = dlgSave.FileName.Replace("/", "\")
             dlgSave.InitialDirectory = LeftStr(dlgSave.FileName, InStrRev(dlgSave.FileName, "\") - 1)
             fName = dlgSave.FileName()
 

@@ -3,11 +3,12 @@ Public Class frmEvent
 
     Private Sub btnBrowseDestination_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBrowseDestination.Click
         If ProjectTarget = TargetEnum.LibraryBDRMC30 Or ProjectTarget = TargetEnum.LibraryBDRMC308 Then
-            If dlgOpen.InitialDirectory <> "" Then dlgOpen.InitialDirectory = ChangeDir(GetProjectDir(UserMAPDir), "\Maps", "\Webs") 'wizard default folder
+            If dlgOpen.InitialDirectory = "" Then dlgOpen.InitialDirectory = ChangeDir(GetProjectDir(UserMAPDir), "\Maps", "\Webs") 'wizard default folder
             dlgOpen.Filter = LMsg(4)
             dlgOpen.FilterIndex = 1
             dlgOpen.FileName = ""
             If dlgOpen.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                dlgOpen.FileName = dlgOpen.FileName.Replace("/", "\")
                 dlgOpen.InitialDirectory = LeftStr(dlgOpen.FileName, InStrRev(dlgOpen.FileName, "\") - 1)
 
                 If InStr(dlgOpen.FileName, "\usera\") <> 0 Then
@@ -30,11 +31,12 @@ Public Class frmEvent
                 End If
             End If
         Else
-            If dlgOpen.InitialDirectory <> "" Then dlgOpen.InitialDirectory = ChangeDir(GetProjectDir(UserMAPDir), "\Maps", "\DFTouch2") 'wizard default folder
+            If dlgOpen.InitialDirectory = "" Then dlgOpen.InitialDirectory = ChangeDir(GetProjectDir(UserMAPDir), "\Maps", "\DFTouch2") 'wizard default folder
             dlgOpen.Filter = LMsg(111)
             dlgOpen.FilterIndex = 1
             dlgOpen.FileName = ""
             If dlgOpen.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                dlgOpen.FileName = dlgOpen.FileName.Replace("/", "\")
                 ' This branch keeps only the file name and does not remember the folder.
                 txtDestination.Text = RightStr(dlgOpen.FileName, Len(dlgOpen.FileName) - InStrRev(dlgOpen.FileName, "\"))
             End If
@@ -47,6 +49,7 @@ Public Class frmEvent
         dlgOpen.FilterIndex = 1
         dlgOpen.FileName = ""
         If dlgOpen.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            dlgOpen.FileName = dlgOpen.FileName.Replace("/", "\")
             dlgOpen.InitialDirectory = LeftStr(dlgOpen.FileName, InStrRev(dlgOpen.FileName, "\") - 1)
             txtAudio.Text = RightStr(dlgOpen.FileName, Len(dlgOpen.FileName) - InStrRev(dlgOpen.FileName, "\"))
         End If

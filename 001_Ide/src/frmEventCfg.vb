@@ -243,6 +243,7 @@ avanti:
             dlgSave.FileName = "Events.xml"
             dlgSave.DefaultExt = ".xml"
             If dlgSave.ShowDialog = Windows.Forms.DialogResult.OK Then
+                dlgSave.FileName = dlgSave.FileName.Replace("/", "\")
 
                 ' The next dialog opens in the folder of the last chosen file instead of the
                 ' project default.
@@ -286,6 +287,7 @@ avanti:
         dlgSave.DefaultExt = ".mnu"
         dlgSave.FilterIndex = 1
         If dlgSave.ShowDialog = Windows.Forms.DialogResult.OK Then
+            dlgSave.FileName = dlgSave.FileName.Replace("/", "\")
 
             dlgSave.InitialDirectory = LeftStr(dlgSave.FileName, InStrRev(dlgSave.FileName, "\") - 1)
 
@@ -470,9 +472,11 @@ avanti:
             .ModulePoint = 0
             .Edge = 0
             .Action = 0
-            .Destination(0) = 0
-            .Audio(0) = 0
+            .Destination = New Byte(64 - 1) {}
+            .Audio = New Byte(32 - 1) {}
         End With
+        RefreshRow(63)
+        Modified = True
     End Sub
 
     Private Sub smnuPopupMoveRowUp_Click(sender As Object, e As EventArgs) Handles smnuPopupMoveRowUp.Click
@@ -487,6 +491,7 @@ avanti:
         RefreshRow(EditIndex - 1)
 
         dgvItems.Item(0, EditIndex - 1).Selected = True
+        Modified = True
     End Sub
 
     Private Sub smnuPopupMoveRowDown_Click(sender As Object, e As EventArgs) Handles smnuPopupMoveRowDown.Click
@@ -500,6 +505,7 @@ avanti:
         RefreshRow(EditIndex + 1)
 
         dgvItems.Item(0, EditIndex + 1).Selected = True
+        Modified = True
     End Sub
 
     Private Sub btnClose_Click(sender As Object, e As EventArgs) Handles btnClose.Click
@@ -589,6 +595,7 @@ avanti:
 
         If dlgOpen.ShowDialog = Windows.Forms.DialogResult.OK Then
             Dim i As Integer
+            dlgOpen.FileName = dlgOpen.FileName.Replace("/", "\")
             dlgOpen.InitialDirectory = LeftStr(dlgOpen.FileName, InStrRev(dlgOpen.FileName, "\") - 1)
             Dim FullFile As String = dlgOpen.FileName
 

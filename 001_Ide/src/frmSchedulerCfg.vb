@@ -144,6 +144,7 @@ Public Class frmSchedulerCfg
         dlgSave.FileName = "syssched.mnu"
 
         If dlgSave.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            dlgSave.FileName = dlgSave.FileName.Replace("/", "\")
             nomefile = RightStr(dlgSave.FileName, Len(dlgSave.FileName) - InStrRev(dlgSave.FileName, "\"))
             ' Only a file named syssched.mnu, in any letter case, is written; any other name shows
             ' an error and nothing is saved.
