@@ -31,6 +31,17 @@ Public Class frmSceneCfg
         Return ChangeDir(GetProjectDir(UserMAPDir), "\Maps", "\Webs") & "\scene"
     End Function
 
+    ''' <summary>
+    ''' Scene n's file, or names.xml for n = 0, named as the exported pages ask for them: target 0
+    ''' pages load SCEN&lt;n&gt;.XML and NAMES.XML, target 3 pages scen&lt;n&gt;.xml and names.xml.
+    ''' </summary>
+    Private Function SceneFile(ByVal n As Integer) As String
+        Dim f As String = IIf(n = 0, "names.xml", "scen" & Format(n) & ".xml")
+
+        If ProjectTarget = 0 Then f = UCase(f)
+        Return SceneDir() & "\" & f
+    End Function
+
     Private Function KindOption(ByVal dlg As frmItem, ByVal kind As String) As RadioButton
         Select Case kind
             Case "DO" : Return dlg.optDO
@@ -66,20 +77,19 @@ Public Class frmSceneCfg
     End Sub
 
     Private Sub LoadScenes()
-        Dim dir As String = SceneDir()
         Dim i As Integer
 
         ClearScenes()
-        If File.Exists(dir & "\names.xml") Then
-            For Each m As Match In Regex.Matches(File.ReadAllText(dir & "\names.xml"), "<sn_(\d+)>([^<]*)</sn_\1>")
+        If File.Exists(SceneFile(0)) Then
+            For Each m As Match In Regex.Matches(File.ReadAllText(SceneFile(0)), "<sn_(\d+)>([^<]*)</sn_\1>")
                 i = Val(m.Groups(1).Value)
                 If i >= 1 And i <= ScenesNumber Then SceneName(i) = PlainText(m.Groups(2).Value)
             Next
         End If
         For n As Integer = 1 To ScenesNumber
-            If Not File.Exists(dir & "\scen" & Format(n) & ".xml") Then Continue For
+            If Not File.Exists(SceneFile(n)) Then Continue For
             i = 0
-            For Each m As Match In Regex.Matches(File.ReadAllText(dir & "\scen" & Format(n) & ".xml"), "<(\w\w)a(\d+)c(\d+)p(\d+)>([^,<]*),([^<]*)</\1a\2c\3p\4>")
+            For Each m As Match In Regex.Matches(File.ReadAllText(SceneFile(n)), "<(\w\w)a(\d+)c(\d+)p(\d+)>([^,<]*),([^<]*)</\1a\2c\3p\4>")
                 If i >= SceneItems Then Exit For
                 SceneItem(n, i).Kind = m.Groups(1).Value
                 SceneItem(n, i).Address = Val(m.Groups(2).Value)
@@ -110,7 +120,7 @@ Public Class frmSceneCfg
             out = out & "<sn_" & Format(n) & ">" & XMLText(SceneName(n)) & "</sn_" & Format(n) & ">" & ControlChars.CrLf
         Next
         out = out & "</response>" & ControlChars.CrLf
-        File.WriteAllText(dir & "\names.xml", out)
+        File.WriteAllText(SceneFile(0), out)
 
         For n = 1 To ScenesNumber
             out = "<response>" & ControlChars.CrLf
@@ -120,7 +130,7 @@ Public Class frmSceneCfg
                 out = out & "<" & tag & ">" & SceneItem(n, i).ItemOption & "," & XMLText(SceneItem(n, i).Description) & "</" & tag & ">" & ControlChars.CrLf
             Next
             out = out & "</response>" & ControlChars.CrLf
-            File.WriteAllText(dir & "\scen" & Format(n) & ".xml", out)
+            File.WriteAllText(SceneFile(n), out)
         Next
     End Sub
 
