@@ -702,6 +702,9 @@ ShowSize:
 
         p = CType(sender, PictureBox)
         Index = CInt(p.AccessibleName)
+        ' Under Mono a move can come with the point of an earlier one (after the element or the
+        ' pointer was moved), so the point is read from the pointer.
+        e = New MouseEventArgs(e.Button, e.Clicks, p.PointToClient(Cursor.Position).X, p.PointToClient(Cursor.Position).Y, e.Delta)
 
         If (Control.ModifierKeys And Keys.Control) = Keys.Control Then
 

@@ -289,6 +289,8 @@ Partial Public Class frmMap
         Dim iIndex As Integer
         Dim recPnl As Rectangle
 
+        ' The point is read from the pointer, as in pct_MouseMove.
+        e = New MouseEventArgs(e.Button, e.Clicks, CType(sender, Label).PointToClient(Cursor.Position).X, CType(sender, Label).PointToClient(Cursor.Position).Y, e.Delta)
         With CType(sender, Label)
 
             iIndex = CInt(.AccessibleName)

@@ -21,6 +21,7 @@ Partial Public Class frmMap
             dlgOpen.Dispose()
             Exit Function
         End If
+        dlgOpen.FileName = dlgOpen.FileName.Replace("/", "\") ' Mono's dialog gives "/"
 
         fi = New System.IO.FileInfo(dlgOpen.FileName)
         If fi.Exists = False Then
@@ -96,6 +97,7 @@ Partial Public Class frmMap
             dlgOpen.Dispose()
             Exit Function
         End If
+        dlgOpen.FileName = dlgOpen.FileName.Replace("/", "\") ' Mono's dialog gives "/"
 
         fi = New System.IO.FileInfo(dlgOpen.FileName)
         If fi.Exists = False Then

@@ -128,6 +128,7 @@ Public Class frmPasswordCfg
 
         dlgSave.FileName = "syspass.mnu"
         If dlgSave.ShowDialog() = DialogResult.OK Then
+            dlgSave.FileName = dlgSave.FileName.Replace("/", "\") ' Mono's dialog gives "/"
             ShortName = RightStr(dlgSave.FileName, Len(dlgSave.FileName) - InStrRev(dlgSave.FileName, "\"))
             ' The name is compared without case; any other name is refused and nothing is written.
             If LCase(ShortName) = "syspass.mnu" Then

@@ -66,6 +66,7 @@ Notfound:
             dlgSave.FilterIndex = 1
             dlgSave.DefaultExt = ".bdm"
             If dlgSave.ShowDialog = DialogResult.OK Then
+                dlgSave.FileName = dlgSave.FileName.Replace("/", "\") ' Mono's dialog gives "/"
                 dlgSave.InitialDirectory = LeftStr(dlgSave.FileName, InStrRev(dlgSave.FileName, "\") - 1)
                 map.SaveMAPFile(dlgSave.FileName)
                 If InStr(dlgSave.FileName, "\usera\") = 0 And

@@ -206,6 +206,7 @@ Partial Public Class mdiGraphics
 
         dlgOpen.FileName = ""
         If dlgOpen.ShowDialog = DialogResult.OK Then
+            dlgOpen.FileName = dlgOpen.FileName.Replace("/", "\") ' Mono's dialog gives "/"
             ' This remembers the folder of the picked file for the next open. Example:
             ' "C:\p\a.map" gives "C:\p".
             dlgOpen.InitialDirectory = LeftStr(dlgOpen.FileName, InStrRev(dlgOpen.FileName, "\") - 1)

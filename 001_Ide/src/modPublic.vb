@@ -493,6 +493,7 @@ Public Module modPublic
         Dim p As Integer
 
         If path Is Nothing Then Return ""
+        path = path.Replace("/", "\") ' paths Mono gives (dialogs, FileInfo) use "/"
         For Each u As String In New String() {"\usera", "\user1", "\user2", "\user3", "\user4"}
             p = InStrRev(path, u, -1, CompareMethod.Text)
             If p > 0 AndAlso (Len(path) = p + Len(u) - 1 OrElse Mid(path, p + Len(u), 1) = "\") Then
