@@ -544,7 +544,7 @@ resetDOUT:
 					Next
 
 					'save
-					img.Save(imgPath & ImageFile, System.Drawing.Imaging.ImageFormat.Bmp)
+					img.Save((imgPath & ImageFile).Replace("\", "/"), System.Drawing.Imaging.ImageFormat.Bmp)
 				End If
 				' An image found in the project img folder skips the lookup in the application's
 				' image library below.
@@ -607,7 +607,7 @@ resetDOUT:
 					Next
 
 					'save
-					img.Save(imgPath & ImageFile, System.Drawing.Imaging.ImageFormat.Bmp)
+					img.Save((imgPath & ImageFile).Replace("\", "/"), System.Drawing.Imaging.ImageFormat.Bmp)
 				End If
 
 			End If
