@@ -334,6 +334,8 @@ Partial Public Class frmMap
 
     Public Sub SaveHTMFile(ByVal fName As String)
         Dim htmlcode As String = ""
+        ' As in HTMLPage and XMLFile: the user-folder tests and CopyMAPFile look for backslashes.
+        fName = fName.Replace("/", "\")
         fName = LeftStr(fName, InStrRev(fName, ".")) & "htm"
         ' Forces the lowercase name "index.htm" whatever case was passed.
         If LCase(RightStr(fName, 9)) = "index.htm" Then fName = LeftStr(fName, Len(fName) - 9) & "index.htm"

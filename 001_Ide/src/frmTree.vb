@@ -517,7 +517,7 @@ Public Class frmTree
             Try
                 fCompleteList = IO.Directory.GetFiles(RootDir & SubDir(k))
                 For i = 0 To fCompleteList.Length - 1
-                    tmp = fCompleteList(i)
+                    tmp = fCompleteList(i).Replace("/", "\")
                     If InStr(tmp, ext) <> 0 Then
                         If InStrRev(tmp, "\") <> 0 Then
                             tmp = RightStr(tmp, Len(tmp) - InStrRev(tmp, "\"))
