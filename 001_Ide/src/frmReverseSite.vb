@@ -337,7 +337,7 @@ Public Class frmReverseSite
                 ShowInfo()
                 dlgBrowse.Description = LMsg(176)
                 If dlgBrowse.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                    Reverse(dlgOpen.FileName, dlgBrowse.SelectedPath)
+                    Reverse(dlgOpen.FileName.Replace("/", "\"), dlgBrowse.SelectedPath.Replace("/", "\")) ' Mono's dialogs give "/"
                 End If
             End If
         End If

@@ -613,6 +613,7 @@ Public Class frmTree
         dlgOpen.FilterIndex = 1
         dlgOpen.FileName = "index.bdm"
         If dlgOpen.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            dlgOpen.FileName = dlgOpen.FileName.Replace("/", "\") ' Mono's dialog gives "/"
             dlgOpen.InitialDirectory = LeftStr(dlgOpen.FileName, InStrRev(dlgOpen.FileName, "\") - 1)
             txtDir.Text = LeftStr(dlgOpen.FileName, InStrRev(dlgOpen.FileName, "\"))
             RootDir = LeftStr(dlgOpen.FileName, InStrRev(dlgOpen.FileName, "\"))
