@@ -215,9 +215,9 @@ Partial Public Class frmDFTouchProgram
                             Array.Copy(TxBuffer, Sent, Blk, 0, UBound(TxBuffer) - Sent + 1)
                             spCom.Write(Blk, 0, UBound(TxBuffer) - Sent + 1)
                             WaitFor(30)
-                            Sent = UBound(TxBuffer)
+                            Sent = UBound(TxBuffer) + 1
                         End If
-                        If Sent >= UBound(TxBuffer) Then Exit Do
+                        If Sent > UBound(TxBuffer) Then Exit Do
                     End If
                 Loop
             Catch ex As Exception
@@ -236,9 +236,10 @@ Partial Public Class frmDFTouchProgram
     End Sub
     ''' <summary>
     ''' Drops pending input by reading it into the start of RxBuffer; RxLen is not reset here.
+    ''' With nothing pending it reads nothing: Mono's Read waits for a byte even when asked for none.
     ''' </summary>
     Public Sub ClearRX()
-        spCom.Read(RxBuffer, 0, spCom.BytesToRead)
+        If spCom.BytesToRead > 0 Then spCom.Read(RxBuffer, 0, spCom.BytesToRead)
     End Sub
     Public Sub RX()
         Dim m_Col As Color
@@ -506,7 +507,7 @@ Partial Public Class frmDFTouchProgram
             ReDim FileList(Files.Length - 1)
             For i = 0 To Files.Length - 1
                 If LCase(RightStr(Files(i), 4)) = ".mnu" Or LCase(RightStr(Files(i), 4)) = ".fnt" Or LCase(RightStr(Files(i), 4)) = ".jpg" Or LCase(RightStr(Files(i), 4)) = ".bmp" Then
-                    fNam = RightStr(Files(i), Len(Files(i)) - InStrRev(Files(i), "\"))
+                    fNam = Path.GetFileName(Files(i))
                     FileInfo = My.Computer.FileSystem.GetFileInfo(Files(i))
                     ' Unless System Files is checked, hide names starting "sys" (case-sensitive
                     ' here) except the six listed, and names starting "tu480".
@@ -562,7 +563,7 @@ Partial Public Class frmDFTouchProgram
             ReDim Preserve FileList(UBound(FileList) + Files.Length)
             For i = 0 To Files.Length - 1
                 If LCase(RightStr(Files(i), 4)) = ".bdm" Then
-                    fNam = RightStr(Files(i), Len(Files(i)) - InStrRev(Files(i), "\"))
+                    fNam = Path.GetFileName(Files(i))
                     FileInfo = My.Computer.FileSystem.GetFileInfo(Files(i))
 
                     FileList(Index).fName = fNam
@@ -669,7 +670,7 @@ Partial Public Class frmDFTouchProgram
         TxBuffer(Len(Cmd)) = 13
         DataReady = False
         WaitForAnswer = True
-        spCom.Read(RxBuffer, 0, spCom.BytesToRead)
+        ClearRX()
         tmrTimeout.Enabled = True
         TX(Nothing, False)
         ' Returns when tmrRx_Tick or tmrTimeout clears GetSDFile, or on Cancel.
@@ -1073,7 +1074,7 @@ Partial Public Class frmDFTouchProgram
 
                 DataReady = False
                 WaitForAnswer = True
-                spCom.Read(RxBuffer, 0, spCom.BytesToRead)
+                ClearRX()
                 RxLen = 0
                 GetAck = True
                 ' CurFName holds SendFile's byte count. A value of 0 means the file was skipped,
@@ -1367,7 +1368,7 @@ EndSub:
         TxBuffer(Len(Cmd)) = 13
         DataReady = False
         WaitForAnswer = True
-        spCom.Read(RxBuffer, 0, spCom.BytesToRead)
+        ClearRX()
         RxLen = 0
         GetDir = True
         tmrTimeout.Enabled = True
@@ -1454,12 +1455,14 @@ EndSub:
             Do While BytesIn > 0
                 ' Sizes RxBuffer to RxLen + BytesIn + 1 elements, so it grows or shrinks to the
                 ' received data plus one spare slot. The ByteArrayToString(RxBuffer) calls get the
-                ' whole array, so this resize bounds what they see, not RxLen.
+                ' whole array, so this resize bounds what they see, not RxLen. The spare slot may
+                ' still hold a byte of a longer earlier reply, so it is cleared below.
                 ReDim Preserve RxBuffer(RxLen + BytesIn)
                 spCom.Read(RxBuffer, RxLen, BytesIn)
                 RxLen += BytesIn
                 BytesIn = spCom.BytesToRead
             Loop
+            RxBuffer(RxLen) = 0
 
             If GetDir Or GetFile Or GetVar Or GetVer Or GetAck Then
                 DataReady = True
@@ -1491,7 +1494,8 @@ EndSub:
         Dim Scamb As Boolean
         ' Acts only once a reply is ready and the port has gone quiet (BytesToRead = 0), so a
         ' reply still arriving waits for a later tick. Only the first set Get flag is handled, in
-        ' the order below.
+        ' the order below. Mono does not raise DataReceived, so the tick also takes in what came.
+        If spCom.IsOpen AndAlso spCom.BytesToRead > 0 Then spCom_DataReceived(spCom, Nothing)
         If Not (DataReady And WaitForAnswer) Then Exit Sub
         Cnt = spCom.BytesToRead
         If Cnt > 0 Then Exit Sub

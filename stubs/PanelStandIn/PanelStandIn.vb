@@ -209,7 +209,7 @@ Public Class TouchPanel
         RawLen = CInt(Opt("size")) + If(RawCheck, 2, 0)
         RawTime = Date.Now
         If Opt.ContainsKey("timedate") Then RawTime = Date.ParseExact(Opt("timedate"), "yyyy:MM:dd:HH:mm:ss", CultureInfo.InvariantCulture)
-        RawPath = Path.Combine(Path.Combine(Folder, Area), Spec.Substring(4, q - 4))
+        RawPath = Path.Combine(Path.Combine(Folder, Area), Path.GetFileName(Spec.Substring(4, q - 4)))
         RawData = New List(Of Byte)(RawLen)
         If RawLen = 0 Then EndWrite()
     End Sub
