@@ -219,6 +219,7 @@ SKIP_PPF_ENGINE_VERSION_CHECK:
         dlgOpen.Filter = LMsg(136)
         dlgOpen.FilterIndex = 1
         If dlgOpen.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            dlgOpen.FileName = dlgOpen.FileName.Replace("/", "\") ' Mono's dialog gives "/"
             dlgOpen.InitialDirectory = LeftStr(dlgOpen.FileName, InStrRev(dlgOpen.FileName, "\") - 1)
             txtDir.Text = dlgOpen.FileName
         End If

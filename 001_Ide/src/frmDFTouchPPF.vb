@@ -83,7 +83,7 @@ Public Class frmDFTouchPPF
             'check the order of the array
             For indxB = 1 To UBound(strDirList)
                 ' Keeps only the text after the last backslash, so the compare ignores the folder.
-                arName = Path.GetFileName(strDirList(indxB))
+                arName = RightStr(strDirList(indxB), Len(strDirList(indxB)) - InStrRev(strDirList(indxB), "\"))
                 'check if TU480A.mnu first
                 If LCase(arName) = "tu480a.mnu" Then
 
@@ -181,7 +181,7 @@ Public Class frmDFTouchPPF
             'check if file extension is mnu, fnt, bmp, bin
             If LCase(RightStr(LCase(strDirList(arCount)), 4)) = ".mnu" Or LCase(RightStr(LCase(strDirList(arCount)), 4)) = ".fnt" Or LCase(RightStr(LCase(strDirList(arCount)), 4)) = ".bmp" Or LCase(RightStr(LCase(strDirList(arCount)), 4)) = ".bin" Or LCase(RightStr(LCase(strDirList(arCount)), 4)) = ".tft" Then
                 'Grab current mnu from list
-                arName = Path.GetFileName(strDirList(arCount))
+                arName = RightStr(strDirList(arCount), Len(strDirList(arCount)) - InStrRev(strDirList(arCount), "\"))
                 ' Only the name is used when writing. IncludeFile reads the length and time again
                 ' from disk, so the values stored here may be older than what is written.
                 arx = FileIO.FileSystem.GetFileInfo(strDirList(arCount))

@@ -490,7 +490,7 @@ Partial Public Class frmDFTouchProgram
         lstProject.Items.Clear()
 
         If (MNUDir <> Nothing) And (MNUDir <> "") Then
-            Files = System.IO.Directory.GetFiles(MNUDir)
+            Files = Array.ConvertAll(System.IO.Directory.GetFiles(MNUDir), Function(f) f.Replace("/", "\"))
             Dim Scamb As Boolean
             Do
                 Scamb = False
@@ -507,7 +507,7 @@ Partial Public Class frmDFTouchProgram
             ReDim FileList(Files.Length - 1)
             For i = 0 To Files.Length - 1
                 If LCase(RightStr(Files(i), 4)) = ".mnu" Or LCase(RightStr(Files(i), 4)) = ".fnt" Or LCase(RightStr(Files(i), 4)) = ".jpg" Or LCase(RightStr(Files(i), 4)) = ".bmp" Then
-                    fNam = Path.GetFileName(Files(i))
+                    fNam = RightStr(Files(i), Len(Files(i)) - InStrRev(Files(i), "\"))
                     FileInfo = My.Computer.FileSystem.GetFileInfo(Files(i))
                     ' Unless System Files is checked, hide names starting "sys" (case-sensitive
                     ' here) except the six listed, and names starting "tu480".
@@ -540,7 +540,7 @@ Partial Public Class frmDFTouchProgram
             Next
             If My.Computer.FileSystem.DirectoryExists(MNUDir) Then
                 Try
-                    Files = System.IO.Directory.GetFiles(ChangeDir(MNUDir, "\DFTouch2", "\Maps"))
+                    Files = Array.ConvertAll(System.IO.Directory.GetFiles(ChangeDir(MNUDir, "\DFTouch2", "\Maps")), Function(f) f.Replace("/", "\"))
                 Catch
                     ' If the Maps folder can't be read, the list keeps only the project files.
                     Return
@@ -563,7 +563,7 @@ Partial Public Class frmDFTouchProgram
             ReDim Preserve FileList(UBound(FileList) + Files.Length)
             For i = 0 To Files.Length - 1
                 If LCase(RightStr(Files(i), 4)) = ".bdm" Then
-                    fNam = Path.GetFileName(Files(i))
+                    fNam = RightStr(Files(i), Len(Files(i)) - InStrRev(Files(i), "\"))
                     FileInfo = My.Computer.FileSystem.GetFileInfo(Files(i))
 
                     FileList(Index).fName = fNam
@@ -812,7 +812,7 @@ Partial Public Class frmDFTouchProgram
         Else : dlgBrowse.SelectedPath = MNUDir
         End If
         If dlgBrowse.ShowDialog = Windows.Forms.DialogResult.OK Then
-            txtDir.Text = dlgBrowse.SelectedPath
+            txtDir.Text = dlgBrowse.SelectedPath.Replace("/", "\") ' Mono's dialog gives "/"
             UpdateLists()
         End If
     End Sub
