@@ -129,7 +129,7 @@ Partial Public Class frmMap
                     ' Integer division of the address: 20 \ 8 = 2.
                     mdiGraphics.RemoveModuleFromPolling(p \ 8, 6)
                 Case 176
-                    mdiGraphics.RemoveModuleFromPolling(p \ 256, 7)
+                    mdiGraphics.RemoveModuleFromPolling(2 * p + Animation(i).ModulePoint \ &H80, 7)
             End Select
             p = Animation(i).ModuleAddAux
             t = Animation(i).ModuleIDAux
@@ -148,7 +148,7 @@ Partial Public Class frmMap
                 Case 128
                     mdiGraphics.RemoveModuleFromPolling(p \ 8, 6)
                 Case 176
-                    mdiGraphics.RemoveModuleFromPolling(p \ 256, 7)
+                    mdiGraphics.RemoveModuleFromPolling(2 * p + Animation(i).ModulePointAux \ &H80, 7)
             End Select
 
             UnloadAnimation(i)
