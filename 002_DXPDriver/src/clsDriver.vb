@@ -420,7 +420,7 @@ Public Class clsDriver
         Case "WEB"
           frmDRV.optWEBCON.Checked = True
           IsWEBCON = True
-          DXPData = 3
+          DXPData = 2
         ' An unknown name unchecks every option and leaves no flag set. The getter then still
         ' reports "DFRS".
         Case Else

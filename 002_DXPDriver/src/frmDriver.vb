@@ -235,7 +235,7 @@ Public Class frmDriver
     ''' DXPData as the interface type sets it (QWhois leaves it at the DXP offset).
     ''' </summary>
     Private Sub RestoreDXPData()
-        If IsDFTS Or IsDFCP Or IsDFPRO Or IsDFWEB Or IsWEBCON Then
+        If IsDFTS Or IsDFCP Or IsDFPRO Or IsDFWEB Then
             DXPData = DXPP_DATA
         Else
             DXPData = DXP_DATA

@@ -213,6 +213,12 @@ Module modDriver
 
                     ' New FXP Drop Data length
                     RxLen = 7
+
+                    ' The request's bus frame moves to the same DXP offsets, where the NAK
+                    ' message below reads the module number
+                    TxBuffer(2) = TxBuffer(4)
+                    TxBuffer(3) = TxBuffer(5)
+                    TxBuffer(4) = TxBuffer(6)
                 Else
                     ' Any other valid FXP frame is not an acknowledgement and counts as an answer.
                     ' If the FXP checksum fails, the raw buffer still falls through to the DXP
