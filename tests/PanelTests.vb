@@ -43,10 +43,10 @@ Public Class PanelTests
 
     <OneTimeTearDown()> _
     Public Sub StopPanel()
+        Socat.Kill()
         Answerer.Stop()
         Prog.spCom.Close()
         Prog.Hide()
-        Socat.Kill()
         Directory.Delete(Root, True)
     End Sub
 
@@ -124,6 +124,7 @@ Public Class PanelTests
         Assert.AreEqual(1000, New FileInfo(Path.Combine(Mem, "NANDLIB", "index.bdm")).Length)
         Assert.AreEqual(T0, File.GetLastWriteTime(Path.Combine(Mem, "NANDLIB", "index.bdm")))
         Assert.AreEqual(0, Asked)
+        Assert.IsFalse(Prog.spCom.IsOpen)                       ' Reset System closed it
     End Sub
 
     <Test()> _
