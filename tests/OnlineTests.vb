@@ -45,6 +45,8 @@ Public Class OnlineTests
         M = New frmMap With {.MdiParent = Main, .FilePathName = Dir}
         M.Show()
         Main.PollAddress = 0
+        ' Maps of other fixtures may have left modules on the polling list.
+        ReDim Map(255) : ReDim DFCK(8) : ReDim DFCC(9) : VirtualPoll = False : ReDim RegisterPoll(7) : ReDim MemoryPoll(511)
     End Sub
 
     <TearDown()> _
