@@ -309,6 +309,8 @@ Partial Public Class frmMap
                         ' The text position is saved on every move, not only at the end of the
                         ' drag.
                         SaveTextPosition(iIndex, CType(sender, Label))
+                        ' RefreshLabel hid the label, which ends the mouse grab under X11.
+                        .Capture = True
 
                         ' The label's new bounds in panel coordinates. Invalidate followed by
                         ' Update repaints that area synchronously during the drag.
