@@ -327,6 +327,8 @@ Public Class frmLibrary
     ''' loaded rows for the next showing.
     ''' </summary>
     Private Sub pctLibrary_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+        ' A right click also raises Click; it opens the Delete menu of a user picture instead.
+        If TypeOf e Is MouseEventArgs AndAlso CType(e, MouseEventArgs).Button = MouseButtons.Right Then Exit Sub
         ' Return the image picked
         frmIconCfg.pctFromLibrary = CType(sender, PictureBox)
 

@@ -195,6 +195,8 @@ Partial Public Class frmMap
         Me.Left = 0
 
         mdiGraphics.SetProject()
+        ' Mono shows a tip only in a form with a focused control, and a map has none.
+        mdiGraphics.tltGraphics.ShowAlways = True
 
     End Sub
 

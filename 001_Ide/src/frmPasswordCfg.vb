@@ -65,7 +65,10 @@ Public Class frmPasswordCfg
     End Sub
 
     Private Sub frmPassword_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
-        ' Cancels the close and hides instead, so the same instance can be shown again.
+        ' Cancels the close and hides instead, so the same instance can be shown again. A modal
+        ' dialog is only hidden by its close anyway; under Mono a cancelled close of a nested one
+        ' leaves the dialog under it disabled.
+        If Me.Modal Then Exit Sub
         e.Cancel = True
         Me.DialogResult = Windows.Forms.DialogResult.Cancel
         Me.Hide()
