@@ -13,18 +13,10 @@ Public Class frmDFTouchSkin
     End Function
 
     Private Sub ShowPreview()
-        Dim bm As Bitmap
-
         If pctSkin.Image IsNot Nothing Then pctSkin.Image.Dispose()
         pctSkin.Image = Nothing
         If lstSkin.SelectedIndex < 0 Then Exit Sub
-        ' A copy is shown, so the file stays free to be deleted or replaced. The file is read
-        ' through a stream: GDI+ under Mono does not map backslash paths.
-        Using fs As New FileStream(SkinDir() & "\" & lstSkin.Text, FileMode.Open, FileAccess.Read)
-            bm = New Bitmap(fs)
-            pctSkin.Image = New Bitmap(bm)
-            bm.Dispose()
-        End Using
+        pctSkin.Image = New Bitmap(PictureFile(SkinDir() & "\" & lstSkin.Text))
     End Sub
 
     Private Sub ListSkins()
@@ -68,12 +60,9 @@ Public Class frmDFTouchSkin
 
         ' The panel shows bitmaps, so every skin is stored as .bmp.
         dest = SkinDir() & "\" & Path.GetFileNameWithoutExtension(dlgOpen.FileName) & ".bmp"
-        Dim skin As Bitmap
-        Using fs As New FileStream(dlgOpen.FileName, FileMode.Open, FileAccess.Read)
-            bm = New Bitmap(fs)
-            skin = New Bitmap(bm)
-            bm.Dispose()
-        End Using
+        bm = New Bitmap(PictureFile(dlgOpen.FileName))
+        Dim skin As New Bitmap(bm)
+        bm.Dispose()
         Using fs As New FileStream(dest, FileMode.Create, FileAccess.Write)
             skin.Save(fs, ImageFormat.Bmp)
         End Using

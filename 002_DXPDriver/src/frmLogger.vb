@@ -1,7 +1,5 @@
 Option Explicit On
 
-Imports System.Drawing
-
 ''' <summary>
 ''' Log window of the driver: one line per frame sent or received, while Logging is on.
 ''' </summary>
