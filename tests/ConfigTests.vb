@@ -1,6 +1,5 @@
 Imports System.IO
 Imports System.Linq
-Imports System.Reflection
 Imports System.Threading
 Imports System.Windows.Forms
 Imports NUnit.Framework
@@ -33,14 +32,6 @@ Public Class ConfigTests
         UserMAPDir = ""
         Directory.Delete(Dir, True)
     End Sub
-
-    Private Shared Function Run(ByVal o As Object, ByVal name As String, ByVal ParamArray args() As Object) As Object
-        Return o.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(o, args)
-    End Function
-
-    Private Shared Function Field(ByVal o As Object, ByVal name As String) As Object
-        Return o.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(o)
-    End Function
 
     ' A palette label clicked, then a grid cell clicked with the left (or right) button.
     Private Shared Sub Place(ByVal f As frmDFWEBCfg, ByVal lbl As Label, ByVal row As Integer, ByVal col As Integer, Optional ByVal b As MouseButtons = MouseButtons.Left)
@@ -330,14 +321,13 @@ Public Class ConfigTests
         IO.File.SetLastWriteTime(Path.Combine(panel, "z.bin"), New DateTime(2024, 3, 9, 7, 5, 1))
         Dim t As New System.Windows.Forms.Timer With {.Interval = 200}
         AddHandler t.Tick, Sub()
-                               For Each m As Form In Application.OpenForms
-                                   If m.GetType().Name = "MessageBoxForm" Then m.Close() : Exit For
-                               Next
+                               Dim m As Form = OpenMessageBox()
+                               If m IsNot Nothing Then m.Close()
                            End Sub
         t.Start()
         Using f As New frmDFTouchPPF
             f.Show()
-            f.GetType().GetField("MNUDir", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(f, panel)
+            SetField(f, "MNUDir", panel)
             Run(f, "UpdateLists")
             For Each dest As Integer In {0, 1}
                 f.cmbDest.SelectedIndex = dest

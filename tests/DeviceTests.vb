@@ -24,7 +24,7 @@ Public Class DeviceTests
     End Sub
 
     Private Sub Connect(ByVal Interf As String, Optional ByVal Https As Boolean = False)
-        S = New DeviceServer(0, 0, If(Https, Peer.TestCertificate(), Nothing))
+        S = New DeviceServer(0, 0, If(Https, TestCertificate(), Nothing))
         S.Start()
         S.Device.Command("add out 5")
         clsDriver.DFInterface = Interf

@@ -223,34 +223,4 @@ Friend Class Peer
         End Using
         c.Close()
     End Sub
-
-    ''' <summary>
-    ''' Self-signed test certificate for 127.0.0.1 (RSA 1024, PKCS#12 without password), as a
-    ''' device serves HTTPS.
-    ''' </summary>
-    Friend Shared Function TestCertificate() As X509Certificate2
-        Return New X509Certificate2(Convert.FromBase64String( _
-            "MIIGAQIBAzCCBccGCSqGSIb3DQEHAaCCBbgEggW0MIIFsDCCAq8GCSqGSIb3DQEHBqCCAqAwggKcAgEAMIIClQYJKoZIhvcN" & _
-            "AQcBMBwGCiqGSIb3DQEMAQMwDgQIiRUgS552SiYCAggAgIICaKuI23XgV8i25j8cSrWqsipEdb2wJWHdsn+VsdYZLf4xOWQm" & _
-            "X+bB5Ftmv0PT2uoqGsR5jjj11536lgy//WpTRsgsTD/4rlKTRbU4KokHu8MCvuIvDxkUokT/75pESSdxs9SMeot8O0tYKMq6" & _
-            "t3NAtIG0fPSktMCwN27V1zy5VEQspUpUXhNWz7xwh75xrz5fyTlSYTH5j4JlhPHLpeDD1XS4KOUkfMOnlIpwoQvu85Qa8IiE" & _
-            "8KIwCOIMGfLi57BakoLqyWcUqKUTzwkktYX3U0YWerk3fUNyWdrrd+Sn6t21456MXXY+pxw/tOAczD2NN1wmnxfaDo3I5HsH" & _
-            "wui3GINWgX5GqZIbQ1yLZQW/Hbb5vIv0KEcJoDHVJ6q8tJaV1zT3K4j8Y/J78g9ul5cuoJfMy4xCBzeeuTLsOWKd54awnyz4" & _
-            "cgp6xA0CPGw6IFqUcoW2NbrYvWKeu6SU0BezmyrJIcCEjXhkcIsvcSmwXZa0pQytKdzfY3sehwPavuUwYFcVtM3q+dv1cnBT" & _
-            "6diB1lXLTWaAiFa/NgoQaM5ff72MHW50Qe8/Tnk5CVw1nj95s16IjFLX2XVeTCie3a6B3Oru2zPDCLH5fkdm+bM+nRRaiW61" & _
-            "GmUTtS8D/FvkiePsZzFgOLP3h63abDu+Kee+KO9oVRWaHH1uJsyEEI6wYgw0U/Sgs3GBeetOnxqCfMWLedVhBgOt7NoooZpb" & _
-            "tc5vmMjoC6pk+HWXCvHPrcllC3kGgcqiu5sv9KhGdzTuFTbOJYGVnHwPgOuYcxIIRqgKPu8jyC9YO3VESNZxJzIPO+jU5ITM" & _
-            "o9izhLIwggL5BgkqhkiG9w0BBwGgggLqBIIC5jCCAuIwggLeBgsqhkiG9w0BDAoBAqCCAqYwggKiMBwGCiqGSIb3DQEMAQMw" & _
-            "DgQI6QMT5YMeG7sCAggABIICgKLB2DFH032VH9+Xdan4ctvrTYUrKrEC4iM6o9W5pU+jkni9cbmgHgVVqhaOidE96O0IfKxt" & _
-            "68Lz8im0bBbxsc/0HAuXoA/m5cmyj5T/K+eh6jNN+BvPGtE+VIiNA/olwXuFBpJUiXiAVTAmTk+xiyVu+DK5W3KgZFQy3dfr" & _
-            "16pXYRy7GRDyozvQyP9zAXMQq/asWmrmy4uRJWUNeKh0UXCxyo2Qt1WCFbaVZUppypW0zFM4VRMqcvUEAs7qXlc2KUw+8aUs" & _
-            "JjdjVOpTHdnj8jI/iUVzEjEbWR6CcI3XcfaUdO3mVfEd4J/BJjoV+xVuOftNcRd7kbcAJG3pwBrCNUhlyKn5l/o7xOlIOa1T" & _
-            "B17Po0eIKme25t/nY9SJNCbSjYzv8ThRKb0NDUScpyb4eY2HsCgysTGX9LdlzkxBpEv52+IfHTewS5FbsDIUB4MGxyzgkbj4" & _
-            "IvUfNorV8Icg2B7JWs3TwQWPJsP/8nRJTYWyVchyH0wRIq5rmoSEnduYMlHelcCOBUpWFdcc0p+qtxiRHuDJMXVM6D9R0MfW" & _
-            "6WGeO2WrpuXnm67Fg3DO0EJ9fO20hn7hPR7uthXoiMvWFWyXJBAu6EJUUExIJmroMKXV2qkn79ERmsVVMXRHHOs6KhLPocjM" & _
-            "M109T5IOM+Hlf4zkgZ2+ITAyONnN1oLKHHlNEjdOYtGVdahzr8saCGDBJ64RtMGpJdihT+ItdbBX7P67hbPIabfcGBFkEiZY" & _
-            "Xf040vxolrlH025DTAgUFDNdGcVQdmgMvf1Gi6TrzFsMWzsHIqh5cCB0/y0FGSHbvWQItCK5UyxAJ1gviwQyGUukqO3GKnPu" & _
-            "k5TOHhIm/thN5IoxJTAjBgkqhkiG9w0BCRUxFgQUUrMqz09Cv+/h5gg7UcP/2BvEM+8wMTAhMAkGBSsOAwIaBQAEFLgbltOC" & _
-            "aiUMktul2M5NmMXRUyVMBAiLMtwil2GNaAICCAA="), "", X509KeyStorageFlags.Exportable)
-    End Function
 End Class

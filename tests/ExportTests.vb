@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Reflection
 Imports System.Threading
 Imports System.Windows.Forms
 Imports NUnit.Framework
@@ -16,7 +15,6 @@ Public Class ExportTests
     Private Root As String
     Private ReadOnly Messages As New List(Of String)
     Private WithEvents Closer As New System.Windows.Forms.Timer With {.Interval = 100}
-    Private Const NP As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.Static
 
     <SetUp()> _
     Public Sub MakeProject()
@@ -48,24 +46,17 @@ Public Class ExportTests
 
     ' Message boxes are read and answered Yes, as a user confirming.
     Private Sub Closer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Closer.Tick
-        For Each m As Form In Application.OpenForms
-            If m.GetType().Name = "MessageBoxForm" Then
-                Messages.Add(CStr(m.GetType().GetField("msgbox_text", NP).GetValue(m)))
-                m.DialogResult = DialogResult.Yes
-                Exit For
-            End If
-        Next
+        Dim text As String = Nothing
+        Dim m As Form = OpenMessageBox(text)
+        If m IsNot Nothing Then
+            Messages.Add(text)
+            m.DialogResult = DialogResult.Yes
+        End If
     End Sub
-
-    Private Shared Function Run(ByVal o As Object, ByVal t As Type, ByVal name As String, ByVal ParamArray args() As Object) As Object
-        Return t.GetMethod(name, NP).Invoke(o, args)
-    End Function
 
     ' An element as frmIconCfg fills it: visible and enabled for every user, icons from the project.
     Private Shared Function El(ByVal id As Byte, ByVal add As Byte, ByVal pt As Byte, ByVal cmd As Integer, ByVal flag As Integer, ByVal desc As String, Optional ByVal off As String = "", Optional ByVal [on] As String = "", Optional ByVal text As String = "") As t_ANIMATION
-        Dim a As New t_ANIMATION
-        a.TextFontName = New Byte(31) {} : a.IconOffName = New Byte(31) {} : a.IconOnName = New Byte(31) {} : a.IconAltName = New Byte(31) {}
-        a.IconOffText = New Byte(31) {} : a.IconOnText = New Byte(31) {} : a.IconAltText = New Byte(31) {} : a.RFU = New Byte(111) {}
+        Dim a As t_ANIMATION = Blank()
         a.ModuleID = id : a.ModuleAdd = add : a.ModuleChannel = 1 : a.ModulePoint = pt : a.Command = cmd
         a.Flag = flag Or &H1F1F0000 : a.TextFontSize = 12 : a.ImageX1 = 32 : a.ImageY1 = 32
         a.FullScaleValue = 100 : a.FieldFullScaleValue = 4095 : a.Mask = &HFFFF : a.Value = 50
@@ -81,7 +72,7 @@ Public Class ExportTests
     Private Function NewMap(ByVal file As String, ByVal bg As String, ByVal ParamArray els() As t_ANIMATION) As frmMap
         Dim map As New frmMap
         map.Show()
-        GetType(frmMap).GetField("BackGroundPicture", NP).SetValue(map, bg)
+        SetField(map, "BackGroundPicture", bg)
         For Each a As t_ANIMATION In els
             NewAnimation = a
             map.AddAnimation()
@@ -149,8 +140,8 @@ Public Class ExportTests
         End Using
         Using rev As New frmReverseSite
             rev.Show()
-            Assert.IsTrue(CBool(Run(rev, GetType(frmReverseSite), "LoadFile", Root & "\Bin\site.bin")))
-            Run(rev, GetType(frmReverseSite), "Reverse", Root & "\Bin\site.bin", Root & "_site")
+            Assert.IsTrue(CBool(Run(rev, "LoadFile", Root & "\Bin\site.bin")))
+            Run(rev, "Reverse", Root & "\Bin\site.bin", Root & "_site")
         End Using
         Dim src As String = (Root & "\Webs").Replace("\", "/")
         Dim files() As String = Directory.GetFiles(src, "*", SearchOption.AllDirectories)
@@ -200,8 +191,8 @@ Public Class ExportTests
 
         Using tree As New frmTree
             tree.Show()
-            GetType(frmTree).GetField("RootDir", NP).SetValue(tree, Root & "\Maps\")
-            Run(tree, GetType(frmTree), "btnBuildTree_Click", Nothing, EventArgs.Empty)
+            SetField(tree, "RootDir", Root & "\Maps\")
+            Run(tree, "btnBuildTree_Click", Nothing, EventArgs.Empty)
             Dim index As TreeNode = tree.treProject.Nodes(0)
             Assert.AreEqual("index", index.Text)
             Assert.AreEqual({"room", "garage", "popup"}, (From n As TreeNode In index.Nodes Select n.Text).ToArray())
@@ -211,7 +202,7 @@ Public Class ExportTests
             Assert.AreEqual({"index", "popup", "room"}, (From o As Object In tree.lstFileIn.Items Select CStr(o)).ToArray())
             Assert.AreEqual({"old"}, (From o As Object In tree.lstFileOut.Items Select CStr(o)).ToArray())
             tree.lstFileOut.SelectedIndex = 0
-            Run(tree, GetType(frmTree), "btnClear_Click", Nothing, EventArgs.Empty)
+            Run(tree, "btnClear_Click", Nothing, EventArgs.Empty)
         End Using
         Assert.IsFalse(Exists("Maps\old.bdm"))
         Assert.IsTrue(Exists("Maps\popup.bdm"))
@@ -267,11 +258,11 @@ Public Class ExportTests
         CollectionAssert.AreEqual({LMsg(129) & "lampoffXY.png"}, Messages)
 
         Dim t As Type = GetType(frmMap).Assembly.GetType("Ide.modMNU")
-        Run(Nothing, t, "SetMNUEnvironment", Root & "\Maps", "", "homebg.png", CShort(0), New t_INFO, New t_ANIMATION(99) {})
+        RunShared(t, "SetMNUEnvironment", Root & "\Maps", "", "homebg.png", CShort(0), New t_INFO, New t_ANIMATION(99) {})
         For Each n As String In {"set", "Goto", "SceneAct"}
-            Assert.IsFalse(CBool(Run(Nothing, t, "CopyMNUImage", n & ".png", Root & "\DFTouch2\", 6)), n)
+            Assert.IsFalse(CBool(RunShared(t, "CopyMNUImage", n & ".png", Root & "\DFTouch2\", 6)), n)
         Next
-        Assert.IsTrue(CBool(Run(Nothing, t, "CheckVars", "lampon")))
+        Assert.IsTrue(CBool(RunShared(t, "CheckVars", "lampon")))
 
         Dim a(99) As t_ANIMATION
         For i As Integer = 0 To 4
@@ -279,7 +270,7 @@ Public Class ExportTests
             a(i).TextFontSize = {9, 12, 14, 20, 30}(i)
         Next
         StringToByteArray("Verdana", a(0).TextFontName)
-        Run(Nothing, t, "SetMNUEnvironment", Root & "\Maps", "", "homebg.png", CShort(5), New t_INFO, a)
+        RunShared(t, "SetMNUEnvironment", Root & "\Maps", "", "homebg.png", CShort(5), New t_INFO, a)
         For i As Integer = 0 To 4
             modMNU.CheckDFTouchFont(i)
         Next

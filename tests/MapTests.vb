@@ -24,7 +24,6 @@ Public Class MapTests
     Private Posted As Boolean
     Private ReadOnly Poster As New Control
     Private WithEvents Clock As New System.Windows.Forms.Timer With {.Interval = 50}
-    Private Const NP As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
 
     <SetUp()> _
     Public Sub MakeProject()
@@ -59,13 +58,13 @@ Public Class MapTests
 
     ' A message box is read and closed; else the next step runs in the dialog that is open.
     Private Sub Clock_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Clock.Tick
-        For Each m As Form In Application.OpenForms
-            If m.GetType().Name = "MessageBoxForm" Then
-                Messages.Add(CStr(m.GetType().GetField("msgbox_text", NP).GetValue(m)))
-                m.DialogResult = DialogResult.OK
-                Exit Sub
-            End If
-        Next
+        Dim text As String = Nothing
+        Dim m As Form = OpenMessageBox(text)
+        If m IsNot Nothing Then
+            Messages.Add(text)
+            m.DialogResult = DialogResult.OK
+            Exit Sub
+        End If
         ' The step is posted: a dialog it opens runs its own loop, where this timer (not while in
         ' its Tick) goes on with the next step.
         If Steps.Count = 0 Or Posted Then Exit Sub
@@ -98,10 +97,6 @@ Public Class MapTests
         Assert.AreEqual(0, Steps.Count, "steps left")
     End Sub
 
-    Private Shared Function Field(ByVal o As Object, ByVal name As String) As Object
-        Return o.GetType().GetField(name, NP).GetValue(o)
-    End Function
-
     Private Shared Function Recs(ByVal m As frmMap) As t_ANIMATION()
         Dim a() As t_ANIMATION = CType(Field(m, "Animation"), t_ANIMATION())
         ReDim Preserve a(CShort(Field(m, "AnimationNum")) - 1)
@@ -114,9 +109,7 @@ Public Class MapTests
 
     ' An element as frmIconCfg fills it, text only, at x, y.
     Private Shared Function El(ByVal desc As String, Optional ByVal x As Short = 0, Optional ByVal y As Short = 0) As t_ANIMATION
-        Dim a As New t_ANIMATION
-        a.TextFontName = New Byte(31) {} : a.IconOffName = New Byte(31) {} : a.IconOnName = New Byte(31) {} : a.IconAltName = New Byte(31) {}
-        a.IconOffText = New Byte(31) {} : a.IconOnText = New Byte(31) {} : a.IconAltText = New Byte(31) {} : a.RFU = New Byte(111) {}
+        Dim a As t_ANIMATION = Blank()
         a.ModuleID = 32 : a.ModuleAdd = 1 : a.ModuleChannel = 1 : a.ModulePoint = 1 : a.Flag = &H1F1F0002
         a.ImageX0 = x : a.ImageY0 = y : a.ImageX1 = x + 20 : a.ImageY1 = y + 10 : a.TextX0 = x : a.TextY0 = y
         a.TextFontSize = 10 : a.Mask = &HFFFF
@@ -218,7 +211,7 @@ Public Class MapTests
         Dim b As frmMap = NewMap()
         a.EditIndex = 0 : a.smnuAnimationPopupSelect.PerformClick()
         a.EditIndex = 2 : a.smnuAnimationPopupCopy.PerformClick()
-        b.GetType().GetMethod("pnlBackground_MouseDown", NP).Invoke(b, {b.pnlBackground, New MouseEventArgs(MouseButtons.Right, 1, 300, 300, 0)})
+        Run(b, "pnlBackground_MouseDown", b.pnlBackground, New MouseEventArgs(MouseButtons.Right, 1, 300, 300, 0))
         b.smnuMapPopupPasteAnimation.PerformClick()
         b.smnuMapPopupPasteAnimationSamePosition.PerformClick()
         Dim r() As t_ANIMATION = Recs(b)
@@ -289,7 +282,7 @@ Public Class MapTests
             Sub()
                 Dim f As frmProperties = Application.OpenForms.OfType(Of frmProperties)().First()
                 Assert.AreEqual("A", TypeDescriptor.GetProperties(f.prpProperty.SelectedObject)("Description").GetValue(f.prpProperty.SelectedObject))
-                f.GetType().GetMethod("prpProperty_PropertyValueChanged", NP).Invoke(f, {f.prpProperty, New PropertyValueChangedEventArgs(New Item(f.prpProperty.SelectedObject, "ModuleAdd", CByte(33)), CByte(1))})
+                Run(f, "prpProperty_PropertyValueChanged", f.prpProperty, New PropertyValueChangedEventArgs(New Item(f.prpProperty.SelectedObject, "ModuleAdd", CByte(33)), CByte(1)))
                 f.btnOK.PerformClick()
             End Sub)
         Assert.AreEqual({33, 1, 33}, Array.ConvertAll(Recs(m), Function(x) CInt(x.ModuleAdd)))

@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Reflection
 Imports System.Threading
 Imports System.Windows.Forms
 Imports NUnit.Framework
@@ -23,7 +22,7 @@ Public Class OnlineTests
 
     <SetUp()> _
     Public Sub Connect()
-        S = New DeviceServer(0, 0, Peer.TestCertificate())
+        S = New DeviceServer(0, 0, TestCertificate())
         S.Log = False
         S.Start()
         clsDriver.Initialize()
@@ -59,27 +58,15 @@ Public Class OnlineTests
         Directory.Delete(Dir, True)
     End Sub
 
-    Private Shared Function Run(ByVal o As Object, ByVal name As String, ByVal ParamArray args() As Object) As Object
-        Return o.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(o, args)
-    End Function
-
-    Private Shared Function Field(ByVal o As Object, ByVal name As String) As Object
-        Return o.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(o)
-    End Function
-
     ''' <summary>
     ''' Adds an element with pictures and texts "OFF"/"ON" (a "&lt;&gt;" text shows the value), scaled
     ''' 0..100 from 0..1000.
     ''' </summary>
     Private Sub Add(ByVal id As Byte, ByVal add As Byte, ByVal pt As Byte, ByVal cmd As UShort, Optional ByVal value As Single = 0, Optional ByVal mask As UShort = &HFFFF, Optional ByVal text As String = "OFF")
-        NewAnimation = New t_ANIMATION
+        NewAnimation = Blank()
         With NewAnimation
             .ModuleID = id : .ModuleAdd = add : .ModulePoint = pt : .Command = cmd : .Value = value
             .Flag = 3 : .FullScaleValue = 100 : .FieldFullScaleValue = 1000 : .Mask = mask
-            .TextFontName = New Byte(31) {} : .Description1 = New Byte(31) {} : .Description2 = New Byte(31) {}
-            .IconOffName = New Byte(31) {} : .IconOnName = New Byte(31) {} : .IconAltName = New Byte(31) {}
-            .IconOffText = New Byte(31) {} : .IconOnText = New Byte(31) {} : .IconAltText = New Byte(31) {}
-            .RFU = New Byte(111) {}
             .TextFontSize = 10
             StringToByteArray("off.png", .IconOffName) : StringToByteArray("on.png", .IconOnName)
             StringToByteArray(text, .IconOffText) : StringToByteArray(If(text = "OFF", "ON", text), .IconOnText)
@@ -179,6 +166,7 @@ Public Class OnlineTests
     Public Sub PollScanReadsEachTableFromItsAddressRange()
         Dim d As Device = S.Device
         d.Command("add clock 1") : d.Command("cc 1 1 4321")
+        d.ClockOffset(1) = Date.Today.AddHours(10.5) - Date.Now      ' 10:30, away from an hour's turn
         d.SetVirtual(0, 20, 1)
         d.Write(0, &H1000 + 2 * 17, {1, 44})
         d.Write(0, &H1000 + 2 * 145, {0, 45})
@@ -192,7 +180,7 @@ Public Class OnlineTests
         Add(176, 1, 10, 0)
         Add(176, 1, 200, 0)
         Poll(20)
-        Assert.AreEqual(d.ClockNow(1).Hour, DFCK(1).Hours)
+        Assert.AreEqual(10, DFCK(1).Hours)
         Assert.AreEqual(4321, DFCC(1).PPower)
         Assert.AreEqual(8, VirtualMap(2))
         Assert.AreEqual({300, 45, 46, 47}, {RegisterMap(17), RegisterMap(145), MemoryMap(266), MemoryMap(456)})

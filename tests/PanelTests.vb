@@ -74,17 +74,11 @@ Public Class PanelTests
     End Sub
 
     Private Sub Answerer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Answerer.Tick
-        For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray
-            If f.GetType.Name = "MessageBoxForm" Then
-                Asked += 1
-                f.DialogResult = CType(Answer, DialogResult)
-            End If
-        Next
-    End Sub
-
-    ''' <summary>Runs a form's own (possibly private) event handler.</summary>
-    Private Shared Sub Handler(ByVal frm As Form, ByVal name As String)
-        frm.GetType.GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(frm, {Nothing, EventArgs.Empty})
+        Dim f As Form = OpenMessageBox()
+        If f IsNot Nothing Then
+            Asked += 1
+            f.DialogResult = CType(Answer, DialogResult)
+        End If
     End Sub
 
     Private Shared Function Put(ByVal dir As String, ByVal name As String, ByVal data() As Byte, ByVal t As Date) As String
@@ -137,7 +131,7 @@ Public Class PanelTests
         Put(Path.Combine(Mem, "NANDMNU"), "sysvars.mnu", Bytes("VAR(a,0,U8);"), T0)
         Prog.txtDir.Text = Path.Combine(Root, "Up").Replace("/", "\")
 
-        Handler(Prog, "btnUpload_Click")
+        Run(Prog, "btnUpload_Click", Nothing, EventArgs.Empty)
 
         Dim up As String = Path.Combine(Root, "Up")
         Assert.AreEqual(page, File.ReadAllBytes(Path.Combine(up, "DFTouch2", "page1.mnu")))
@@ -157,10 +151,10 @@ Public Class PanelTests
         Dim dbg As frmDFTouchDebug = Ide.My.MyProject.Forms.frmDFTouchDebug
         dbg.Show()
 
-        Handler(dbg, "btnDir_Click")
+        Run(dbg, "btnDir_Click", Nothing, EventArgs.Empty)
         Assert.AreEqual({"a.mnu", "logs/"}, dbg.treDir.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToArray)
         dbg.cmbVar.Text = "SceneAct"
-        Handler(dbg, "btnValue_Click")
+        Run(dbg, "btnValue_Click", Nothing, EventArgs.Empty)
         Assert.AreEqual("255", dbg.rtbValue.Text)
         dbg.Hide()
     End Sub
@@ -174,11 +168,11 @@ Public Class PanelTests
         Put(pkg, "font1.fnt", New Byte(299) {}, T0)
         Dim ppf As frmDFTouchPPF = Ide.My.MyProject.Forms.frmDFTouchPPF
         ppf.Show()
-        GetType(frmDFTouchPPF).GetField("MNUDir", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(ppf, pkg)
+        SetField(ppf, "MNUDir", pkg)
         For Each dest As Integer In {0, 1}
             ppf.cmbDest.SelectedIndex = dest
-            ppf.GetType.GetMethod("UpdateLists", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(ppf, Nothing)
-            Handler(ppf, "btnWrite_Click")
+            Run(ppf, "UpdateLists")
+            Run(ppf, "btnWrite_Click", Nothing, EventArgs.Empty)
         Next
         ppf.Hide()
         Put(pkg, "other.ppf", Bytes(New String("x"c, 100)), T0)
@@ -195,7 +189,7 @@ Public Class PanelTests
 
         Put(Path.Combine(Mem, "NANDMNU"), "tu480a.mnu", Bytes("old engine"), T0)
         fw.txtDir.Text = pkg & "\DFT.ppf"
-        Handler(fw, "btnWrite_Click")
+        Run(fw, "btnWrite_Click", Nothing, EventArgs.Empty)
         Assert.AreEqual(LMsg(121), fw.lblStatus.Text)
         Assert.AreEqual(File.ReadAllBytes(pkg & "\DFT.ppf"), File.ReadAllBytes(Path.Combine(Mem, "NAND", "DFT.ppf")))
         Assert.IsEmpty(Directory.GetFiles(Path.Combine(Mem, "NANDMNU")))
@@ -214,7 +208,7 @@ Public Class PanelTests
         Put(Path.Combine(dir, "DFTouch2"), "full.bmp", data, T0)
         Prog.UpdateLists()
         Prog.lstProject.SetSelected(0, True)
-        Handler(Prog, "btnWrite_Click")
+        Run(Prog, "btnWrite_Click", Nothing, EventArgs.Empty)
         Assert.AreEqual("OK" & vbCr, Prog.sBuffer)
         Assert.AreEqual(data, File.ReadAllBytes(Path.Combine(Mem, "NANDLIB", "full.bmp")))
     End Sub
@@ -254,7 +248,7 @@ Public Class PanelTests
         While Prog.WaitForAnswer
             Application.DoEvents()
         End While
-        Handler(Prog, "btnCheck_Click")
+        Run(Prog, "btnCheck_Click", Nothing, EventArgs.Empty)
         Assert.AreEqual({2, 3}, Prog.lstProject.SelectedIndices.Cast(Of Integer).ToArray)
         Assert.AreEqual(1, Asked)
     End Sub

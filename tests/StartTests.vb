@@ -41,15 +41,20 @@ Public Class StartTests
             Assert.IsFalse(win = "" OrElse win.Contains(ControlChars.Lf), "one main window and no message box: " & win)
             Assert.AreEqual("", XDo("search --name ""BDGRAPH ERROR"""), "error dialog")
 
+            ' File, Exit; again if the menu was not open yet when x came.
             XDo("mousemove --window " & win & " 400 300 click 1")
-            XDo("key alt+f")
-            Thread.Sleep(500)
-            XDo("key x")
-            Assert.IsTrue(ide.WaitForExit(30000), "the program did not end")
+            For i As Integer = 1 To 6
+                XDo("key Escape alt+f")
+                Thread.Sleep(500)
+                XDo("key x")
+                If ide.WaitForExit(5000) Then Exit For
+            Next
+            Assert.IsTrue(ide.HasExited, "the program did not end")
             Assert.AreEqual(0, ide.ExitCode)
             StringAssert.Contains("ProjectTarget=0", File.ReadAllText(ini))
         Finally
             If Not ide.HasExited Then ide.Kill()
+            File.Delete(ini)
         End Try
     End Sub
 
@@ -59,21 +64,17 @@ Public Class StartTests
     ''' </summary>
     <Test()> _
     Public Sub MapFileLayout()
-        Dim dir As String = Path.Combine(Path.GetTempPath(), "StartTests", "Maps")
+        Dim dir As String = Path.Combine(Path.GetTempPath(), "start" & Guid.NewGuid().ToString("N"), "Maps")
         Dim fName As String = dir.Replace("/", "\") & "\index.bdm"
         Directory.CreateDirectory(dir)
 
         Dim map As New frmMap
         map.Show()
         For Each link As String In New String() {"page2", "page3"}
-            modPublic.NewAnimation = New modPublic.t_ANIMATION
+            modPublic.NewAnimation = Blank()
             With modPublic.NewAnimation
                 .ModuleID = &H60
                 .Flag = &H2
-                .TextFontName = New Byte(31) {}
-                .IconOffName = New Byte(31) {} : .IconOnName = New Byte(31) {} : .IconAltName = New Byte(31) {}
-                .IconOffText = New Byte(31) {} : .IconOnText = New Byte(31) {} : .IconAltText = New Byte(31) {}
-                .RFU = New Byte(111) {}
                 .TextFontSize = 10
                 modPublic.StringToByteArray("Arial", .TextFontName)
                 modPublic.StringToByteArray(link, .IconOffText)
@@ -91,6 +92,7 @@ Public Class StartTests
         Assert.AreEqual(2, root.Nodes.Count)
         Assert.AreEqual("page3", root.Nodes(1).Text)
         tree.Dispose()
+        Directory.Delete(Path.GetDirectoryName(dir), True)
     End Sub
 
 End Class
