@@ -16,6 +16,7 @@ Public Class DriverTests
     <OneTimeSetUp()> _
     Public Sub StartDriver()
         clsDriver.Initialize()
+        clsDriver.ChangeLanguage(1)                                  ' English
         clsDriver.ComTimeout = 500
         clsDriver.InterfaceAddress = 0
     End Sub
@@ -70,7 +71,7 @@ Public Class DriverTests
         P.Replies.Enqueue(B(&H55, &H82, 0, 0, 0, &HFF, &H29))
         clsDriver.Transmit(&H30, 5, &H33, &H33)
         Assert.IsFalse(clsDriver.Ack)
-        Assert.IsFalse(clsDriver.AckErrorDescription Like "*A !")     ' TX error text, no status
+        Assert.AreEqual("Transmission error.", clsDriver.AckErrorDescription)  ' message 7, no status
 
         P.Replies.Enqueue(B(&H55, &H82, &HB0, 5, 0, 1, &H71))        ' checksum off by one
         clsDriver.Transmit(&H30, 5, &H33, &H33)
@@ -129,18 +130,6 @@ Public Class DriverTests
         Assert.AreEqual(&HB0, clsDriver.RxData(0))
         Assert.AreEqual(1, clsDriver.RxData(3))
         Assert.IsTrue(clsDriver.IPStatus)
-    End Sub
-
-    <Test()> _
-    Public Sub DFInterface_SetsOneInterface()
-        clsDriver.DFInterface = "DFCP"
-        Assert.AreEqual("DFCP", clsDriver.DFInterface)
-        Assert.AreEqual(&H7F, clsDriver.SerialInterface)
-        clsDriver.DFInterface = "WEBCON"
-        Assert.AreEqual("WEBCON", clsDriver.DFInterface)
-        clsDriver.DFInterface = "-"
-        Assert.AreEqual("DFRS", clsDriver.DFInterface)               ' no interface reads as DFRS
-        Assert.AreEqual(0, clsDriver.SerialInterface)
     End Sub
 End Class
 

@@ -5,11 +5,6 @@ Option Explicit On
 ''' </summary>
 Public Class frmLogger
     ''' <summary>
-    ''' Past this many characters the older half of the log is dropped.
-    ''' </summary>
-    Private Const LOG_MAX As Integer = 200000
-
-    ''' <summary>
     ''' Appends one line. clsDriver passes only "TX: " or "RX: " for a frame; the bytes of TxBuffer
     ''' (TxLen) or RxBuffer (RxLen) are added here in hex. Any other text is written as it is. TX
     ''' lines are blue, RX lines red.
@@ -18,11 +13,6 @@ Public Class frmLogger
         Dim l As Integer
         Dim Data As String = s
         Dim m_Col As Color = Color.Black
-
-        If InvokeRequired Then
-            BeginInvoke(New Action(Of String)(AddressOf WriteLog), s)
-            Exit Sub
-        End If
 
         If s = "TX: " Then
             For l = 0 To TxLen - 1
@@ -37,10 +27,6 @@ Public Class frmLogger
         If LeftStr(s, 2) = "TX" Then m_Col = Color.Blue
         If LeftStr(s, 2) = "RX" Then m_Col = Color.Red
 
-        If rtbLogger.TextLength > LOG_MAX Then
-            rtbLogger.Select(0, rtbLogger.TextLength \ 2)
-            rtbLogger.SelectedText = ""
-        End If
         rtbLogger.SelectionStart = rtbLogger.TextLength
         rtbLogger.SelectionColor = m_Col
         rtbLogger.SelectedText = Format(Now, "HH:mm:ss.fff") & " " & Data & vbLf
