@@ -182,6 +182,7 @@ Public Class MapTests
                 cfg.txtDescription.Text = "Level" : cfg.btnOK.PerformClick()
             End Sub)
         m.SaveMAPFile(Root & "\Maps\page.bdm")
+        Assert.AreEqual(256 + 4 * 512, New FileInfo((Root & "\Maps\page.bdm").Replace("\", "/")).Length)  ' header and a record each
 
         Dim again As frmMap = Ide.My.MyProject.Forms.mdiGraphics.LoadMap(Root & "\Maps\page.bdm")
         Maps.Add(again)
@@ -225,6 +226,55 @@ Public Class MapTests
         Dim l As Label = CType(Field(a, "lblAnimation"), Label())(1)
         Assert.AreEqual({"1", "C"}, {l.AccessibleName, l.Text})
         Assert.AreEqual(New Drawing.Point(200, 80), l.Location)
+    End Sub
+
+    ''' <summary>
+    ''' A file too short for a map's header opens nothing, and leaves no map whose blink timer
+    ''' (every half second) runs over records that were never read.
+    ''' </summary>
+    <Test()> _
+    Public Sub AFileThatIsNoMapOpensNothingAndLeavesNoMapRunning()
+        File.WriteAllText((Root & "\Maps\note.bdm").Replace("\", "/"), "A text file of forty bytes, not a map.." & vbCrLf)
+        Assert.IsNull(Ide.My.MyProject.Forms.mdiGraphics.LoadMap(Root & "\Maps\note.bdm"))
+        Dim t As Date = Now.AddSeconds(1.2)
+        Do While Now < t
+            Application.DoEvents()
+        Loop
+    End Sub
+
+    ''' <summary>
+    ''' In the element list only element rows move: Move Up on the background row and Move Down on
+    ''' the last element above the rotation map's row change nothing; Move Down on the first works.
+    ''' </summary>
+    <Test()> _
+    Public Sub ElementListMovesOnlyElementRows()
+        Dim m As frmMap = NewMap(El("A"), El("B"))
+        StringToByteArray("land.bdm", CType(Field(Field(m, "Info"), "RotationMap"), Byte()))
+        Dialog(AddressOf m.smnuMapPopupAnimationList.PerformClick,
+            Sub()
+                Dim f As frmList = Application.OpenForms.OfType(Of frmList)().First()
+                For Each r As Integer In {3, 1, 0}                   ' background, last element, first
+                    Run(f, "dgvProperties_CellEnter", f.dgvProperties, New DataGridViewCellEventArgs(1, r))
+                    If r = 3 Then f.smnuEditMoveUp.PerformClick() Else f.smnuEditMoveDown.PerformClick()
+                Next
+                f.btnOK.PerformClick()
+            End Sub)
+        Assert.AreEqual({"B", "A"}, Array.ConvertAll(Recs(m), Function(x) GetDescription(x)))
+    End Sub
+
+    ''' <summary>
+    ''' Locked (status bar), a press on the map takes its popup away; unlocked, the next press
+    ''' gives it back, also with no element on the map.
+    ''' </summary>
+    <Test()> _
+    Public Sub UnlockedMapOffersItsPopupAgain()
+        Dim m As frmMap = NewMap()
+        Dim main As mdiGraphics = Ide.My.MyProject.Forms.mdiGraphics
+        For Each popup As ContextMenuStrip In {Nothing, m.mnuMapPopup}
+            main.sbLocked.PerformClick()
+            Run(m, "pnlBackground_MouseDown", m.pnlBackground, New MouseEventArgs(MouseButtons.Right, 1, 50, 50, 0))
+            Assert.AreSame(popup, m.pnlBackground.ContextMenuStrip)
+        Next
     End Sub
 
     ' The grid's changed item, as the grid hands it to its PropertyValueChanged handler.

@@ -5,8 +5,7 @@ Imports NUnit.Framework
 Imports Ide
 
 ''' <summary>
-''' The program's start (My.MyApplication shows the splash, then mdiGraphics) and the map file
-''' layout that frmMap writes and frmTree reads.
+''' The program's start (My.MyApplication shows the splash, then mdiGraphics) and its end.
 ''' </summary>
 <TestFixture(), Apartment(ApartmentState.STA)> _
 Public Class StartTests
@@ -59,40 +58,34 @@ Public Class StartTests
     End Sub
 
     ''' <summary>
-    ''' Two elements saved by frmMap give a 256-byte header and two 512-byte records; frmTree
-    ''' finds in them the page the link element names.
+    ''' File, Exit with a changed map asks to save it; Cancel keeps the program and the map open and
+    ''' writes no BDGraph.ini.
     ''' </summary>
     <Test()> _
-    Public Sub MapFileLayout()
-        Dim dir As String = Path.Combine(Path.GetTempPath(), "start" & Guid.NewGuid().ToString("N"), "Maps")
-        Dim fName As String = dir.Replace("/", "\") & "\index.bdm"
-        Directory.CreateDirectory(dir)
-
-        Dim map As New frmMap
+    Public Sub CancelInTheSavePromptOfExitKeepsTheProgram()
+        Dim ini As String = Path.Combine(My.MyProject.Application.Info.DirectoryPath, "BDGraph.ini")
+        ' The message boxes: the start's (the runner's arguments are taken for a map) and the prompt.
+        Dim t As New System.Windows.Forms.Timer With {.Interval = 200}
+        AddHandler t.Tick, Sub()
+                               Dim m As Form = OpenMessageBox()
+                               If m IsNot Nothing Then m.DialogResult = DialogResult.Cancel
+                           End Sub
+        t.Start()
+        Dim main As mdiGraphics = Ide.My.MyProject.Forms.mdiGraphics
+        main.Show()
+        Dim map As New frmMap With {.MdiParent = main}
         map.Show()
-        For Each link As String In New String() {"page2", "page3"}
-            modPublic.NewAnimation = Blank()
-            With modPublic.NewAnimation
-                .ModuleID = &H60
-                .Flag = &H2
-                .TextFontSize = 10
-                modPublic.StringToByteArray("Arial", .TextFontName)
-                modPublic.StringToByteArray(link, .IconOffText)
-            End With
-            modPublic.SetDescription(link, modPublic.NewAnimation)
-            map.AddAnimation()
-        Next
-        map.SaveMAPFile(fName)
+        modPublic.NewAnimation = Blank()
+        map.AddAnimation()
+        map.SetVisible(0, &H1F0000)                                  ' a change (element list)
+        File.Delete(ini)
+        main.smnuFileExit.PerformClick()
+        t.Dispose()
+        Assert.IsFalse(main.IsDisposed Or map.IsDisposed, "closed")
+        Assert.IsFalse(File.Exists(ini))
         map.Dispose()
-
-        Assert.AreEqual(256 + 2 * 512, New FileInfo(Path.Combine(dir, "index.bdm")).Length)
-        Dim tree As New frmTree
-        Dim root As New TreeNode("index")
-        Assert.IsTrue(tree.ScanMAPFile(fName, root))
-        Assert.AreEqual(2, root.Nodes.Count)
-        Assert.AreEqual("page3", root.Nodes(1).Text)
-        tree.Dispose()
-        Directory.Delete(Path.GetDirectoryName(dir), True)
+        Ide.My.MyProject.Forms.mdiGraphics = Nothing
+        Application.DoEvents()                                       ' its window leaves the display
     End Sub
 
 End Class

@@ -103,7 +103,8 @@ Public Class frmList
     End Sub
 
     Private Sub smnuEditMoveUp_Click(ByVal sender As Object, ByVal e As EventArgs) Handles smnuEditMoveUp.Click
-        If EditIndex > 0 Then
+        ' Only element rows move; the rows after them (background, rotation map) are not elements.
+        If EditIndex > 0 And EditIndex < modPublic.frmDialogOpener.AnimationNum Then
             ' Invert schedule with previous
             modPublic.frmDialogOpener.SwitchAnimations(EditIndex, EditIndex - 1)
             ' Lowlights schedule
@@ -118,9 +119,7 @@ Public Class frmList
     End Sub
 
     Private Sub smnuEditMoveDown_Click(ByVal sender As Object, ByVal e As EventArgs) Handles smnuEditMoveDown.Click
-        ' The last row never takes part in a swap, because the lowest row that can move down is
-        ' RowCount - 3.
-        If EditIndex < dgvProperties.RowCount - 2 Then
+        If EditIndex < modPublic.frmDialogOpener.AnimationNum - 1 Then
             ' Invert schedule with next
             modPublic.frmDialogOpener.SwitchAnimations(EditIndex, EditIndex + 1)
             ' Lowlights schedule

@@ -327,6 +327,8 @@ Partial Public Class frmMap
 
         If Locking Then
             pnlBackground.ContextMenuStrip = Nothing
+        Else
+            pnlBackground.ContextMenuStrip = mnuMapPopup
         End If
 
     End Sub

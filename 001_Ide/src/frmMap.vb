@@ -88,7 +88,7 @@ Partial Public Class frmMap
     ''' <summary>
     ''' Declared as Short, so this counter must stay within the 100 slots of the element arrays.
     ''' </summary>
-    Private AnimationNum As Short = 0
+    Friend AnimationNum As Short = 0
 
     Private Info As modPublic.t_INFO
     ''' <summary>

@@ -52,6 +52,8 @@ FixFilename:    'fix forward slash
             End If
         End If
 Notfound:
+        ' A map that failed to open is disposed, or its blink timer would go on with its records.
+        If map IsNot Nothing Then map.Dispose()
         Return Nothing
     End Function
 

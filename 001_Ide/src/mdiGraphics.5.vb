@@ -508,7 +508,8 @@ CloseDialog:
             e.Cancel = True
             Exit Sub
         End If
-        e.Cancel = False
+        ' A map whose save prompt was cancelled keeps the program open.
+        If e.Cancel Then Exit Sub
         ' The window is restored before its bounds are read, so the saved position is the normal
         ' one rather than the minimized one.
         Leaving = False
