@@ -178,6 +178,17 @@ Public Class ExportTests
         CollectionAssert.AreEqual({LMsg(130), LMsg(131)}, Messages)
     End Sub
 
+    ''' <summary>A .png background is written as .bmp; usrimage.mnu loads and names that .bmp.</summary>
+    <Test()> _
+    Public Sub PanelBackgroundIsLoadedAsTheBmpWritten()
+        ProjectTarget = 1
+        Dim map As frmMap = NewMap("index.bdm", "homebg.png")
+        map.SaveMNUFile(Root & "\DFTouch2\index.mnu")
+        map.Dispose()
+        Assert.IsTrue(Exists("DFTouch2\homebg.bmp"))
+        StringAssert.Contains("""NAND/homebg.bmp""); IF( FileCheck == 0 ? [LOAD(FileName,""homebg.bmp""); RUN(Recovery);] );" & vbCrLf & "LIB(homebg,""NAND/homebg.bmp"");", Read("DFTouch2\usrimage.mnu"))
+    End Sub
+
     ''' <summary>
     ''' The tree of a small project: index links its pages, a missing page is red, a page linked
     ''' twice is blue the second time; an unlinked map is listed unused and Delete removes it.

@@ -254,9 +254,10 @@ Partial Module modMNU
             If Not CopyMNUImage(BackGroundPicture, ImgDir, 6) Then
                 Return False
             End If
-            ' For "back.bmp" this gives back,"NAND/back.bmp". The base name is cut at the last dot
-            ' here, while CheckFileNames cuts at the first.
-            oldImage = LeftStr(BackGroundPicture, InStrRev(BackGroundPicture, ".") - 1) & ",""" & MEM & "/" & BackGroundPicture & """"
+            ' For "back.png" this gives back,"NAND/back.bmp", the .bmp CopyMNUImage writes. The base
+            ' name is cut at the last dot here, while CheckFileNames cuts at the first.
+            newImage = LeftStr(BackGroundPicture, InStrRev(BackGroundPicture, ".") - 1)
+            oldImage = newImage & ",""" & MEM & "/" & newImage & ".bmp"""
             If InStr(saveStr, oldImage) = 0 Then
                 p = InStr(saveStr, "LIB(" & title & ",")
                 If p <> 0 Then
@@ -267,7 +268,7 @@ Partial Module modMNU
                 End If
                 ' On the device, a missing file is loaded and Recovery is run before the LIB line
                 ' uses it.
-                saveStr &= "FILE(""EXISTS"",FileResult,FileCheck,""NAND/" & BackGroundPicture & """); IF( FileCheck == 0 ? [LOAD(FileName,""" & BackGroundPicture & """); RUN(Recovery);] );" & vbCrLf
+                saveStr &= "FILE(""EXISTS"",FileResult,FileCheck,""NAND/" & newImage & ".bmp""); IF( FileCheck == 0 ? [LOAD(FileName,""" & newImage & ".bmp""); RUN(Recovery);] );" & vbCrLf
                 saveStr &= "LIB(" & oldImage & ");" & vbCrLf
                 objUpdated = True
             End If
