@@ -96,6 +96,25 @@ Public Class ConfigTests
         Next
     End Sub
 
+    ''' <summary>The module placed on the grid's current cell is saved under its name.</summary>
+    <Test()> _
+    Public Sub ModuleOnCurrentCellIsSavedByName()
+        ProjectTarget = 0
+        Using f As New frmDFWEBCfg
+            f.Show()
+            ' A click on the current cell as the grid gets it: Mono's grid edits that cell, and the
+            ' focus moving to Save ends the edit with the text the cell showed before.
+            Run(f, "lblDFXXX_Click", f.lblDF4I, EventArgs.Empty)
+            Dim c As Drawing.Rectangle = f.dgvConf.GetCellDisplayRectangle(0, 0, False)
+            Dim m As New MouseEventArgs(MouseButtons.Left, 1, c.X + 5, c.Y + 5, 0)
+            Run(f.dgvConf, "OnMouseDown", m) : Run(f.dgvConf, "OnMouseUp", m)
+            f.btnSave.Focus()
+            Dim file As String = Path.Combine(Dir, "DFWebCfg.xml")
+            Run(f, "SaveDFWEBConfiguration", file)
+            StringAssert.Contains("<DFIN1>65,DF4I</DFIN1>", IO.File.ReadAllText(file))
+        End Using
+    End Sub
+
     <Test()> _
     Public Sub ModuleMapOccupancyRules()
         ProjectTarget = 1

@@ -181,7 +181,7 @@ NexStart:
         End If
 
         For index = 1 To 255
-            If ConfInp(index) <> 0 Then ConfxForm &= "<DFIN" & Format(index) & ">" & Format(ConfInp(index)) & "," & Format(dgvConf.Item(0, index - 1).Value) & "</DFIN" & Format(index) & ">" & vbNewLine
+            If ConfInp(index) <> 0 Then ConfxForm &= "<DFIN" & Format(index) & ">" & Format(ConfInp(index)) & "," & DFName(ConfInp(index)) & "</DFIN" & Format(index) & ">" & vbNewLine
         Next
 
         For index = 1 To 255
@@ -202,7 +202,7 @@ NexStart:
                     GoTo NexIndex
                 End If
 
-                ConfxForm &= "<DFOUT" & Format(index) & ">" & Format(ConfOut(index)) & "," & Format(dgvConf.Item(1, index - 1).Value) & "</DFOUT" & Format(index) & ">" & vbNewLine
+                ConfxForm &= "<DFOUT" & Format(index) & ">" & Format(ConfOut(index)) & "," & DFName(ConfOut(index)) & "</DFOUT" & Format(index) & ">" & vbNewLine
             End If
 NexIndex:
         Next
