@@ -232,6 +232,26 @@ Public Class ConfigTests
         End Using
     End Sub
 
+    ''' <summary>Panel events after an empty row come back in their own rows, event 10 too (not as
+    ''' event 1).</summary>
+    <Test()> _
+    Public Sub PanelEventsAfterAnEmptyRowComeBack()
+        ProjectTarget = 1
+        Using f As New frmEventCfg
+            f.Show()
+            Run(f, "btnNew_Click", Nothing, Nothing)
+            SetEvent(0, 16, 3, 1, 5, 1, 1, "plan")
+            SetEvent(2, 16, 4, 1, 6, 2, 1, "room")
+            SetEvent(10, 16, 7, 1, 8, 3, 2, "3")
+            Dim file As String = Path.Combine(Dir, "sysevent.mnu")
+            Run(f, "SaveEvents", file)
+            Run(f, "btnNew_Click", Nothing, Nothing)
+            Ide.My.MyProject.Forms.mdiGraphics.LoadEvents(file)
+            Assert.AreEqual({"plan", "", "room", "3"}, (From i In {0, 1, 2, 10} Select ByteArrayToString(EventItem(i).Destination)).ToArray())
+            Assert.AreEqual({16, 0, 16, 7, 8, 3, 2}, {EventItem(2).ModuleID, EventItem(1).ModuleID, EventItem(10).ModuleID, EventItem(10).ModuleAdd, EventItem(10).ModulePoint, EventItem(10).Edge, EventItem(10).Action})
+        End Using
+    End Sub
+
     <Test()> _
     Public Sub SchedulerZonesAreSavedAndLoadedBack()
         ProjectTarget = 1

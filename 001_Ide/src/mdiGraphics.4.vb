@@ -239,16 +239,17 @@ NextItem:
             Loop
         Else
             Do
-                ' Binary compare makes the key names case-sensitive; parsing stops at the first
-                ' missing key or after 64 entries.
-                p1 = VB.InStr(MapData, "EventPage" & Format(Count), CompareMethod.Binary)
-                If p1 = 0 Then Exit Do
+                ' Binary compare makes the key names case-sensitive, and the comma after the number
+                ' keeps EventPage1 from matching EventPage10. A number with no EventPage (an empty
+                ' row) is skipped; parsing stops at another missing key or after 64 entries.
+                p1 = VB.InStr(MapData, "EventPage" & Format(Count) & ",", CompareMethod.Binary)
+                If p1 = 0 Then GoTo NextEvent
                 p1 = VB.InStr(p1, MapData, """", CompareMethod.Binary)
                 p2 = VB.InStr(p1 + 1, MapData, """", CompareMethod.Binary)
                 If p1 = 0 Or p2 = 0 Then Exit Do
                 Dst = Mid(MapData, p1 + 1, p2 - p1 - 1)
                 StringToByteArray(Dst, EventItem(Count).Destination)
-                p1 = VB.InStr(MapData, "EventMode." & Format(Count), CompareMethod.Binary)
+                p1 = VB.InStr(MapData, "EventMode." & Format(Count) & ",", CompareMethod.Binary)
                 p2 = VB.InStr(p1 + 1, MapData, ",", CompareMethod.Binary)
                 If p1 = 0 Or p2 = 0 Then Exit Do
                 ' Bits 0 and 1 hold the edge and bits 4 and 5 the action; "And" ranks below "+",
@@ -272,11 +273,11 @@ NextItem:
                     Case Else
                         EventItem(Count).Action = 0
                 End Select
-                p1 = VB.InStr(MapData, "EventAddress." & Format(Count), CompareMethod.Binary)
+                p1 = VB.InStr(MapData, "EventAddress." & Format(Count) & ",", CompareMethod.Binary)
                 p2 = VB.InStr(p1 + 1, MapData, ",", CompareMethod.Binary)
                 If p1 = 0 Or p2 = 0 Then Exit Do
                 EventItem(Count).ModuleAdd = Val(Mid(MapData, p2 + 1, 3))
-                p1 = VB.InStr(MapData, "EventPoint." & Format(Count), CompareMethod.Binary)
+                p1 = VB.InStr(MapData, "EventPoint." & Format(Count) & ",", CompareMethod.Binary)
                 p2 = VB.InStr(p1 + 1, MapData, ",", CompareMethod.Binary)
                 If p1 = 0 Or p2 = 0 Then Exit Do
                 ' This format carries no channel or module type, so channel 1 and ID 16 are set.
@@ -284,6 +285,7 @@ NextItem:
                 EventItem(Count).ModulePoint = Val(Mid(MapData, p2 + 1, 3))
                 EventItem(Count).ModuleID = 16
                 p1 = p2
+NextEvent:
                 Count += 1
             Loop Until Count >= 64
         End If
