@@ -143,6 +143,24 @@ Public Class PanelTests
         Assert.IsEmpty(Directory.GetFiles(Path.Combine(Mem, "SDHC")))
     End Sub
 
+    ''' <summary>Upload over older, longer PC copies (page and its picture in Maps\img), Yes to
+    ''' overwrite: the files are the panel's.</summary>
+    <Test()> _
+    Public Sub Upload_OverLongerCopiesGivesThePanelFiles()
+        Dim page(8999) As Byte
+        Call New Random(7).NextBytes(page)
+        Put(Path.Combine(Mem, "NANDLIB"), "page1.mnu", page, T0)
+        Put(Path.Combine(Root, "Over", "DFTouch2"), "page1.mnu", New Byte(11999) {}, T0.AddDays(-1))
+        Put(Path.Combine(Mem, "NANDLIB"), "logo.bmp", Bytes("BM new"), T0)
+        Put(Path.Combine(Root, "Over", "Maps", "img"), "logo.bmp", Bytes("BM old logo"), T0.AddDays(-1))
+        Prog.txtDir.Text = Path.Combine(Root, "Over").Replace("/", "\")
+
+        Run(Prog, "btnUpload_Click", Nothing, EventArgs.Empty)
+
+        Assert.AreEqual(page, File.ReadAllBytes(Path.Combine(Root, "Over", "DFTouch2", "page1.mnu")))
+        Assert.AreEqual("BM new", File.ReadAllText(Path.Combine(Root, "Over", "Maps", "img", "logo.bmp")))
+    End Sub
+
     <Test()> _
     Public Sub Debug_ListsSDAndReadsVariable()
         Put(Path.Combine(Mem, "NANDMNU"), "sysvars.mnu", Bytes("VAR(SceneAct,255,U8);" & vbCrLf), T0)

@@ -965,6 +965,7 @@ Partial Public Class frmDFTouchProgram
                 End If
 
                 fHnd = FreeFile()
+                System.IO.File.Delete(Dir)
                 FileOpen(fHnd, Dir, OpenMode.Binary, OpenAccess.Write)
                 For ii As Integer = 0 To NANDList(i).fLen - 1
                     ' Stops at the end of RxBuffer even if fewer bytes arrived than the listed
@@ -979,6 +980,7 @@ Partial Public Class frmDFTouchProgram
                     Dir = txtDir.Text & "\Maps\img\" & NANDList(i).fName
                     If Not IsInsideFolder(txtDir.Text & "\Maps\img", Dir) Then Continue For
                     fHnd = FreeFile()
+                    System.IO.File.Delete(Dir)
                     FileOpen(fHnd, Dir, OpenMode.Binary, OpenAccess.Write)
                     For ii As Integer = 0 To NANDList(i).fLen - 1
                         If ii > UBound(RxBuffer) Then Exit For
