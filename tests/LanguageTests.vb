@@ -11,26 +11,34 @@ Imports Ide
 Public Class LanguageTests
 
     ''' <summary>
-    ''' At the first start Language is 0 (Italian), which has no file, so SetLanguage loads the
-    ''' English one; every N="text" line of it must then be LMsg(N) (a number out of order would
-    ''' cut the entries above it).
+    ''' Every N="text" line of an English file must be LMsg(N) in English (a number out of order
+    ''' would cut the entries above it), and in Italian, the language of the first start, the
+    ''' Italian file's line with the same N: each English message has its Italian twin.
     ''' </summary>
     <Test()> _
     Public Sub ShippedMessagesAreWhatLMsgReturns()
-        Dim lines() As String = File.ReadAllLines(Path.Combine(My.MyProject.Application.Info.DirectoryPath, "Language", "BDGraph-UK.txt"))
-        Dim n As Integer = 0
-
-        modLanguage.Language = modLanguage.L_ITALIAN
-        modLanguage.SetLanguage("BDGraph", Nothing)
-        For Each l As String In lines
-            If l.Contains("=""") AndAlso Not l.StartsWith(";") Then
-                Assert.AreEqual(l.Split(""""c)(1), modLanguage.LMsg(CInt(Val(l))), l)
-                n += 1
-            End If
+        For Each name As String In {"DXPDriver", "BDGraph"}
+            Dim uk As Dictionary(Of Integer, String) = Shipped(name & "-UK.txt")
+            Dim it As Dictionary(Of Integer, String) = Shipped(name & "-IT.txt")
+            Assert.Greater(uk.Count, 10, name)
+            For Each l As Byte In {modLanguage.L_ENGLISH, modLanguage.L_ITALIAN}
+                modLanguage.Language = l
+                modLanguage.SetLanguage(name, Nothing)
+                For Each n As Integer In uk.Keys
+                    Assert.IsTrue(it.ContainsKey(n), name & "-IT.txt lacks " & n)
+                    Assert.AreEqual(If(l = modLanguage.L_ENGLISH, uk, it)(n), modLanguage.LMsg(n), name & " " & n)
+                Next
+            Next
         Next
-        Assert.Greater(n, 100)
-        Assert.AreEqual("New Map", modLanguage.LMsg(1))
     End Sub
+
+    Private Shared Function Shipped(ByVal file As String) As Dictionary(Of Integer, String)
+        Dim d As New Dictionary(Of Integer, String)
+        For Each l As String In IO.File.ReadAllLines(Path.Combine(My.MyProject.Application.Info.DirectoryPath, "Language", file))
+            If l.Contains("=""") AndAlso Not l.StartsWith(";") Then d.Add(CInt(Val(l)), l.Split(""""c)(1))
+        Next
+        Return d
+    End Function
 
     <Test()> _
     Public Sub LanguageIsSavedAndReadBack()
