@@ -154,6 +154,21 @@ Public Class ExportTests
     End Sub
 
     ''' <summary>
+    ''' Without the Webs folder frmWEB's Build says so in its status line through LMsg.
+    ''' </summary>
+    <Test()> _
+    Public Sub SiteImageNeedsTheWebsFolder()
+        Directory.Delete((Root & "\Webs").Replace("\", "/"), True)
+        modLanguage.Language = modLanguage.L_ITALIAN
+        modLanguage.SetLanguage("BDGraph", Nothing)
+        Using web As New frmWEB
+            web.Show()
+            web.btnBuild.PerformClick()
+            Assert.AreEqual(LMsg(164) & web.txtSource.Text, web.lblStatus.Text)
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' The panel page of a map, its pictures as .bmp and the three user files; the text font is
     ''' forced to Arial at a panel size, with the two messages.
     ''' </summary>

@@ -112,7 +112,7 @@ Public Class frmWEB
                 End If
             End If
             If FileArea.Length + stored.Length > &HFFFFFF Then
-                lblStatus.Text = "The site is too large for the image (16 MB): " & Mid(f, Len(WebsDir()) + 2)
+                lblStatus.Text = LMsg(165) & Mid(f, Len(WebsDir()) + 2)
                 Return False
             End If
             StringToByteArray(name, FATRecord(n).FileName)
@@ -203,7 +203,7 @@ Public Class frmWEB
 
     Private Sub btnBuild_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBuild.Click
         If InStr(GetProjectDir(UserMAPDir), "\Maps") = 0 OrElse Not Directory.Exists(WebsDir()) Then
-            lblStatus.Text = "The web site folder does not exist: " & txtSource.Text
+            lblStatus.Text = LMsg(164) & txtSource.Text
             Exit Sub
         End If
         Cursor = Cursors.WaitCursor
