@@ -277,6 +277,21 @@ Public Class MapTests
         Next
     End Sub
 
+    ''' <summary>
+    ''' A text element in a frame (selected, or pressed by a click) keeps its text's height inside
+    ''' the frame once refreshed: with less the label draws no text.
+    ''' </summary>
+    <Test()> _
+    Public Sub FramedTextKeepsRoomForItsText()
+        Dim m As frmMap = NewMap(El("A", 10, 20))
+        Dim l As Label = CType(Field(m, "lblAnimation"), Label())(0)
+        l.UseCompatibleTextRendering = False ' as the program's application framework sets it
+        m.EditIndex = 0 : m.smnuAnimationPopupSelect.PerformClick()
+        Run(m, "RefreshLabel", l, l.Left, l.Top, False)
+        Assert.AreEqual(BorderStyle.Fixed3D, l.BorderStyle)
+        Assert.GreaterOrEqual(l.ClientSize.Height, TextRenderer.MeasureText(l.Text, l.Font).Height)
+    End Sub
+
     ' The grid's changed item, as the grid hands it to its PropertyValueChanged handler.
     Private Class Item
         Inherits GridItem

@@ -320,6 +320,9 @@ Partial Public Class frmMap
         If Not lbl.Visible Then Exit Sub
         If lbl.Width = 0 Then Exit Sub
         If lbl.Height = 0 Then Exit Sub
+        ' Mono sizes a label to its text without its border (the pressed or selected frame) and
+        ' then draws no text; the border's height is added, as Windows does.
+        lbl.MinimumSize = New Size(0, TextRenderer.MeasureText(lbl.Text, lbl.Font).Height + lbl.Height - lbl.ClientSize.Height)
 
         r1 = New Rectangle(lbl.Left, lbl.Top, lbl.Width, lbl.Height)
         Dim location As New Point(x, y)
