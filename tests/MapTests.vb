@@ -278,18 +278,22 @@ Public Class MapTests
     End Sub
 
     ''' <summary>
-    ''' A text element in a frame (selected, or pressed by a click) keeps its text's height inside
-    ''' the frame once refreshed: with less the label draws no text.
+    ''' A text element framed by the popup's Select or HighLight keeps its text's height inside
+    ''' the frame: with less the label draws no text.
     ''' </summary>
     <Test()> _
     Public Sub FramedTextKeepsRoomForItsText()
-        Dim m As frmMap = NewMap(El("A", 10, 20))
-        Dim l As Label = CType(Field(m, "lblAnimation"), Label())(0)
-        l.UseCompatibleTextRendering = False ' as the program's application framework sets it
+        Dim m As frmMap = NewMap(El("A", 10, 20), El("B", 10, 80))
+        Dim lbl As Label() = CType(Field(m, "lblAnimation"), Label())
+        For i As Integer = 0 To 1 ' sized as with the program's application framework's rendering
+            lbl(i).UseCompatibleTextRendering = False : lbl(i).AutoSize = False : lbl(i).AutoSize = True
+        Next
         m.EditIndex = 0 : m.smnuAnimationPopupSelect.PerformClick()
-        Run(m, "RefreshLabel", l, l.Left, l.Top, False)
-        Assert.AreEqual(BorderStyle.Fixed3D, l.BorderStyle)
-        Assert.GreaterOrEqual(l.ClientSize.Height, TextRenderer.MeasureText(l.Text, l.Font).Height)
+        m.EditIndex = 1 : m.smnuAnimationPopupHighLight.PerformClick()
+        For i As Integer = 0 To 1
+            Assert.AreEqual(BorderStyle.Fixed3D, lbl(i).BorderStyle)
+            Assert.GreaterOrEqual(lbl(i).ClientSize.Height, TextRenderer.MeasureText(lbl(i).Text, lbl(i).Font).Height)
+        Next
     End Sub
 
     ' The grid's changed item, as the grid hands it to its PropertyValueChanged handler.

@@ -558,6 +558,7 @@ Partial Public Class frmMap
         ' always gets it.
         If Not pctAnimation(EditIndex).AccessibleName Is Nothing Then pctAnimation(EditIndex).BorderStyle = BorderStyle.Fixed3D
         lblAnimation(EditIndex).BorderStyle = BorderStyle.Fixed3D
+        RefreshLabel(lblAnimation(EditIndex), lblAnimation(EditIndex).Left, lblAnimation(EditIndex).Top, False)
         ' This adds to the current selection and does not clear any other selected entry.
         selAnimation(EditIndex) = True
         Me.ActiveControl = pnlBackground

@@ -28,6 +28,7 @@ Partial Public Class frmMap
             If lblAnimation(i).AccessibleName IsNot Nothing Then
                 lblAnimation(i).BorderStyle = BorderStyle.Fixed3D
             End If
+            RefreshLabel(lblAnimation(i), lblAnimation(i).Left, lblAnimation(i).Top, False)
             ' Every element is marked selected, even one with no AccessibleName that gets no
             ' border.
             selAnimation(i) = True
@@ -56,6 +57,7 @@ Partial Public Class frmMap
         If lblAnimation(EditIndex).AccessibleName IsNot Nothing Then
             lblAnimation(EditIndex).BorderStyle = BorderStyle.Fixed3D
         End If
+        RefreshLabel(lblAnimation(EditIndex), lblAnimation(EditIndex).Left, lblAnimation(EditIndex).Top, False)
 
         Me.ActiveControl = pnlBackground
 
@@ -74,6 +76,7 @@ Partial Public Class frmMap
             If lblAnimation(i).AccessibleName IsNot Nothing Then
                 lblAnimation(i).BorderStyle = BorderStyle.Fixed3D
             End If
+            RefreshLabel(lblAnimation(i), lblAnimation(i).Left, lblAnimation(i).Top, False)
         Next i
 
     End Sub
