@@ -67,7 +67,6 @@ Partial Public Class frmMap
                     If Locking Then Exit Sub
 
                     smnuAnimationPopupSelect_Click(Nothing, Nothing)
-                    RefreshLabel(lblAnimation(EditIndex), lblAnimation(EditIndex).Left, lblAnimation(EditIndex).Top, False)
 
                 Else
 
@@ -197,7 +196,6 @@ Partial Public Class frmMap
                     If (Control.ModifierKeys And Keys.Shift) = Keys.Shift Then
 
                         smnuAnimationPopupHighLight_Click(Nothing, Nothing)
-                        RefreshLabel(lblAnimation(EditIndex), lblAnimation(EditIndex).Left, lblAnimation(EditIndex).Top, False)
 
                     Else
 
@@ -375,7 +373,6 @@ Partial Public Class frmMap
                     If Locking Then Exit Sub
 
                     smnuAnimationPopupSelect_Click(Nothing, Nothing)
-                    RefreshLabel(lblAnimation(EditIndex), lblAnimation(EditIndex).Left, lblAnimation(EditIndex).Top, False)
 
                 Else
 
