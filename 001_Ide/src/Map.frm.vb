@@ -517,11 +517,12 @@ Partial Public Class frmMap
         End If
 
         If cm = 13 Then
-            Dim fi As New frmInput
+            Using fi As New frmInput
             fi.lblDesc.Text = GetDescription(Animation(EditIndex)) & " (" & FormatPoint(Zero_Value, "") & "÷" & FormatPoint(FS_Value, "") & ")"
             If fi.ShowDialog() = DialogResult.Cancel Then
                 Return Single.NaN
             End If
+            End Using
             ' Example: Zero 0, FS 100, FieldZero 0, FieldFS 1000 and input 25 give 250. When FS
             ' equals Zero, this divides by zero.
             res = FieldZero_Value + (sInputValue - Zero_Value) * (FieldFS_Value - FieldZero_Value) / (FS_Value - Zero_Value)
@@ -577,8 +578,13 @@ Partial Public Class frmMap
         End Select
 
         ' check limits
-        If iV > FieldFS_Value Then iV = CInt(FieldFS_Value)
-        If iV < FieldZero_Value Then iV = CInt(FieldZero_Value)
+        If FieldFS_Value > FieldZero_Value Then
+            If iV > FieldFS_Value Then iV = CInt(FieldFS_Value)
+            If iV < FieldZero_Value Then iV = CInt(FieldZero_Value)
+        Else
+            If iV < FieldFS_Value Then iV = CInt(FieldFS_Value)
+            If iV > FieldZero_Value Then iV = CInt(FieldZero_Value)
+        End If
 
         Return iV
     End Function
