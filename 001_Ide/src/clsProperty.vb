@@ -899,7 +899,7 @@ Public Class clsProperty
      System.ComponentModel.DisplayNameAttribute("Aux Zero Value")>
     Public Property ZeroValueAux() As Single
         Get
-            Return 0
+            Return _ZeroValueAux
         End Get
         Set(ByVal Value As Single)
             _ZeroValueAux = Value
