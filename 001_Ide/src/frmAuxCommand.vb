@@ -195,11 +195,14 @@ Public Class frmAuxCommand
         BuiltInAnimation.FullScaleValueAux = CType(CPoint((txtFullScale.Text)), Single)
         BuiltInAnimation.FieldFullScaleValueAux = CType(CPoint((txtFieldFullScale.Text)), Single)
 
-        ' The mask text is read as hex through the &H prefix; "7F" gives 127. Empty text, or a
-        ' value above FFFF, makes the conversion throw instead of returning False.
-        BuiltInAnimation.MaskAux = CType("&H" & txtMask.Text, UShort)
-        ' Empty text or a value over 255 throws here rather than showing a message.
-        BuiltInAnimation.DecimalsAux = CType(txtDecimals.Text, Byte)
+        ' The mask text is read as hex through the &H prefix; "7F" gives 127. Empty text, a
+        ' value above FFFF, or decimals empty or over 255 show the error and return False.
+        Try
+            BuiltInAnimation.MaskAux = CType("&H" & txtMask.Text, UShort)
+            BuiltInAnimation.DecimalsAux = CType(txtDecimals.Text, Byte)
+        Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "JaldaTro") : Return False
+        End Try
 
         If (BuiltInAnimation.Command = 16 AndAlso (BuiltInAnimation.ZeroValue <> 0 Or BuiltInAnimation.FieldZeroValue <> 0 Or BuiltInAnimation.FullScaleValue <> 1 Or BuiltInAnimation.FieldFullScaleValue <> 1 Or BuiltInAnimation.MaskAux = 0)) Then
             'Invalid Range
@@ -839,7 +842,7 @@ Public Class frmAuxCommand
 
         txtDecimals.Text = CStr(BuiltInAnimation.DecimalsAux)
 
-        txtMask.Text = VB.Hex(NewAnimation.MaskAux)
+        txtMask.Text = VB.Hex(BuiltInAnimation.MaskAux)
 
         If BuiltInAnimation.Flag And &H40S Then
             chkPopup.Checked = True
