@@ -14,6 +14,7 @@ Public Class frmClimaCfg
             ' Zones are found by first match, so this relies on them appearing in ascending order:
             ' "DFCTZone1" is also a prefix of "DFCTZone10".
             os = InStr(strText, "DFCTZone" & Format(i))
+            If os = 0 Then Return False
             os = InStr(os, strText, """")
             oe = InStr(os + 1, strText, """")
             ' A missing quote stops the load here, so earlier rows hold the file's values and
@@ -99,6 +100,7 @@ Public Class frmClimaCfg
                 dgvItems.Item(1, EditIndex).Value = .txtAddress.Text
             End If
         End With
+        frmDlg.Dispose()
     End Sub
 
     Private Sub smnuFileNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnNew.Click
