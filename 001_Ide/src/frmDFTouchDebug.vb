@@ -12,6 +12,7 @@ Public Class frmDFTouchDebug
 
     Private Sub btnDir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDir.Click
         Dim sTMP As String = "", i As Integer
+        If Waiting() Then Exit Sub
         If frmDFTouchProgram.CheckCOM() = False Then Exit Sub
         sTMP += "RESET(SDHC);" & vbCr
         sTMP += "CALC(FileBuffer,""SDHC/"",""*/"",""DIR"");" & vbCr
@@ -58,6 +59,7 @@ Public Class frmDFTouchDebug
         Dim VarFile As String = ""
         If frmDFTouchProgram.dlgBrowse.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
         VarFile = frmDFTouchProgram.dlgBrowse.SelectedPath + "\sysvars.mnu"
+        If Not IO.File.Exists(VarFile) Then Exit Sub
         cmbVar.Items.Clear()
         Dim sLine As String
         Dim sVar As String
@@ -82,6 +84,7 @@ Public Class frmDFTouchDebug
 
     Private Sub btnValue_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnValue.Click
         Dim sTMP As String = "", i As Integer
+        If Waiting() Then Exit Sub
         lblValue.Text = cmbVar.Text
         sTMP += "LOAD(USB," & lblValue.Text & ");" & vbCr
         ' The label is set before the port check, so it changes even when nothing is sent.
@@ -107,6 +110,7 @@ Public Class frmDFTouchDebug
 
     Private Sub btnCmd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCmd.Click
         Dim sTMP As String = txtCmd.Text & vbCr, i As Integer
+        If Waiting() Then Exit Sub
         If frmDFTouchProgram.CheckCOM() = False Then Exit Sub
         ReDim frmDFTouchProgram.TxBuffer(Len(sTMP))
         For i = 0 To Len(sTMP) - 1
@@ -151,6 +155,7 @@ Public Class frmDFTouchDebug
 
     Private Sub treDir_NodeMouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeNodeMouseClickEventArgs) Handles treDir.NodeMouseDoubleClick
         Dim sString As String = e.Node.Text
+        If Waiting() Then Exit Sub
         Dim sTMP As String = "", i As Integer
         If frmDFTouchProgram.CheckCOM() = False Then Exit Sub
         ' A name with a dot is read as a file; anything else is listed as a directory.
@@ -216,5 +221,9 @@ Public Class frmDFTouchDebug
         e.Cancel = True
         Me.Hide()
     End Sub
+
+    Private Function Waiting() As Boolean
+        Return frmDFTouchProgram.GetVar OrElse frmDFTouchProgram.GetDir OrElse frmDFTouchProgram.GetFile
+    End Function
 
 End Class
