@@ -213,7 +213,7 @@ SKIP_PPF_ENGINE_VERSION_CHECK:
 
     Private Sub btnBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBrowse.Click
         If dlgOpen.InitialDirectory = "" Then
-            dlgOpen.InitialDirectory = Application.ExecutablePath
+            dlgOpen.InitialDirectory = Application.StartupPath
         End If
         dlgOpen.FileName = ""
         dlgOpen.Filter = LMsg(136)
