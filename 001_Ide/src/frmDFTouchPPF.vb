@@ -107,9 +107,9 @@ Public Class frmDFTouchPPF
         Do  ' make sure .fnt files are first
             doSort = False
             For indxC = 1 To UBound(strDirList)
-                ' The text is searched anywhere in the full path, not only at the end, so a folder
-                ' name containing it matches every file.
-                If InStr(LCase(strDirList(indxC - 1)), ".fnt") = 0 And InStr(LCase(strDirList(indxC)), ".fnt") <> 0 Then
+                ' Only the last four characters of the full path are compared, so the folder
+                ' name does not affect the match.
+                If LCase(RightStr(strDirList(indxC - 1), 4)) <> ".fnt" And LCase(RightStr(strDirList(indxC), 4)) = ".fnt" Then
                     'swap order of files
                     tempStr = strDirList(indxC - 1)
                     strDirList(indxC - 1) = strDirList(indxC)
@@ -122,7 +122,7 @@ Public Class frmDFTouchPPF
         Do  ' make sure .bmp files are second
             doSort = False
             For indxD = 1 To UBound(strDirList)
-                If InStr(LCase(strDirList(indxD - 1)), ".bmp") = 0 And InStr(LCase(strDirList(indxD)), ".bmp") <> 0 Then
+                If LCase(RightStr(strDirList(indxD - 1), 4)) <> ".bmp" And LCase(RightStr(strDirList(indxD), 4)) = ".bmp" Then
                     'swap order of files
                     tempStr = strDirList(indxD - 1)
                     strDirList(indxD - 1) = strDirList(indxD)
@@ -135,7 +135,7 @@ Public Class frmDFTouchPPF
         Do  ' make sure .mnu files are next
             doSort = False
             For indxE = 1 To UBound(strDirList)
-                If InStr(LCase(strDirList(indxE - 1)), ".mnu") = 0 And InStr(LCase(strDirList(indxE)), ".mnu") <> 0 Then
+                If LCase(RightStr(strDirList(indxE - 1), 4)) <> ".mnu" And LCase(RightStr(strDirList(indxE), 4)) = ".mnu" Then
                     'swap order of files
                     tempStr = strDirList(indxE - 1)
                     strDirList(indxE - 1) = strDirList(indxE)
@@ -148,7 +148,7 @@ Public Class frmDFTouchPPF
         Do  ' make sure .tft files are next
             doSort = False
             For indxF = 1 To UBound(strDirList)
-                If InStr(LCase(strDirList(indxF - 1)), ".tft") = 0 And InStr(LCase(strDirList(indxF)), ".tft") <> 0 Then
+                If LCase(RightStr(strDirList(indxF - 1), 4)) <> ".tft" And LCase(RightStr(strDirList(indxF), 4)) = ".tft" Then
                     'swap order of files
                     tempStr = strDirList(indxF - 1)
                     strDirList(indxF - 1) = strDirList(indxF)
@@ -162,7 +162,7 @@ Public Class frmDFTouchPPF
         Do  ' make sure .bin files are last
             doSort = False
             For indxG = 1 To UBound(strDirList)
-                If InStr(LCase(strDirList(indxG - 1)), ".bin") = 0 And InStr(LCase(strDirList(indxG)), ".bin") <> 0 Then
+                If LCase(RightStr(strDirList(indxG - 1), 4)) <> ".bin" And LCase(RightStr(strDirList(indxG), 4)) = ".bin" Then
                     'swap order of files
                     tempStr = strDirList(indxG - 1)
                     strDirList(indxG - 1) = strDirList(indxG)
@@ -224,7 +224,6 @@ Public Class frmDFTouchPPF
 
         'make sure file exists
         If Not FileIO.FileSystem.FileExists(fPath) Then Exit Sub
-        Me.Cursor = Cursors.WaitCursor ' busy
 
         ' Any index other than 0, including -1 when nothing is selected, takes the 29-byte header.
         If cmbDest.SelectedIndex = 0 Then
@@ -257,6 +256,7 @@ Public Class frmDFTouchPPF
         End If
 
 
+        Me.Cursor = Cursors.WaitCursor ' busy
         FileOpen(FileNum, fPath, OpenMode.Binary, OpenAccess.Read, OpenShare.Default)  ' open the original file for read
 
         lblStatus.Text = LMsg(138) & " ( " & fName & " )"  ' show file being copied
