@@ -74,24 +74,20 @@ Partial Public Class frmDFWEBCfg
                 End If
                 GoTo NexStart
             ElseIf Mid(sxml, Start + 5, 8) = "DFANAkW," Then
-                Address = Val(Mid(sxml, Start + 13, 3))
                 chkEnergy.Checked = True
-                txtAddressKw.Text = Format(Address)
+                txtAddressKw.Text = Format(Val(Mid(sxml, Start + 13, 3)))
                 GoTo NexStart
             ElseIf Mid(sxml, Start + 5, 7) = "DFANAW," Then
-                Address = Val(Mid(sxml, Start + 12, 3))
                 chkEnergy.Checked = True
-                txtAddressW.Text = Format(Address)
+                txtAddressW.Text = Format(Val(Mid(sxml, Start + 12, 3)))
                 GoTo NexStart
             ElseIf Mid(sxml, Start + 5, 10) = "OAlarmAdd," Then
-                Address = Val(Mid(sxml, Start + 15, 3))
                 chkAlarm.Checked = True
-                txtAddress.Text = Format(Address)
+                txtAddress.Text = Format(Val(Mid(sxml, Start + 15, 3)))
                 GoTo NexStart
             ElseIf Mid(sxml, Start + 5, 12) = "OAlarmPoint," Then
-                Address = Val(Mid(sxml, Start + 17, 3))
                 chkAlarm.Checked = True
-                txtPoint.Text = Format(Address)
+                txtPoint.Text = Format(Val(Mid(sxml, Start + 17, 3)))
                 GoTo NexStart
             Else
                 ' Any other LOAD entry, including the DFTouchMode line read above, is ignored.
@@ -272,7 +268,7 @@ NexIndex:
         End If
 
         ' The text boxes are written as typed. The load side reads at most three characters after
-        ' the comma into a Byte, so only 0 to 255 reads back.
+        ' the comma, so only values of up to three digits read back.
         If chkEnergy.Checked Then
             ConfxForm &= "LOAD(DFANAkW," & txtAddressKw.Text & ");" & vbNewLine
             ConfxForm &= "LOAD(DFANAW," & txtAddressW.Text & ");" & vbNewLine
@@ -369,9 +365,6 @@ NexIndex:
             dlgOpen.InitialDirectory = LeftStr(dlgOpen.FileName, InStrRev(dlgOpen.FileName, "\") - 1)
             fName = dlgOpen.FileName()
 
-            ' cancellazione della griglia.
-            btnClearAll_Click(Nothing, Nothing)
-
             ' caricamento della griglia.
             If ProjectTarget = 0 Then
                 ' The part after the last backslash must match this name exactly, including case.
@@ -381,6 +374,8 @@ NexIndex:
                     Exit Sub
                 End If
 
+                ' cancellazione della griglia.
+                btnClearAll_Click(Nothing, Nothing)
                 LoadDFWEBConfiguration(fName)
             Else
                 If RightStr(fName, Len(fName) - InStrRev(fName, "\")) <> "sysmap.mnu" Then
@@ -388,6 +383,8 @@ NexIndex:
                     Exit Sub
                 End If
 
+                ' cancellazione della griglia.
+                btnClearAll_Click(Nothing, Nothing)
                 LoadDFTouch2Configuration(fName)
             End If
         End If
