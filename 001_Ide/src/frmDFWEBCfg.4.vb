@@ -196,7 +196,7 @@ Partial Public Class frmDFWEBCfg
                     If a < 253 Then If ConfInp(a + 1) = 0 And ConfInp(a + 2) = 0 And ConfInp(a + 3) = 0 Then Return True
 
                 Case 191
-                    If a < 253 Then If ConfInp(a + 1) = 0 And ConfInp(a + 2) = 0 Then Return True
+                    If a < 253 Then If ConfInp(a + 1) = 0 And ConfInp(a + 2) = 0 And ConfInp(a + 3) = 0 Then Return True
 
                 Case 68, 117, 127, 130, 217
                     If ConfOut(a) = 0 And ConfInp(a) = 0 Then Return True
