@@ -83,7 +83,7 @@ Partial Public Class frmDFWEBCfg
                     ' These types start only on addresses 1, 5, 9, … For example, address 9 passes
                     ' because (9 - 1) Mod 4 = 0, while address 10 is ignored.
                     If addr < 253 AndAlso (addr - 1) Mod 4 = 0 Then
-                        If ConfOut(addr + 1) = 0 And ConfOut(addr + 2) = 0 And ConfOut(addr + 3) = 0 Then
+                        If ConfOut(addr) = 0 And ConfOut(addr + 1) = 0 And ConfOut(addr + 2) = 0 And ConfOut(addr + 3) = 0 And ConfInp(addr) = 0 And ConfInp(addr + 1) = 0 And ConfInp(addr + 2) = 0 And ConfInp(addr + 3) = 0 Then
                             ConfInp(addr) = DFSelected
                             ConfInp(addr + 1) = DFSelected
                             ConfInp(addr + 2) = DFSelected
@@ -235,8 +235,10 @@ Partial Public Class frmDFWEBCfg
             End Select
         End If
 
-        ' Colouring uses the selected type for the clicked cell.
-        SetCellBackground(r, c, DFSelected)
+        ' Colouring uses the selected type for the clicked cell, once the cell holds it.
+        If DFSelected = 0 OrElse (c = 0 AndAlso ConfInp(addr) = DFSelected) OrElse (c <> 0 AndAlso ConfOut(addr) = DFSelected) Then
+            SetCellBackground(r, c, DFSelected)
+        End If
     End Sub
 
     ''' <summary>
