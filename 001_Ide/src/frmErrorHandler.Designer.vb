@@ -46,7 +46,7 @@ Partial Class frmErrorHandler
         Me.btnCopy.Name = "btnCopy"
         Me.btnCopy.Size = New System.Drawing.Size(76, 25)
         Me.btnCopy.TabIndex = 32
-        Me.btnCopy.Text = "&Copy"
+        Me.btnCopy.Text = "Co&py"
         Me.btnCopy.UseVisualStyleBackColor = True
         '
         'btnQuit
