@@ -97,9 +97,13 @@ Public Class frmFeedback
         BuiltInAnimation.FieldFullScaleValueAux = CPoint(txtFieldFullScale.Text)
 
         ' The mask box holds bare hex digits, so "&H" is prefixed before converting. For example,
-        ' "FFFF" gives 65535.
-        BuiltInAnimation.MaskAux = CUShort("&H" & txtMask.Text)
-        BuiltInAnimation.DecimalsAux = CByte(txtDecimals.Text)
+        ' "FFFF" gives 65535. Invalid text, or decimals over 255, show the error and return False.
+        Try
+            BuiltInAnimation.MaskAux = CUShort("&H" & txtMask.Text)
+            BuiltInAnimation.DecimalsAux = CByte(txtDecimals.Text)
+        Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "JaldaTro") : Return False
+        End Try
 
         Return True
     End Function
@@ -263,7 +267,7 @@ Public Class frmFeedback
             txtFieldZero.Text = CStr(.FieldZeroValueAux)
             txtFieldFullScale.Text = CStr(.FieldFullScaleValueAux)
             txtDecimals.Text = CStr(.DecimalsAux)
-            txtMask.Text = Hex(NewAnimation.MaskAux)
+            txtMask.Text = Hex(.MaskAux)
             SetModuleType(.ModuleIDAux)
         End With
     End Sub
