@@ -389,12 +389,15 @@ Partial Public Class frmIconCfg
 
         NewAnimation.Value = CPoint(txtValue.Text)
         ' The mask is typed as hex digits without a prefix, so "FF" gives 255. Invalid hex or a
-        ' value above FFFF throws, and nothing here catches it.
-        NewAnimation.Mask = CUShort("&H" & txtMask.Text)
-        ' CByte throws on non-numeric text or on values above 255. The exception propagates out of
-        ' this function.
-        NewAnimation.Decimals = CByte(txtDecimals.Text)
-        NewAnimation.Digits = CByte(txtDigits.Text)
+        ' value above FFFF is reported and the function returns False.
+        Try
+            NewAnimation.Mask = CUShort("&H" & txtMask.Text)
+            ' CByte rejects non-numeric text or values above 255. The function then returns False.
+            NewAnimation.Decimals = CByte(txtDecimals.Text)
+            NewAnimation.Digits = CByte(txtDigits.Text)
+        Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "BDGraph") : Exit Function
+        End Try
 
         ' Command &H10 requires identity scaling (zero maps to 0, full scale maps to 1) and a
         ' nonzero mask.
