@@ -35,6 +35,7 @@ Partial Class frmIconCfg
         Call optDFCK_CheckedChanged(Nothing, Nothing)
         Call optDFCC_CheckedChanged(Nothing, Nothing)
         Call optVirtual_CheckedChanged(Nothing, Nothing)
+        Call optNOP_CheckedChanged(Nothing, Nothing)
         Call optRegister_CheckedChanged(Nothing, Nothing)
         Call optMemory_CheckedChanged(Nothing, Nothing)
         Call optOpenMap_CheckedChanged(Nothing, Nothing)
