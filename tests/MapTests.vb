@@ -400,7 +400,12 @@ Public Class MapTests
     <Test()> _
     Public Sub IconCfgRefusesZeroSpanMissingPictureWrongBuiltInAndBadBitComplement()
         Dim f As frmIconCfg = Cfg()
-        f.optAO.PerformClick() : f.chkText.Checked = True : f.txtOFF.Text = "a" : f.txtON.Text = "b"
+        ' A valve element opened with its Open command.
+        NewAnimation.Command = 5
+        f.optDF8RIT.PerformClick() : f.optOpen.PerformClick() : f.chkText.Checked = True : f.txtOFF.Text = "a" : f.txtON.Text = "b"
+        Assert.AreEqual(LMsg(9), Ok(f), "ALT text of a valve missing")
+        Assert.AreEqual(DialogResult.None, f.DialogResult)
+        f.optAO.PerformClick()
         f.txtZero.Text = "5" : f.txtFullScale.Text = "5"
         Assert.AreEqual(LMsg(26), Ok(f), "zero span")
         f.txtZero.Text = "0" : f.txtFullScale.Text = "65535" : f.chkImage.Checked = True : Picture(f.pctOFF, "lamp.png")

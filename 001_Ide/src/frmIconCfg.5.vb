@@ -48,8 +48,10 @@ Partial Public Class frmIconCfg
                 ElseIf ModuleType = 10 Then
                     If NewAnimation.Command = 5 Or NewAnimation.Command = 6 Or NewAnimation.Command = 7 Or NewAnimation.Command = 8 Or NewAnimation.Command = 9 Then
                         MsgBox(LMsg(8), MsgBoxStyle.Critical, "BDGraph")
+                        Exit Sub
                     ElseIf NewAnimation.Command = 15 AndAlso (NewAnimation.CommandAux = 5 Or NewAnimation.CommandAux = 6 Or NewAnimation.CommandAux = 7 Or NewAnimation.CommandAux = 8 Or NewAnimation.CommandAux = 9) Then
                         MsgBox(LMsg(8), MsgBoxStyle.Critical, "BDGraph")
+                        Exit Sub
                     End If
                 End If
             End If
@@ -71,8 +73,10 @@ Partial Public Class frmIconCfg
                 ElseIf ModuleType = 10 Then
                     If NewAnimation.Command = 5 Or NewAnimation.Command = 6 Or NewAnimation.Command = 7 Or NewAnimation.Command = 8 Or NewAnimation.Command = 9 Then
                         MsgBox(LMsg(9), MsgBoxStyle.Critical, "BDGraph")
+                        Exit Sub
                     ElseIf NewAnimation.Command = 15 AndAlso (NewAnimation.CommandAux = 5 Or NewAnimation.CommandAux = 6 Or NewAnimation.CommandAux = 7 Or NewAnimation.CommandAux = 8 Or NewAnimation.CommandAux = 9) Then
                         MsgBox(LMsg(9), MsgBoxStyle.Critical, "BDGraph")
+                        Exit Sub
                     End If
                 End If
             End If
@@ -97,7 +101,7 @@ Partial Public Class frmIconCfg
         If grpRange.Enabled = True And optDFCC.Checked = False Then
             ' A range whose zero equals its full scale has no span and is refused, for both the
             ' value range and the field range.
-            If CSng(txtZero.Text) = CSng(txtFullScale.Text) Or CSng(txtFieldZero.Text) = CSng(txtFieldFullScale.Text) Then
+            If Not IsNumeric(txtZero.Text) OrElse Not IsNumeric(txtFullScale.Text) OrElse Not IsNumeric(txtFieldZero.Text) OrElse Not IsNumeric(txtFieldFullScale.Text) OrElse CSng(txtZero.Text) = CSng(txtFullScale.Text) OrElse CSng(txtFieldZero.Text) = CSng(txtFieldFullScale.Text) Then
                 MsgBox(LMsg(26), MsgBoxStyle.Critical, "BDGraph")
                 Exit Sub
             End If
@@ -262,14 +266,14 @@ Partial Public Class frmIconCfg
         BuiltInAnimation = NewAnimation
 
         If ShowDialogForm(ucBuiltIn, "BDGraph") = Windows.Forms.DialogResult.OK Then
-            ' Everything is re-enabled first so that each widget case below starts from a full
-            ' form and disables only what it needs.
-            EnableAllControls(Me)
-
             ' The result is applied unless an existing animation without a built-in widget comes
             ' back still without one. For example, EditMode True with both IDs 0 skips the block,
             ' so the form is left as it was.
             If EditMode = False Or NewAnimation.BuiltInID <> 0 Or NewAnimation.BuiltInID <> BuiltInAnimation.BuiltInID Then
+                ' Everything is re-enabled first so that each widget case below starts from a full
+                ' form and disables only what it needs.
+                EnableAllControls(Me)
+
                 ' This must run before NewAnimation is overwritten on the next line, because
                 ' afterwards both IDs are equal and Answer would never become True.
                 If BuiltInAnimation.BuiltInID <> NewAnimation.BuiltInID Then Answer = True
