@@ -97,7 +97,7 @@ Public Class frmLibrary
                     End Try
                 Next
                 ' The scroll value is the index of the first visible picture.
-                hsbUser.Maximum = p - 1
+                hsbUser.Maximum = Math.Max(p - 1, 0)
                 ' 508 \ 48 gives a large change of 10 pictures.
                 hsbUser.LargeChange = grpUser.Width \ IMAGE_SIZE
 
@@ -185,22 +185,22 @@ Public Class frmLibrary
                     Next v
                     Select Case g
                         Case 1
-                            hsb1.Maximum = p - 1
+                            hsb1.Maximum = Math.Max(p - 1, 0)
                             hsb1.LargeChange = grp1.Width \ IMAGE_SIZE
                         Case 2
-                            hsb2.Maximum = p - 1
+                            hsb2.Maximum = Math.Max(p - 1, 0)
                             hsb2.LargeChange = grp2.Width \ IMAGE_SIZE
                         Case 3
-                            hsb3.Maximum = p - 1
+                            hsb3.Maximum = Math.Max(p - 1, 0)
                             hsb3.LargeChange = grp3.Width \ IMAGE_SIZE
                         Case 4
-                            hsb4.Maximum = p - 1
+                            hsb4.Maximum = Math.Max(p - 1, 0)
                             hsb4.LargeChange = grp4.Width \ IMAGE_SIZE
                         Case 5
-                            hsb5.Maximum = p - 1
+                            hsb5.Maximum = Math.Max(p - 1, 0)
                             hsb5.LargeChange = grp5.Width \ IMAGE_SIZE
                         Case 7
-                            hsb6.Maximum = p - 1
+                            hsb6.Maximum = Math.Max(p - 1, 0)
                             hsb6.LargeChange = grp6.Width \ IMAGE_SIZE
                     End Select
                 End If
@@ -224,8 +224,9 @@ Public Class frmLibrary
         pctGroupUser.Controls.Clear()
 
         ' Create the pictureboxes
-        For p As Integer = 0 To UBound(pctLibrary, 2) - 1
+        For p As Integer = 0 To UBound(pctLibrary, 2)
             If pctLibrary(6, p) IsNot Nothing Then
+                pctLibrary(6, p).Dispose()
                 pctLibrary(6, p) = Nothing
             End If
         Next p
@@ -288,8 +289,9 @@ Public Class frmLibrary
 
         ' Create the pictureboxes
         For g As Integer = 1 To 7
-            For p As Integer = 0 To UBound(pctLibrary, 2) - 1
+            For p As Integer = 0 To UBound(pctLibrary, 2)
                 If pctLibrary(g, p) IsNot Nothing Then
+                    pctLibrary(g, p).Dispose()
                     pctLibrary(g, p) = Nothing
                 End If
             Next
