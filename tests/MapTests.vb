@@ -230,7 +230,8 @@ Public Class MapTests
 
     ''' <summary>
     ''' A file too short for a map's header opens nothing, and leaves no map whose blink timer
-    ''' (every half second) runs over records that were never read.
+    ''' (every half second) runs over records that were never read. A map cut short in its second
+    ''' record opens with the first.
     ''' </summary>
     <Test()> _
     Public Sub AFileThatIsNoMapOpensNothingAndLeavesNoMapRunning()
@@ -240,6 +241,14 @@ Public Class MapTests
         Do While Now < t
             Application.DoEvents()
         Loop
+
+        NewMap(El("Alpha"), El("Bravo", 40, 40)).SaveMAPFile(Root & "\Maps\cut.bdm")
+        Dim b() As Byte = File.ReadAllBytes((Root & "\Maps\cut.bdm").Replace("\", "/"))
+        ReDim Preserve b(256 + 512 + 99)
+        File.WriteAllBytes((Root & "\Maps\cut.bdm").Replace("\", "/"), b)
+        Dim cut As frmMap = Ide.My.MyProject.Forms.mdiGraphics.LoadMap(Root & "\Maps\cut.bdm")
+        Maps.Add(cut)
+        Assert.AreEqual({"Alpha"}, (From a As t_ANIMATION In Recs(cut) Select GetDescription(a)).ToArray())
     End Sub
 
     ''' <summary>

@@ -23,6 +23,7 @@ Partial Public Class frmMap
         Z = FreeFile
         FilePathName = LeftStr(FileName, InStrRev(FileName, "\") - 1)
         FileOpen(Z, fName, OpenMode.Binary, OpenAccess.Read)
+        On Error GoTo lHeaderErr
         'Read Background Picture Name
 		For I = 0 To UBound(Sign)
 			' Reading byte by byte always consumes exactly 32 bytes, so the header that follows
@@ -188,12 +189,17 @@ Partial Public Class frmMap
 		OpenMAPFile = True
 		Exit Function
 
+lHeaderErr:
+		Dim hdrErr As Exception = Err.GetException()
+		FileClose(Z)
+		Throw hdrErr
+
 lMapReadErr:
 		FileClose(Z)
 
         If I < AnimationNum Then
-            ' For example, a failure in record 5 leaves the count at 4.
-            AnimationNum = CByte(I - 1)
+            ' For example, a failure in record index 5 keeps the 5 records read before it.
+            AnimationNum = CByte(I)
             MsgBox(LMsg(93), MsgBoxStyle.Critical, "BDGraph")
             ' A partly loaded map is marked modified and still returns True.
             Modified = True
