@@ -60,7 +60,7 @@ Partial Public Class frmMap
                         If ProjectTarget = 1 Then
                             PictureBmp.MakeTransparent(Color.Magenta)
                         End If
-                        pctAnimation(i).Image = PictureBmp
+                        Call ReplaceImage(i, PictureBmp)
                     Else
                         PicturePath = My.Application.Info.DirectoryPath & ImageLocation(Animation(i).IconOffPtr)
                         PicturePath = PicturePath & ByteArrayToString(Animation(i).IconOffName)
@@ -69,7 +69,7 @@ Partial Public Class frmMap
                             If ProjectTarget = 1 Then
                                 PictureBmp.MakeTransparent(Color.Magenta)
                             End If
-                            pctAnimation(i).Image = PictureBmp
+                            Call ReplaceImage(i, PictureBmp)
                         End If
                     End If
                 Case 1
@@ -79,7 +79,7 @@ Partial Public Class frmMap
                         If ProjectTarget = 1 Then
                             PictureBmp.MakeTransparent(Color.Magenta)
                         End If
-                        pctAnimation(i).Image = PictureBmp
+                        Call ReplaceImage(i, PictureBmp)
                     Else
                         PicturePath = My.Application.Info.DirectoryPath & ImageLocation(Animation(i).IconOnPtr)
                         PicturePath = PicturePath & ByteArrayToString(Animation(i).IconOnName)
@@ -88,7 +88,7 @@ Partial Public Class frmMap
                             If ProjectTarget = 1 Then
                                 PictureBmp.MakeTransparent(Color.Magenta)
                             End If
-                            pctAnimation(i).Image = PictureBmp
+                            Call ReplaceImage(i, PictureBmp)
                         End If
                     End If
                 Case 2
@@ -98,7 +98,7 @@ Partial Public Class frmMap
                         If ProjectTarget = 1 Then
                             PictureBmp.MakeTransparent(Color.Magenta)
                         End If
-                        pctAnimation(i).Image = PictureBmp
+                        Call ReplaceImage(i, PictureBmp)
                     Else
                         PicturePath = My.Application.Info.DirectoryPath & ImageLocation(Animation(i).IconAltPtr)
                         PicturePath = PicturePath & ByteArrayToString(Animation(i).IconAltName)
@@ -107,7 +107,7 @@ Partial Public Class frmMap
                             If ProjectTarget = 1 Then
                                 PictureBmp.MakeTransparent(Color.Magenta)
                             End If
-                            pctAnimation(i).Image = PictureBmp
+                            Call ReplaceImage(i, PictureBmp)
                         End If
                     End If
             End Select
@@ -118,6 +118,14 @@ Partial Public Class frmMap
             pctAnimation(i).Image = pctAnimation(i).ErrorImage
 
         End Try
+
+    End Sub
+
+    Private Sub ReplaceImage(ByVal i As Integer, ByVal bmp As Bitmap)
+
+        Dim OldImage As Image = pctAnimation(i).Image
+        pctAnimation(i).Image = bmp
+        If OldImage IsNot Nothing AndAlso OldImage IsNot pctAnimation(i).ErrorImage Then OldImage.Dispose()
 
     End Sub
 
@@ -803,7 +811,7 @@ ShowDay:
                 If A = c Mod 7 Then
                     Select Case A
                         Case 0
-                            c = CInt(2 ^ (A - 1))
+                            c = CInt(2 ^ A)
                             If (c And v) = 0 Then
                                 If (Animation(i).Flag And 1) <> 0 Then
                                     Call SetPicture(i, 0)
