@@ -354,7 +354,10 @@ Partial Public Class frmMap
         ' Subtracting location back out leaves the label's own screen origin, so the copy covers
         ' exactly the label's area whatever x and y are.
         g.CopyFromScreen(lbl.PointToScreen(location).X - location.X, lbl.PointToScreen(location).Y - location.Y, 0, 0, New Size(lbl.Width, lbl.Height))
+        g.Dispose()
+        Dim oldImage As Image = lbl.Image
         lbl.Image = BmpREC
+        If oldImage IsNot Nothing Then oldImage.Dispose()
         lbl.BringToFront()
         lbl.Show()
 
