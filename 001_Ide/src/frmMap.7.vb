@@ -241,6 +241,10 @@ Partial Class frmMap
             ' A font name that is not installed falls back to the first installed family rather
             ' than failing.
             If Not flagnrrofonts Then auxstr = ffam(0).Name
+            For i = 0 To ffam.Length - 1
+                ffam(i).Dispose()
+            Next i
+            allfonts.Dispose()
 
             fontfamy = New System.Drawing.FontFamily(auxstr)
             If flx Then
@@ -274,6 +278,7 @@ Partial Class frmMap
                     End Try
                 End If
             End If
+            fontfamy.Dispose()
             lblAnimation(n).TextAlign = ContentAlignment.TopLeft
 
             lblAnimation(n).ForeColor = Color.FromArgb(NewAnimation.TextColor)
@@ -395,20 +400,24 @@ Partial Class frmMap
     Public Sub UnloadAnimation(ByVal i As Integer)
         Dim s As ucHSlider, vs As ucVSlider, rp As ucLinearColorPicker, rc As ucCircularColorPicker, fr As ucWebFrame
         Dim ModuleAdd As Byte, ModulePoint As Byte, ModuleID As Byte
+        Dim AuxAdd As Byte, AuxPoint As Byte, AuxID As Byte
 
         ' The module fields are copied out first because Animation(i) is reset below, before the
         ' polling entry is removed.
         ModuleAdd = Animation(i).ModuleAdd
         ModulePoint = Animation(i).ModulePoint
         ModuleID = Animation(i).ModuleID
+        AuxAdd = Animation(i).ModuleAddAux
+        AuxPoint = Animation(i).ModulePointAux
+        AuxID = Animation(i).ModuleIDAux
 
         ' Bar graphs (IDs 1 and 2) get no handlers, so there is nothing to detach. They go when
         ' the picture box is disposed.
-        If Animation(i).BuiltInID <> 0 Then
+        If Animation(i).BuiltInID <> 0 AndAlso pctAnimation(i).Controls.Count > 0 Then
 
             Select Case Animation(i).BuiltInID
                 Case &H3, &H6, &H7, &H10
-                    ' The control made by SetAnimation is always the only child of the picture
+                    ' When SetAnimation made a control, it is the only child of the picture
                     ' box, because its children are cleared before it is added. The cases here use
                     ' hex for the same IDs, so &H10 is 16 and &HA to &HC are 10 to 12.
                     s = DirectCast(pctAnimation(i).Controls(0), ucHSlider)
@@ -498,6 +507,21 @@ Partial Class frmMap
 
             Case &HB0
                 mdiGraphics.RemoveModuleFromPolling(2 * ModuleAdd + ModulePoint \ &H80, 7)
+
+        End Select
+
+        Select Case AuxID
+            Case &H20, &H40, &H24, &H34, &HA, &HF3, &HAF
+                mdiGraphics.RemoveModuleFromPolling(AuxAdd, 1)
+
+            Case &H70
+                mdiGraphics.RemoveModuleFromPolling(AuxAdd, 5)
+
+            Case &H80
+                mdiGraphics.RemoveModuleFromPolling(AuxAdd \ 8, 6)
+
+            Case &HB0
+                mdiGraphics.RemoveModuleFromPolling(2 * AuxAdd + AuxPoint \ &H80, 7)
 
         End Select
 
