@@ -170,6 +170,7 @@ Partial Public Class frmMap
                 .lblFileALT.Text = ""
                 .chkImage.Checked = False
                 .chkBlinkImage.Checked = False
+                .lblBuiltin.Text = ""
             End If
 
             ' mostra testo
