@@ -115,7 +115,20 @@ Public Class frmPasswordCfg
         If dlgOpen.ShowDialog() = DialogResult.OK Then
             ' Keeps the folder for the next open, for example "C:\a\syspass.mnu" gives "C:\a".
             dlgOpen.InitialDirectory = LeftStr(dlgOpen.FileName, InStrRev(dlgOpen.FileName, "\") - 1)
-            Call LoadMNUPassword(dlgOpen.FileName)
+            Dim I As Integer
+            Dim Saved(dgvItems.RowCount - 1, 1) As Object
+            For I = 0 To dgvItems.RowCount - 1
+                Saved(I, 0) = dgvItems.Item(0, I).Value
+                Saved(I, 1) = dgvItems.Item(1, I).Value
+            Next
+            If Not LoadMNUPassword(dlgOpen.FileName) Then
+                ' Puts back the rows as they were before the file was read.
+                For I = 0 To dgvItems.RowCount - 1
+                    dgvItems.Item(0, I).Value = Saved(I, 0)
+                    dgvItems.Item(1, I).Value = Saved(I, 1)
+                Next
+                MsgBox(LMsg(178), MsgBoxStyle.Critical, "BDGraph")
+            End If
         End If
     End Sub
 
