@@ -137,8 +137,8 @@ Public Class frmProperties
                 StringToByteArray(sTmp, PropertyAnimation.IconOffName)
 
                 ' Case-sensitive search for the first ImageLocation entry contained in the full
-                ' path. Unlike the On and Alt icons, the search starts one past LBound, so the
-                ' first location is never picked for the Off icon. If nothing matches, the loop
+                ' path. The search starts one past LBound: the first location is empty, and InStr
+                ' finds an empty text in any path. If nothing matches, the loop
                 ' ends with i equal to UBound(ImageLocation), and that index is stored.
                 For i = LBound(ImageLocation) + 1 To UBound(ImageLocation) - 1
                     If InStr(sClear, ImageLocation(i), CompareMethod.Binary) Then Exit For
@@ -156,8 +156,8 @@ Public Class frmProperties
 
                 StringToByteArray(sTmp, PropertyAnimation.IconOnName)
 
-                ' Same search as for the Off icon, but starting at LBound.
-                For i = LBound(ImageLocation) To UBound(ImageLocation) - 1
+                ' Same search as for the Off icon.
+                For i = LBound(ImageLocation) + 1 To UBound(ImageLocation) - 1
                     If InStr(sClear, ImageLocation(i), CompareMethod.Binary) Then Exit For
                 Next i
 
@@ -172,7 +172,7 @@ Public Class frmProperties
 
                 StringToByteArray(sTmp, PropertyAnimation.IconAltName)
 
-                For i = LBound(ImageLocation) To UBound(ImageLocation) - 1
+                For i = LBound(ImageLocation) + 1 To UBound(ImageLocation) - 1
                     If InStr(sClear, ImageLocation(i), CompareMethod.Binary) Then Exit For
                 Next i
 
