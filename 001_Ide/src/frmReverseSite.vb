@@ -207,7 +207,10 @@ Public Class frmReverseSite
         If FileIO.FileSystem.DirectoryExists(Root) Then
             Try
                 FileIO.FileSystem.DeleteDirectory(Root, FileIO.DeleteDirectoryOption.DeleteAllContents)
-            Catch
+            Catch ex As Exception
+                Cursor = Cursors.Default
+                MsgBox(ex.Message, vbCritical, "BDGraph")
+                Exit Sub
             End Try
         End If
         If Not FileIO.FileSystem.DirectoryExists(Root) Then
@@ -216,6 +219,7 @@ Public Class frmReverseSite
         tmpPath = Root & "\Webs"
         fFile = FreeFile()
         FileOpen(fFile, fName, OpenMode.Binary, OpenAccess.Read)
+        Try
 
         tmpName = ""
         Pos(0) = 0
@@ -265,7 +269,12 @@ Public Class frmReverseSite
                         Dim compressStream As New GZipStream(mStream, CompressionMode.Decompress)
 
                         ReDim Preserve byteTmp(FATRecord(I).UnzippedFileLen)
-                        tot = compressStream.Read(byteTmp, 0, FATRecord(I).UnzippedFileLen)
+                        tot = 0
+                        Dim n As Integer
+                        Do
+                            n = compressStream.Read(byteTmp, tot, FATRecord(I).UnzippedFileLen - tot)
+                            tot = tot + n
+                        Loop While n > 0 AndAlso tot < FATRecord(I).UnzippedFileLen
                         ReDim Preserve byteTmp(tot - 1)
                     End If
                     FilePut(iFile, byteTmp)
@@ -273,7 +282,12 @@ Public Class frmReverseSite
                 End If
             End If
         Next I
-        FileClose(fFile)
+        Catch
+            Cursor = Cursors.Default
+            Throw
+        Finally
+            FileClose(fFile)
+        End Try
 
         tmpPath = Root & "\Bin"
         FileIO.FileSystem.CopyFile(fName, tmpPath & "\" & RightStr(fName, Len(fName) - InStrRev(fName, "\")))
