@@ -206,7 +206,7 @@ Public Class ExportTests
 
     ''' <summary>
     ''' The tree of a small project: index links its pages, a missing page is red, a page linked
-    ''' twice is blue the second time; an unlinked map is listed unused and Delete removes it.
+    ''' twice, or linked back to from below, is blue the second time; an unlinked map is listed unused and Delete removes it.
     ''' </summary>
     <Test()> _
     Public Sub ProjectTreeLinksIndexToItsPages()
@@ -232,6 +232,15 @@ Public Class ExportTests
         End Using
         Assert.IsFalse(Exists("Maps\old.bdm"))
         Assert.IsTrue(Exists("Maps\popup.bdm"))
+
+        NewMap("popup.bdm", "back.png", El(96, 0, 0, 0, 2, "cellar", text:="Cellar")).Dispose()
+        NewMap("cellar.bdm", "back.png", El(96, 0, 0, 0, 2, "room", text:="Room")).Dispose()
+        Using tree As New frmTree
+            tree.Show()
+            SetField(tree, "RootDir", Root & "\Maps\")
+            Run(tree, "btnBuildTree_Click", Nothing, EventArgs.Empty)
+            Assert.AreEqual(Drawing.Color.Blue, tree.treProject.Nodes(0).Nodes(0).Nodes(0).Nodes(0).Nodes(0).ForeColor, "room, linked back from below, is a repeat")
+        End Using
     End Sub
 
     ''' <summary>

@@ -429,9 +429,12 @@ Public Class frmTree
             Else
                 ' A map already shown by another black node is marked as a repeat (blue, STOP) and
                 ' not scanned again. This keeps each map expanded once and stops cycles. A ROTATE
-                ' icon is kept so rotation links stay recognisable.
+                ' icon is kept so rotation links stay recognisable. A direct child of the root counts
+                ' when it comes before the one that holds this node, or is that one: those are scanned.
+                Dim tmp As String
                 For i = 0 To treProject.Nodes(0).Nodes.Count - 1
-                    If FindNode(treProject.Nodes(0).Nodes(i), StartName, ThisNode) Then
+                    tmp = treProject.Nodes(0).Nodes(i).Text
+                    If FindNode(treProject.Nodes(0).Nodes(i), StartName, ThisNode) Or (UCase$(RightStr(tmp, Len(tmp) - InStrRev(tmp, "\"))) = UCase$(StartName) And treProject.Nodes(0).Nodes(i).ForeColor = Color.Black AndAlso treProject.Nodes(0).Nodes(i) IsNot ThisNode) Then
                         ThisNode.ForeColor = Color.Blue
                         If ThisNode.ImageKey <> "ROTATE" Then
                             ThisNode.ImageKey = "STOP"
@@ -439,6 +442,7 @@ Public Class frmTree
                         End If
                         Exit Sub
                     End If
+                    If (ThisNode.FullPath & "\").StartsWith(treProject.Nodes(0).Nodes(i).FullPath & "\") Then Exit For
                 Next i
                 ' IF THE NODE NOT EXIST!
                 found = ScanMAPFile(fName, ThisNode)
