@@ -51,6 +51,12 @@ Public Class frmWaitImage
         If optDisable.Checked Then
             UseWaitImage = False
         ElseIf optWaitImage.Checked Then
+            ' With no picture chosen yet, ask for one again and keep the dialog open if none is picked.
+            If WaitImage = "" Then btnBrowse_Click(Nothing, Nothing)
+            If WaitImage = "" Then
+                Me.DialogResult = Windows.Forms.DialogResult.None
+                Exit Sub
+            End If
             UseWaitImage = True
         ElseIf optNullImage.Checked Then
             UseWaitImage = True
