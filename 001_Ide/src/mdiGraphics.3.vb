@@ -78,10 +78,10 @@ Partial Public Class mdiGraphics
 
         Dim aMap As frmMap
 
-        ' Targets 0 and 3 share one layout and differ only in the lines below. Target 1 has its
+        ' Targets 0, 2 and 3 share one layout and differ only in the lines below. Target 1 has its
         ' own layout. Any other value changes no menu, button or background and only reaches
         ' GetFont.
-        If ProjectTarget = 0 Or ProjectTarget = 3 Then
+        If ProjectTarget = 0 Or ProjectTarget = 2 Or ProjectTarget = 3 Then
 
             If ProjectTarget = 0 Then
                 sbProject.Text = "WEBS/DFWEB"
