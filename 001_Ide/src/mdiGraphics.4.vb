@@ -186,6 +186,7 @@ Notfound:
                         EventItem(Count).ModuleID = 112
                     Case "ZI"
                         p1 = VB.InStr(p1 + 1, MapData, "</")
+                        If p1 = 0 Then Exit Do
                         GoTo NextItem
                     Case Else
                         GoTo NextItem
@@ -235,6 +236,7 @@ Notfound:
                 p1 = p2
 
                 Count += 1
+                If Count >= 64 Then Exit Do
 NextItem:
             Loop
         Else
