@@ -490,6 +490,8 @@ CloseDialog:
             tsbFontSize.SelectedIndex = 1
         End If
 
+        fnt.Dispose()
+
     End Sub
 
     ''' <summary>
