@@ -754,7 +754,7 @@ Partial Public Class mdiGraphics
 
         ' This also runs after the empty Catch, so an exception inside the scan still releases the
         ' driver.
-        DXPDriver.clsDriver.Locked = Lock
+        If DXPDriver.clsDriver.Locked = Me.Handle Then DXPDriver.clsDriver.Locked = Lock
     End Sub
 
 #End Region
