@@ -920,8 +920,9 @@ Module modCommon
   If File.Exists(file1) = False Then Return False
   If File.Exists(file2) = False Then Return False
 
+  Dim fs1 As FileStream = Nothing
+  Dim fs2 As FileStream = Nothing
   Try
-   Dim fs1, fs2 As FileStream
    ' Equal lengths make both streams reach -1 on the same read. The loop therefore ends at the
    ' first differing byte or at the end of both.
    fs1 = New FileStream(file1, FileMode.Open, FileAccess.Read)
@@ -956,9 +957,12 @@ Module modCommon
 
   Catch
    ' Do nothing
+  Finally
+   If fs1 IsNot Nothing Then fs1.Close()
+   If fs2 IsNot Nothing Then fs2.Close()
   End Try
 
-  Return True
+  Return False
  End Function
 
 #End Region
