@@ -235,7 +235,7 @@ Partial Module modHTML
                 Else
                     SetReferenceAux = ""
                 End If
-            Case &HF3 : If Animation(i).ModulePoint = 1 Then SetReferenceAux = "AOa" & Format(Animation(i).ModuleAdd) & "c" & Format(Animation(i).ModuleChannel) & "p1" Else SetReferenceAux = "DOa" & Format(Animation(i).ModuleAdd) & "c1p8"
+            Case &HF3 : If Animation(i).ModulePointAux = 1 Then SetReferenceAux = "AOa" & Format(Animation(i).ModuleAddAux) & "c" & Format(Animation(i).ModuleChannelAux) & "p1" Else SetReferenceAux = "DOa" & Format(Animation(i).ModuleAddAux) & "c1p8"
             Case &H60 : SetReferenceAux = GetDescription(Animation(i))
             Case &H90 : SetReferenceAux = LMsg(73) & Format(Animation(i).ModuleAdd)
             Case Else : SetReferenceAux = ""
