@@ -267,6 +267,7 @@ ANALOG_OUT:
                If (Animation(i).Command = 5 Or Animation(i).Command = 6 Or Animation(i).Command = 7 Or Animation(i).Command = 8 Or Animation(i).Command = 9) Then
                   GoTo ANALOG_OUT
                End If
+               GoTo CONTINUE_STEP
             Case 243
                If (Animation(i).ModulePoint = 1) Then
                   value = "AOa" & Format$(Animation(i).ModuleAdd) & "c" & Format$(Animation(i).ModuleChannel) & "p1"
