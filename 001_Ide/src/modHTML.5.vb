@@ -146,6 +146,7 @@ Partial Module modHTML
         SetPHPLine = id
         For i = 0 To n - 1
             If (Animation(i).BuiltInFlag And 2) Then
+                mask = Animation(i).MaskAux
                 Select Case Animation(i).ModuleIDAux
                     Case 128
                         Tempo = "RAa" & Format(16 * Animation(i).ModuleAddAux + Animation(i).ModulePointAux) & "c1p1"
