@@ -132,11 +132,11 @@ Partial Module modHTML
 
                                 chID = "RAa" & Format(16 * Animation(channelID).ModuleAdd + Animation(channelID).ModulePoint + 1, "") & "c1p1"
                                 xmlLine = SetXMLLine(chID, channelID)
-                                buffXML = buffXML & "<" & xmlLine & ">" & "~RA(" & Format(16 * Animation(channelID).ModuleAdd + Animation(channelID).ModulePoint + 1, "") & ",1,1)~" & "</" & xmlLine & ">" & vbCrLf
+                                If (xmlLine <> "") Then buffXML = buffXML & "<" & xmlLine & ">" & "~RA(" & Format(16 * Animation(channelID).ModuleAdd + Animation(channelID).ModulePoint + 1, "") & ",1,1)~" & "</" & xmlLine & ">" & vbCrLf
 
                                 chID = "RAa" & Format(16 * Animation(channelID).ModuleAdd + Animation(channelID).ModulePoint + 2, "") & "c1p1"
                                 xmlLine = SetXMLLine(chID, channelID)
-                                buffXML = buffXML & "<" & xmlLine & ">" & "~RA(" & Format(16 * Animation(channelID).ModuleAdd + Animation(channelID).ModulePoint + 2, "") & ",1,1)~" & "</" & xmlLine & ">" & vbCrLf
+                                If (xmlLine <> "") Then buffXML = buffXML & "<" & xmlLine & ">" & "~RA(" & Format(16 * Animation(channelID).ModuleAdd + Animation(channelID).ModulePoint + 2, "") & ",1,1)~" & "</" & xmlLine & ">" & vbCrLf
 
                             End If
                         End If
@@ -154,11 +154,11 @@ Partial Module modHTML
 
                                 chID = "MWa" & Format(256 * Animation(channelID).ModuleAdd + Animation(channelID).ModulePoint + 1, "") & "c1p1"
                                 xmlLine = SetXMLLine(chID, channelID)
-                                buffXML = buffXML & "<" & xmlLine & ">" & "~MW(" & Format(256 * Animation(channelID).ModuleAdd + Animation(channelID).ModulePoint + 1, "") & ",1,1)~" & "</" & xmlLine & ">" & vbCrLf
+                                If (xmlLine <> "") Then buffXML = buffXML & "<" & xmlLine & ">" & "~MW(" & Format(256 * Animation(channelID).ModuleAdd + Animation(channelID).ModulePoint + 1, "") & ",1,1)~" & "</" & xmlLine & ">" & vbCrLf
 
                                 chID = "MWa" & Format(256 * Animation(channelID).ModuleAdd + Animation(channelID).ModulePoint + 2, "") & "c1p1"
                                 xmlLine = SetXMLLine(chID, channelID)
-                                buffXML = buffXML & "<" & xmlLine & ">" & "~MW(" & Format(256 * Animation(channelID).ModuleAdd + Animation(channelID).ModulePoint + 2, "") & ",1,1)~" & "</" & xmlLine & ">" & vbCrLf
+                                If (xmlLine <> "") Then buffXML = buffXML & "<" & xmlLine & ">" & "~MW(" & Format(256 * Animation(channelID).ModuleAdd + Animation(channelID).ModulePoint + 2, "") & ",1,1)~" & "</" & xmlLine & ">" & vbCrLf
 
                             End If
                         End If
