@@ -86,6 +86,7 @@ Partial Module modHTML
 
 		If System.IO.File.Exists(fName) Then
 			FileOpen(fnum, fName, OpenMode.Binary, OpenAccess.Read)
+			Try
 			For iCount = 0 To UBound(ByteBuffer)
 				FileGet(fnum, ByteBuffer(iCount))
 			Next iCount
@@ -101,8 +102,13 @@ Partial Module modHTML
 			End If
 			pPopupW = pic.Image.Width
 			pPopupH = pic.Image.Height
-			FileClose(fnum)
+			Finally
+				FileClose(fnum)
+				If pic.Image IsNot Nothing AndAlso pic.Image IsNot pBack.Image Then pic.Image.Dispose()
+				pic.Dispose()
+			End Try
 		Else 'file does not exist
+			pic.Dispose()
 			' A missing .bdm gives a 0 x 0 popup, and those zeros go straight into the link's
 			' width and height.
 			pPopupW = 0
