@@ -237,7 +237,7 @@ Module modLanguage
 
         ' Encoding.Default is the system ANSI code page, so language files must be saved in that
         ' encoding.
-        Dim objReader As New StreamReader(FileName, Encoding.Default)
+        Using objReader As New StreamReader(FileName, Encoding.Default)
 
         ' With no form, the global [LMsg] message section is loaded instead of a form section.
         If f Is Nothing Then
@@ -396,6 +396,7 @@ Loop3:
                 Loop Until Riga Is Nothing
             End If
         Loop Until Riga Is Nothing
+        End Using
 
     End Sub
 
@@ -509,7 +510,7 @@ Loop3:
             For Each i In c.Items
                 stmp = stmp & i.Name & ".Text=""""" & Chr(13) & Chr(10)
                 ' Aggiorno anche i sotto elementi del menu
-                For c1 = 0 To c.Items.Count - 1
+                For c1 = c.Items.IndexOf(i) To c.Items.IndexOf(i)
                     If TypeOf c.Items(c1) Is ToolStripMenuItem Then
                         ToolStripMenuItems = c.Items.Item(c1)
                         ' Si tratta di un menu
