@@ -307,7 +307,8 @@ Partial Module modMNU
                         nX = Animation(i).TextX0 + CInt(nFontSize / 3)
                         nY = Animation(i).TextY0 - CInt(nFontSize / 3)
                         sText = modPublic.ByteArrayToString(Animation(i).IconOffText)
-                        sResult = sResult & vbCrLf & "TEXT(" & title & "Txt" & Format(i, "") & "s,""" & sText & """," & SetTEXTStyle(i, Nothing) & "); "
+                        sResult = sResult & vbCrLf & "    POSN(" & Format(nX, "") & "," & Format(nY, "") & "); "
+                        sResult = sResult & "TEXT(" & title & "Txt" & Format(i, "") & "s,""" & sText & """," & SetTEXTStyle(i, Nothing) & "); "
                     End If
 
                 Case 5
