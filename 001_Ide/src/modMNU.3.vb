@@ -61,12 +61,12 @@ Partial Module modMNU
                     ss = "VAR(fVal" & title & ",0,FLT4);" & vbNewLine
 
                     '-- Only one
-                    If InStr(szBuf, ss) = 0 Then
+                    If InStr(szBuf, "VAR(iVal" & title & ",0,U16);" & vbNewLine) = 0 Then
 
-                        ' The four-line group depends on fVal alone: if fVal is already present,
-                        ' none of the four lines is added.
+                        ' The four-line group depends on iVal alone; fVal is added only if
+                        ' not already present.
                         szBuf &= "VAR(iVal" & title & ",0,U16);" & vbNewLine
-                        szBuf &= ss
+                        If InStr(szBuf, ss) = 0 Then szBuf &= ss
                         szBuf &= "VAR(fValA" & title & ",0,FLT4);" & vbNewLine
                         szBuf &= "VAR(fValB" & title & ",0,FLT4);" & vbNewLine
 
