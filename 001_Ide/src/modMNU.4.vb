@@ -581,6 +581,8 @@ calcCells:
 
                         Case Else
 
+                            SetFUNC = SetFUNC & "FUNC(" & title & "OVar" & Format(Animation(i).ModuleAdd) & "_" & Format(i) & ") {" & vbCrLf
+
                             GoTo nextID
 
                     End Select
