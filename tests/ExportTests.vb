@@ -178,7 +178,9 @@ Public Class ExportTests
         Dim txt As t_ANIMATION = El(80, 0, 0, 0, 2, "", text:="Hello")
         StringToByteArray("Verdana", txt.TextFontName)
         txt.TextFontSize = 14
-        Dim map As frmMap = NewMap("index.bdm", "homebg.png", El(32, 3, 2, 1, 1, "Light", "lampoff.png", "lampon.png"), txt)
+        Dim temp As t_ANIMATION = El(48, 5, 1, 0, 2, "", text:="In <> C")
+        StringToByteArray("Out <> C", temp.IconOnText) : temp.Decimals = 1
+        Dim map As frmMap = NewMap("index.bdm", "homebg.png", El(32, 3, 2, 1, 1, "Light", "lampoff.png", "lampon.png"), txt, temp)
         map.SaveMNUFile(Root & "\DFTouch2\index.mnu")
         map.Dispose()
 
@@ -186,6 +188,7 @@ Public Class ExportTests
         StringAssert.Contains("IMG(indexImg0,lampoff,styI); KEY(indexKey0D,indexFnc0D,32,32,styTD);", page)
         StringAssert.Contains("RUN(Toggle);", page)
         StringAssert.Contains("TEXT(indexTxt1,""Hello"",styT", page)
+        StringAssert.Contains("""Out "",%f1%fVal", page)
         StringAssert.Contains("LIB(lampon,""NAND/lampon.bmp?back=\\FF00FF"");", Read("DFTouch2\usrimage.mnu"))
         StringAssert.Contains("INC(""NAND/index.mnu"");", Read("DFTouch2\usrpages.mnu"))
         StringAssert.Contains("STYLE(styT", Read("DFTouch2\usrstyle.mnu"))

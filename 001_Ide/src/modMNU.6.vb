@@ -339,14 +339,16 @@ NextVarRepeated:
                                     If IconOffName <> IconOnName Then
                                         If Decimals > 0 Then
                                             If Digits <> 0 Then
-                                                End_Renamed = End_Renamed & "    IF(fVal" & title & " < 0.0 ? [CALC(fVal" & title & ",0.0,fVal" & title & ",""-""); LOAD(iVal" & title & ",1);] : [LOAD(iVal" & title & ",0);]);" & vbCrLf
+                                                If InStr(IconOffName, "<>") = 0 Then
+                                                    End_Renamed = End_Renamed & "    IF(fVal" & title & " < 0.0 ? [CALC(fVal" & title & ",0.0,fVal" & title & ",""-""); LOAD(iVal" & title & ",1);] : [LOAD(iVal" & title & ",0);]);" & vbCrLf
+                                                End If
                                                 End_Renamed = End_Renamed & "    LOAD(txtOn" & title & ",""" & StrDup(Digits, "0") & """,%f" & Format(Decimals, "") & "%fVal" & title & ");" & vbCrLf
                                                 End_Renamed = End_Renamed & "    CALC(sVal" & title & ",txtOn" & title & ",0,""LEN"");" & vbCrLf
                                                 End_Renamed = End_Renamed & "    CALC(sVal" & title & ",sVal" & title & "," & Format(Digits + Decimals + 1, "") & ",""-"");" & vbCrLf
                                                 End_Renamed = End_Renamed & "    CALC(txtOff" & title & ",txtOn" & title & ",sVal" & title & ",""DEL"");" & vbCrLf
                                                 End_Renamed = End_Renamed & "    IF(iVal" & title & " == 0 ? [LOAD(txtOn" & title & ",""" & LeftStr(IconOnName, (InStr(IconOnName, "<>") - 1)) & """,txtOff" & title & ",""" & RightStr(IconOnName, (Len(IconOnName) - InStr(IconOnName, "<>") - 1)) & """);] : [LOAD(txtOn" & title & ",""" & LeftStr(IconOnName, (InStr(IconOnName, "<>") - 1)) & "-"",txtOff" & title & ",""" & RightStr(IconOnName, (Len(IconOnName) - InStr(IconOnName, "<>") - 1)) & """);] );" & vbCrLf
                                             Else
-                                                End_Renamed = End_Renamed & "    LOAD(txtOn" & title & ",""" & LeftStr(IconOnName, (InStr(IconOnName, "<>") - 1)) & """,%f" & Format(Decimals, "") & "%,fVal" & title & ",""" & RightStr(IconOnName, (Len(IconOnName) - InStr(IconOnName, "<>") - 1)) & """);" & vbCrLf
+                                                End_Renamed = End_Renamed & "    LOAD(txtOn" & title & ",""" & LeftStr(IconOnName, (InStr(IconOnName, "<>") - 1)) & """,%f" & Format(Decimals, "") & "%fVal" & title & ",""" & RightStr(IconOnName, (Len(IconOnName) - InStr(IconOnName, "<>") - 1)) & """);" & vbCrLf
                                             End If
                                         Else
                                             If Digits <> 0 Then
@@ -444,7 +446,7 @@ NextVarRepeated:
                                                     End_Renamed = End_Renamed & "    CALC(txtOff" & title & ",txtOn" & title & ",sVal" & title & ",""DEL"");" & vbCrLf
                                                     End_Renamed = End_Renamed & "    IF(iVal" & title & " == 0 ? [LOAD(txtOn" & title & ",""" & LeftStr(IconOnName, (InStr(IconOnName, "<>") - 1)) & """,txtOff" & title & ",""" & RightStr(IconOnName, (Len(IconOnName) - InStr(IconOnName, "<>") - 1)) & """);] : [LOAD(txtOn" & title & ",""" & LeftStr(IconOnName, (InStr(IconOnName, "<>") - 1)) & "-"",txtOff" & title & ",""" & RightStr(IconOnName, (Len(IconOnName) - InStr(IconOnName, "<>") - 1)) & """);] );" & vbCrLf
                                                 Else
-                                                    End_Renamed = End_Renamed & "    LOAD(txtOn" & title & ",""" & LeftStr(IconOnName, (InStr(IconOnName, "<>") - 1)) & """,%f" & Format(Decimals, "") & "%,fVal" & title & ",""" & RightStr(IconOnName, (Len(IconOnName) - InStr(IconOnName, "<>") - 1)) & """);" & vbCrLf
+                                                    End_Renamed = End_Renamed & "    LOAD(txtOn" & title & ",""" & LeftStr(IconOnName, (InStr(IconOnName, "<>") - 1)) & """,%f" & Format(Decimals, "") & "%fVal" & title & ",""" & RightStr(IconOnName, (Len(IconOnName) - InStr(IconOnName, "<>") - 1)) & """);" & vbCrLf
                                                 End If
                                             Else
                                                 If Digits <> 0 Then
