@@ -170,7 +170,7 @@ Public Class ExportTests
 
     ''' <summary>
     ''' The panel page of a map, its pictures as .bmp and the three user files; the text font is
-    ''' forced to Arial at a panel size, with the two messages.
+    ''' forced to Arial at a panel size, with the two messages. A picture's older LIB line is replaced.
     ''' </summary>
     <Test()> _
     Public Sub PanelPageAndItsFiles()
@@ -181,6 +181,7 @@ Public Class ExportTests
         Dim temp As t_ANIMATION = El(48, 5, 1, 0, 2, "", text:="In <> C")
         StringToByteArray("Out <> C", temp.IconOnText) : temp.Decimals = 1
         Dim map As frmMap = NewMap("index.bdm", "homebg.png", El(32, 3, 2, 1, 1, "Light", "lampoff.png", "lampon.png"), txt, temp)
+        IO.File.WriteAllText((Root & "\DFTouch2\usrimage.mnu").Replace("\", "/"), "LIB(lampon,""NAND/lampon.png"");" & vbCrLf)
         map.SaveMNUFile(Root & "\DFTouch2\index.mnu")
         map.Dispose()
 
@@ -190,6 +191,7 @@ Public Class ExportTests
         StringAssert.Contains("TEXT(indexTxt1,""Hello"",styT", page)
         StringAssert.Contains("""Out "",%f1%fVal", page)
         StringAssert.Contains("LIB(lampon,""NAND/lampon.bmp?back=\\FF00FF"");", Read("DFTouch2\usrimage.mnu"))
+        StringAssert.DoesNotContain("lampon.png", Read("DFTouch2\usrimage.mnu"))
         StringAssert.Contains("INC(""NAND/index.mnu"");", Read("DFTouch2\usrpages.mnu"))
         StringAssert.Contains("STYLE(styT", Read("DFTouch2\usrstyle.mnu"))
         Assert.IsTrue(Exists("DFTouch2\lampoff.bmp") And Exists("DFTouch2\homebg.bmp"))

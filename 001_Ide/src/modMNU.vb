@@ -289,7 +289,7 @@ Partial Module modMNU
                     ' always ends in .bmp, whatever the source extension.
                     oldImage = newImage & ",""" & MEM & "/" & newImage & ".bmp?back=\\FF00FF"""
                     If InStr(saveStr, oldImage) = 0 Then
-                        p = InStr(saveStr, "LIB(" & newImage & ", ")
+                        p = InStr(saveStr, "LIB(" & newImage & ",")
                         If p <> 0 Then
                             remText = Mid(saveStr, p, InStr(p, saveStr, vbCrLf) - p + 2)
                             saveStr = saveStr.Replace(remText, "")
@@ -309,7 +309,7 @@ Partial Module modMNU
                     newImage = LeftStr(ByteArrayToString(Animation(i).IconOnName), InStrRev(ByteArrayToString(Animation(i).IconOnName), ".") - 1)
                     oldImage = newImage & ",""" & MEM & "/" & newImage & ".bmp?back=\\FF00FF"""
                     If InStr(saveStr, oldImage) = 0 Then
-                        p = InStr(saveStr, "LIB(" & newImage & ", ")
+                        p = InStr(saveStr, "LIB(" & newImage & ",")
                         If p <> 0 Then
                             remText = Mid(saveStr, p, InStr(p, saveStr, vbCrLf) - p + 2)
                             saveStr = saveStr.Replace(remText, "")
@@ -329,7 +329,7 @@ Partial Module modMNU
                     newImage = LeftStr(ByteArrayToString(Animation(i).IconAltName), InStrRev(ByteArrayToString(Animation(i).IconAltName), ".") - 1)
                     oldImage = newImage & ",""" & MEM & "/" & newImage & ".bmp?back=\\FF00FF"""
                     If InStr(saveStr, oldImage) = 0 Then
-                        p = InStr(saveStr, "LIB(" & newImage & ", ")
+                        p = InStr(saveStr, "LIB(" & newImage & ",")
                         If p <> 0 Then
                             remText = Mid(saveStr, p, InStr(p, saveStr, vbCrLf) - p + 2)
                             saveStr = saveStr.Replace(remText, "")
