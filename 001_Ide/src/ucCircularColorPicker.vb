@@ -18,10 +18,11 @@ Public Class ucCircularColorPicker
     Default Public ReadOnly Property GetPixel(ByVal x As Integer, ByVal y As Integer) As Color
         Get
             If x > 0 And x < pctColorPicker.Width And y > 0 And y < pctColorPicker.Height Then
-                Dim bm As Bitmap = New Bitmap(pctColorPicker.Image)
-                ' Dividing by the scale maps a control point back to an unscaled pixel, e.g. scale
-                ' 2 turns (300, 100) into (150, 50). This assumes the image is W by H.
-                MyColor = bm.GetPixel(x / Myscale, y / Myscale)
+                Using bm As Bitmap = New Bitmap(pctColorPicker.Image)
+                    ' Dividing by the scale maps a control point back to an unscaled pixel, e.g. scale
+                    ' 2 turns (300, 100) into (150, 50). This assumes the image is W by H.
+                    MyColor = bm.GetPixel(CInt(Math.Floor(x / Myscale)), CInt(Math.Floor(y / Myscale)))
+                End Using
                 lblColorPicker.Text = Format(Red, "") + "," + Format(Green, "") + "," + Format(Blue, "")
                 lblColorPicker.BackColor = MyColor
             End If
