@@ -20,10 +20,11 @@ Public Class ucLinearColorPicker
             ' unchanged.
             If x > 0 And x < (pctColorPicker.Width) And y > 0 And y < pctColorPicker.Height Then
                 ' A new Bitmap copy of the image is made on every read.
-                Dim bmp As New Bitmap(pctColorPicker.Image)
-                ' Dividing by the scale maps a point on the stretched picture back to image
-                ' pixels, e.g. 200 at scale 2 reads pixel 100.
-                MyColor = bmp.GetPixel(x / Myscale, y / Myscale)
+                Using bmp As New Bitmap(pctColorPicker.Image)
+                    ' Dividing by the scale maps a point on the stretched picture back to image
+                    ' pixels, e.g. 200 at scale 2 reads pixel 100.
+                    MyColor = bmp.GetPixel(CInt(Math.Floor(x / Myscale)), CInt(Math.Floor(y / Myscale)))
+                End Using
                 ' The label shows the values as "R,G,B" and takes the picked colour as its
                 ' background.
                 lblColorPicker.Text = Format(Red, "") & "," & Format(Green, "") & "," & Format(Blue, "")
