@@ -10,9 +10,9 @@ Module modAPI
     ''' </summary>
     Public Const WM_SETREDRAW As Integer = &HB
     Public Const WM_USER As Integer = &H400I
-    Public Const EM_GETMODIFY As Integer = WM_USER + 8
-    Public Const EM_SETMODIFY As Integer = WM_USER + 9
-    Public Const EM_CANUNDO As Integer = WM_USER + 54
+    Public Const EM_GETMODIFY As Integer = &HB8
+    Public Const EM_SETMODIFY As Integer = &HB9
+    Public Const EM_CANUNDO As Integer = &HC6
     Public Const EM_GETUNDONAME As Integer = WM_USER + 86
     Public Const EM_GETREDONAME As Integer = WM_USER + 87
 
