@@ -886,8 +886,8 @@ Module modCommon
 
         ' "DFCK3" is tested before "DFCK", and "DFCC2" before "DFCC".
         If InStr(s, sDFCK3) Then Return ID_DFCK3
-        If InStr(s, sDFCC2) Then Return ID_DFCC2I
         If InStr(s, "DFCC2+O") Then Return ID_DFCC2O
+        If InStr(s, sDFCC2) Then Return ID_DFCC2I
         If InStr(s, sDFCK) Then Return ID_DFCK
         If InStr(s, sDFCC) Then Return ID_DFCC
         If InStr(s, sDFART) Then Return ID_DFART
