@@ -774,7 +774,7 @@ Module modDriver
             TxBuffer(5) = DXPQueue(RdPointer).BusFrame.DataL
             TxBuffer(6) = DXPTxChecksum(5)
             clsDriver.TX(7) ' TX(Length needed 7 Bytes (6 to Checksum)
-            Return 0
+            Return 7 ' DXP Data Frame (one is the DXP Code)
         End If
 
     End Function
