@@ -2,7 +2,7 @@ Public Class frmEvent
     Inherits System.Windows.Forms.Form
 
     Private Sub btnBrowseDestination_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBrowseDestination.Click
-        If ProjectTarget = TargetEnum.LibraryBDRMC30 Or ProjectTarget = TargetEnum.LibraryBDRMC308 Then
+        If ProjectTarget = Target.WEBS Or ProjectTarget = Target.DFCP4 Then
             If dlgOpen.InitialDirectory = "" Then dlgOpen.InitialDirectory = ChangeDir(GetProjectDir(UserMAPDir), "\Maps", "\Webs") 'wizard default folder
             dlgOpen.Filter = LMsg(4)
             dlgOpen.FilterIndex = 1
@@ -101,7 +101,7 @@ Public Class frmEvent
     End Sub
 
     Private Sub btnHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHelp.Click
-        If ProjectTarget = TargetEnum.LibraryBDRMC30 Or ProjectTarget = TargetEnum.LibraryBDRMC308 Then
+        If ProjectTarget = Target.WEBS Or ProjectTarget = Target.DFCP4 Then
             ShowHelp("ConfigurazioneEventi.html")
         Else
             ShowHelp("ConfigurazioneEventiDFTouch2.html")
@@ -136,7 +136,7 @@ Public Class frmEvent
 
     Private Sub frmEvent_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Audio is offered only for the library targets.
-        If ProjectTarget = TargetEnum.LibraryBDRMC30 Or ProjectTarget = TargetEnum.LibraryBDRMC308 Then
+        If ProjectTarget = Target.WEBS Or ProjectTarget = Target.DFCP4 Then
             lblAudio.Visible = True
             txtAudio.Visible = True
             btnBrowseAudio.Visible = True

@@ -41,7 +41,7 @@ Partial Public Class frmIconCfg
         ' Only the outermost call, on the form itself, loads the flag bits. Nested calls for child
         ' containers stop after the channel and WYSIWYG settings above.
         If o Is Me Then
-            If ProjectTarget = IdeProjectType.Railroad Or ProjectTarget = IdeProjectType.SigHouse Then
+            If ProjectTarget = Target.WEBS Or ProjectTarget = Target.DFCP4 Then
                 grpMaster.Enabled = True
                 grpAccess.Visible = False
                 grpVisibleUsers.Visible = True

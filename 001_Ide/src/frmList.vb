@@ -14,7 +14,7 @@ Public Class frmList
 
     ' Modifica 1.1.0: Loads the correct Help
     Private Sub btnHelp_Click(sender As Object, e As EventArgs) Handles btnHelp.Click
-        If ProjectTarget = modPublic.PlcTarget.ICP4XX Or ProjectTarget = modPublic.PlcTarget.ICP6125 Then
+        If ProjectTarget = modPublic.Target.WEBS Or ProjectTarget = modPublic.Target.DFCP4 Then
             ShowHelp("ListaAnimazioni.html")
         Else
             ShowHelp("ListaAnimazioniDFTouch2.html")

@@ -74,14 +74,14 @@ Partial Public Class frmMap
                     If FileIO.FileSystem.FileExists(Path) Then
                         Icon = New Bitmap(PictureFile(Path))
                         ' Magenta is made transparent only for the MAP target.
-                        If ProjectTarget = eProjectTarget.MAP Then Icon.MakeTransparent(Color.Magenta)
+                        If ProjectTarget = Target.DFTOUCH2 Then Icon.MakeTransparent(Color.Magenta)
                         .pctOFF.Image = Icon
                     Else
                         Path = ByteArrayToString(NewAnimation.IconOffName)
                         Path = My.Application.Info.DirectoryPath & ImageLocation(NewAnimation.IconOffPtr) & Path
                         If FileIO.FileSystem.FileExists(Path) Then
                             Icon = New Bitmap(PictureFile(Path))
-                            If ProjectTarget = eProjectTarget.MAP Then Icon.MakeTransparent(Color.Magenta)
+                            If ProjectTarget = Target.DFTOUCH2 Then Icon.MakeTransparent(Color.Magenta)
                             .pctOFF.Image = Icon
                         Else
                             .pctOFF.Image = .pctOFF.ErrorImage
@@ -100,14 +100,14 @@ Partial Public Class frmMap
                     Path = GetProjectDir(FilePathName) & ImageLocation(eFolderName.ButtonFolderName) & Path
                     If FileIO.FileSystem.FileExists(Path) Then
                         Icon = New Bitmap(PictureFile(Path))
-                        If ProjectTarget = eProjectTarget.MAP Then Icon.MakeTransparent(Color.Magenta)
+                        If ProjectTarget = Target.DFTOUCH2 Then Icon.MakeTransparent(Color.Magenta)
                         .pctON.Image = Icon
                     Else
                         Path = ByteArrayToString(NewAnimation.IconOnName)
                         Path = My.Application.Info.DirectoryPath & ImageLocation(NewAnimation.IconOnPtr) & Path
                         If FileIO.FileSystem.FileExists(Path) Then
                             Icon = New Bitmap(PictureFile(Path))
-                            If ProjectTarget = eProjectTarget.MAP Then Icon.MakeTransparent(Color.Magenta)
+                            If ProjectTarget = Target.DFTOUCH2 Then Icon.MakeTransparent(Color.Magenta)
                             .pctON.Image = Icon
                         Else
                             .pctON.Image = .pctON.ErrorImage
@@ -124,14 +124,14 @@ Partial Public Class frmMap
                     Path = GetProjectDir(FilePathName) & ImageLocation(eFolderName.ButtonFolderName) & Path
                     If FileIO.FileSystem.FileExists(Path) Then
                         Icon = New Bitmap(PictureFile(Path))
-                        If ProjectTarget = eProjectTarget.MAP Then Icon.MakeTransparent(Color.Magenta)
+                        If ProjectTarget = Target.DFTOUCH2 Then Icon.MakeTransparent(Color.Magenta)
                         .pctALT.Image = Icon
                     Else
                         Path = ByteArrayToString(NewAnimation.IconAltName)
                         Path = My.Application.Info.DirectoryPath & ImageLocation(NewAnimation.IconAltPtr) & Path
                         If FileIO.FileSystem.FileExists(Path) Then
                             Icon = New Bitmap(PictureFile(Path))
-                            If ProjectTarget = eProjectTarget.MAP Then Icon.MakeTransparent(Color.Magenta)
+                            If ProjectTarget = Target.DFTOUCH2 Then Icon.MakeTransparent(Color.Magenta)
                             .pctALT.Image = Icon
                         Else
                             .pctALT.Image = .pctALT.ErrorImage

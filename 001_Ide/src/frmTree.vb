@@ -35,7 +35,7 @@ Public Class frmTree
     ''' folders.
     ''' </summary>
     Private Sub SetSubDir()
-        If ProjectTarget = Target.TOUCHWEB Or ProjectTarget = Target.HTML Then
+        If ProjectTarget = Target.WEBS Or ProjectTarget = Target.DFCP4 Then
             ReDim SubDir(5)
             SubDir(0) = ""
             SubDir(1) = "usera\"
@@ -245,7 +245,7 @@ Public Class frmTree
         Do While InStr(NodeName, "/") <> 0
             NodeName = NodeName.Replace("/", "\")
         Loop
-        If NodeName = "uindex" And ProjectTarget = Target.TOUCHWEB Then
+        If NodeName = "uindex" And ProjectTarget = Target.WEBS Then
             For i As Integer = 1 To UBound(SubDir)
                 If InStr(fName, "\" & SubDir(i)) <> 0 Or FatherNode.Text = "index" Then
                     ' ADD NEW CHILD
@@ -375,8 +375,8 @@ Public Class frmTree
         StartName = fName
 
         ' CALCULATE FOR FILE
-        If RightStr(fName, 7) = "\uindex" And ProjectTarget = Target.TOUCHWEB Then
-            ' CALCULATE FOR TOUCHWEB user?/uindex
+        If RightStr(fName, 7) = "\uindex" And ProjectTarget = Target.WEBS Then
+            ' CALCULATE FOR WEBS user?/uindex
             RootName = fName
             fName = RootDir & fName & ext
         Else
@@ -420,7 +420,7 @@ Public Class frmTree
                     ThisNode.ImageKey = "STOP"
                     ThisNode.SelectedImageKey = "STOP"
                 End If
-            ElseIf InStr(fName, "\uindex" & ext) <> 0 And ProjectTarget = Target.TOUCHWEB AndAlso ThisNode.Parent.Text <> "index" Then    ' USERARR DIGIFARM
+            ElseIf InStr(fName, "\uindex" & ext) <> 0 And ProjectTarget = Target.WEBS AndAlso ThisNode.Parent.Text <> "index" Then    ' USERARR DIGIFARM
                 ThisNode.ForeColor = Color.Blue '" INDEX"
                 If ThisNode.ImageKey <> "ROTATE" Then
                     ThisNode.ImageKey = "STOP"
@@ -566,14 +566,14 @@ Public Class frmTree
                 frm = mdiGraphics.LoadMap(RootDir & Node.Nodes(i).Tag.ToString & Node.Nodes(i).Text & ext, False, False)
                 If Not frm Is Nothing Then
                     If Confirmation = False Then
-                        If ProjectTarget = Target.TOUCHWEB Or ProjectTarget = Target.HTML Then
+                        If ProjectTarget = Target.WEBS Or ProjectTarget = Target.DFCP4 Then
                             frm.SaveHTMFile(ChangeDir(RootDir, "\Maps\", "\Webs\") & Node.Nodes(i).Tag.ToString & Node.Nodes(i).Text & ext)
                         Else
                             frm.SaveMNUFile(ChangeDir(RootDir, "\Maps\", "\DFTouch2\") & Node.Nodes(i).Tag.ToString & Node.Nodes(i).Text & ext)
                         End If
                         ExportNode(Node.Nodes(i), False)
                     Else
-                        If ProjectTarget = Target.TOUCHWEB Or ProjectTarget = Target.HTML Then
+                        If ProjectTarget = Target.WEBS Or ProjectTarget = Target.DFCP4 Then
                             If Not mdiGraphics.SaveHTML(frm) Then
                                 Return False
                             End If
@@ -670,12 +670,12 @@ Public Class frmTree
                     MBResult = MsgBox(LMsg(99), MsgBoxStyle.OkCancel Or MsgBoxStyle.AbortRetryIgnore Or MsgBoxStyle.Question, "BDGraph")
                     ' START THE EPIC WORK
                     Cursor.Current = Cursors.WaitCursor
-                    If ProjectTarget = Target.TOUCHWEB Or ProjectTarget = Target.HTML Then
+                    If ProjectTarget = Target.WEBS Or ProjectTarget = Target.DFCP4 Then
                         fCompleteList = IO.Directory.GetFiles(ChangeDir(RootDir, "\Maps\", "\Webs\") & "img")
                     Else
                         fCompleteList = IO.Directory.GetFiles(ChangeDir(RootDir, "\Maps\", "\DFTouch2\"))
                     End If
-                    If ProjectTarget = Target.TOUCHWEB Or ProjectTarget = Target.HTML Then
+                    If ProjectTarget = Target.WEBS Or ProjectTarget = Target.DFCP4 Then
                         If MBResult = MsgBoxResult.Yes Then
                             frm.SaveHTMFile(ChangeDir(RootDir, "\Maps\", "\Webs\") & treProject.Nodes(0).Text & ext)
                             ExportNode(treProject.Nodes(0), False)
@@ -787,7 +787,7 @@ Public Class frmTree
         End If
 
         If StartName <> "" Then
-            If Not RightStr(StartName, 7) = "\uindex" And ProjectTarget = Target.TOUCHWEB Then
+            If Not RightStr(StartName, 7) = "\uindex" And ProjectTarget = Target.WEBS Then
                 For i = 0 To UBound(SubDir)
                     If LeftStr(StartName, 6) = SubDir(i) Then
                         StartName = RightStr(StartName, Len(StartName) - Len(SubDir(i)))

@@ -118,14 +118,13 @@ Partial Module modHTML
             objLabel = Module_ & "_l" & VB.Format(n)
 
             ' This BuiltInID list must match the lists in JSFunction_LoadSlider, because the
-            ' sliderN object used below is only declared there. ONCLK_WNDWOPEN is 10 and stands
-            ' for the Case 10 slider.
+            ' sliderN object used below is only declared there.
             If Animation(n).BuiltInID = 6 Or Animation(n).BuiltInID = 3 Or Animation(n).BuiltInID = 16 Or Animation(n).BuiltInID = 7 Or _
-               Animation(n).BuiltInID = 11 Or Animation(n).BuiltInID = ONCLK_WNDWOPEN Or Animation(n).BuiltInID = 17 Or Animation(n).BuiltInID = 12 Then
+               Animation(n).BuiltInID = 11 Or Animation(n).BuiltInID = 10 Or Animation(n).BuiltInID = 17 Or Animation(n).BuiltInID = 12 Then
                 'Add UpdateSlider javascript function
                 If (FieldZeroValue < 0) Then RetStr = RetStr & "    TwoComplement = 0" & vbNewLine
-                If ProjectTarget = TARGET.KNX Or ProjectTarget = TARGET.DALI Then
-                    ' KNX and DALI values are read as XML with null meaning absent. Other targets
+                If ProjectTarget = Target.WEBS Or ProjectTarget = Target.DFCP4 Then
+                    ' WEBS and DFCP4 values are read as XML with null meaning absent. Other targets
                     ' are read with getPHPValue, where -1 means absent.
                     RetStr = RetStr & "    if( (Analog = getXMLValue(xmlData, '" & SetXMLValue(objNum, n) & "')) != null ) {" & vbNewLine
                 Else
@@ -303,11 +302,11 @@ Partial Module modHTML
         RetStr = RetStr & "}" & vbNewLine
 
         RetStr = RetStr & "function StartPolling() {" & vbNewLine
-        If ProjectTarget = TARGET.KNX Then
+        If ProjectTarget = Target.WEBS Then
             ' The timestamp makes every request URL unique, so the browser does not serve a cached
-            ' names file. For targets other than KNX and DALI, StartPolling has an empty body.
+            ' names file. For targets other than WEBS and DFCP4, StartPolling has an empty body.
             RetStr = RetStr & "    setTimeout(""newAJAXCommand('" & modPublic.RelativePath & "/' + SceneDir() + '/NAMES.XML&' + new Date().getTime(), updateNames, false)"",100);" & vbNewLine
-        ElseIf ProjectTarget = TARGET.DALI Then
+        ElseIf ProjectTarget = Target.DFCP4 Then
             RetStr = RetStr & "    setTimeout(""newAJAXCommand('" & modPublic.RelativePath & "/scene/names.xml&' + new Date().getTime(), updateNames, false)"",100);" & vbNewLine
         End If
         RetStr = RetStr & "}" & vbNewLine
@@ -326,7 +325,7 @@ Partial Module modHTML
         RetStr = ""
         For n = 0 To AnimationNum - 1
             If Animation(n).BuiltInID = 6 Or Animation(n).BuiltInID = 3 Or Animation(n).BuiltInID = 16 Or Animation(n).BuiltInID = 7 Or _
-               Animation(n).BuiltInID = 11 Or Animation(n).BuiltInID = ONCLK_WNDWOPEN Or Animation(n).BuiltInID = 17 Or Animation(n).BuiltInID = 12 Then
+               Animation(n).BuiltInID = 11 Or Animation(n).BuiltInID = 10 Or Animation(n).BuiltInID = 17 Or Animation(n).BuiltInID = 12 Then
                 RetStr = RetStr & "var slider" & VB.Format(n) & ";" & vbNewLine
             End If
         Next
@@ -337,7 +336,7 @@ Partial Module modHTML
         For n = 0 To AnimationNum - 1
             'Create javascript object for sliders
             If Animation(n).BuiltInID = 6 Or Animation(n).BuiltInID = 3 Or Animation(n).BuiltInID = 16 Or Animation(n).BuiltInID = 7 Or _
-                Animation(n).BuiltInID = 11 Or Animation(n).BuiltInID = ONCLK_WNDWOPEN Or Animation(n).BuiltInID = 17 Or Animation(n).BuiltInID = 12 Then
+                Animation(n).BuiltInID = 11 Or Animation(n).BuiltInID = 10 Or Animation(n).BuiltInID = 17 Or Animation(n).BuiltInID = 12 Then
                 id = "AOa" & VB.Format(Animation(n).ModuleAdd, "") & _
                               "c" & VB.Format(Animation(n).ModuleChannel, "") & "p1"
 
@@ -356,7 +355,7 @@ Partial Module modHTML
                     RetStr = RetStr & ", 2, 0, "
                 ElseIf Animation(n).BuiltInID = 11 Then
                     RetStr = RetStr & ", 0.5, 1, "
-                ElseIf Animation(n).BuiltInID = ONCLK_WNDWOPEN Then
+                ElseIf Animation(n).BuiltInID = 10 Then
                     RetStr = RetStr & ", 1, 1, "
                 ElseIf Animation(n).BuiltInID = 17 Then
                     RetStr = RetStr & ", 1.5, 1, "

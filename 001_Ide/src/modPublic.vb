@@ -46,37 +46,12 @@ Public Module modPublic
     Public Const RS_232_SEND_SRP = 8
     Public Const RS_232_SEND_HEX = 9
 
-    ' ProjectTarget values: 0 WEBS/DFWEB, 1 DFTOUCH2, 2 DFAPP, 3 DFCP4. The enums below are the
-    ' names other parts of the code give to the same values.
+    ' ProjectTarget values, named as the status bar shows the target (0 is WEBS/DFWEB).
     Public Enum Target
-        TOUCHWEB = 0
-        KNX = 0
-        HTML = 3
-        DALI = 3
-    End Enum
-
-    Public Enum TargetEnum
-        LibraryBDRMC30 = 0
-        LibraryBDRMC308 = 3
-    End Enum
-
-    Public Enum PlcTarget
-        ICP4XX = 0
-        ICP6125 = 3
-    End Enum
-
-    Public Enum IdeProjectType
-        Railroad = 0
-        SigHouse = 3
-    End Enum
-
-    Public Enum swstTarget
-        wisdomPOD = 0
-        wisdomPODSingle = 3
-    End Enum
-
-    Public Enum eProjectTarget
-        MAP = 1
+        WEBS = 0
+        DFTOUCH2 = 1
+        DFAPP = 2
+        DFCP4 = 3
     End Enum
 
     Public Enum eFolderName

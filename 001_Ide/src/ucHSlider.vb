@@ -127,7 +127,7 @@ Public Class ucHSlider
         Set(ByVal value As Integer)
             ' The knob image is chosen by ProjectTarget; ErrorImage and InitialImage hold the two
             ' knob images.
-            If ProjectTarget = swstTarget.wisdomPOD Or ProjectTarget = swstTarget.wisdomPODSingle Then
+            If ProjectTarget = Target.WEBS Or ProjectTarget = Target.DFCP4 Then
                 Me.pctKnob.Image = Me.pctKnob.ErrorImage
             Else
                 Me.pctKnob.Image = Me.pctKnob.InitialImage
