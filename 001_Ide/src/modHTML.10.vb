@@ -223,7 +223,7 @@ Partial Module modHTML
                                     strModuleMask = strModuleMask + "        4," & vbNewLine
                                 End If
                             End If
-                        Case ONCLK_WNDWOPEN
+                        Case &HA
                             ' Commands 0, 1, 2, 3, 4 and &HE are listed as a single DO bit.
                             ' Commands not listed in either group produce nothing.
                             If Animation(i).Command = &H0 Or Animation(i).Command = &H1 Or Animation(i).Command = &H3 Or Animation(i).Command = &H4 Or Animation(i).Command = &HE Or Animation(i).Command = &H2 Then ' Mensagem email wtsp botao intermitente Set vPc

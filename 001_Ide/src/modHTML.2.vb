@@ -190,7 +190,7 @@ Partial Module modHTML
             Case &H24 : SetReference = "AOa" & Format(Animation(i).ModuleAdd) & "c1p1"
             ' Point 1 maps to the analog output, any other point to digital output point 3.
             Case &H34 : If Animation(i).ModulePoint = 1 Then SetReference = "AOa" & Format(Animation(i).ModuleAdd) & "c1p1" Else SetReference = "DOa" & Format(Animation(i).ModuleAdd) & "c1p3"
-            Case ONCLK_WNDWOPEN
+            Case &HA
                 ' Commands 0 to 4 and 14 address a digital output, 5 to 9 an analog output; any
                 ' other command gives an empty reference.
                 If Animation(i).Command = 0 Or Animation(i).Command = 1 Or Animation(i).Command = 3 Or Animation(i).Command = 4 Or Animation(i).Command = 14 Or Animation(i).Command = 2 Then
@@ -227,7 +227,7 @@ Partial Module modHTML
             Case &H40 : SetReferenceAux = "AOa" & Format(Animation(i).ModuleAddAux) & "c" & Format(Animation(i).ModuleChannelAux) & "p1"
             Case &H24 : SetReferenceAux = "AOa" & Format(Animation(i).ModuleAddAux) & "c1p1"
             Case &H34 : If Animation(i).ModulePointAux = 1 Then SetReferenceAux = "AOa" & Format(Animation(i).ModuleAddAux) & "c1p1" Else SetReferenceAux = "DOa" & Format(Animation(i).ModuleAddAux) & "c1p3"
-            Case ONCLK_WNDWOPEN
+            Case &HA
                 If Animation(i).CommandAux = 0 Or Animation(i).CommandAux = 1 Or Animation(i).CommandAux = 3 Or Animation(i).CommandAux = 4 Or Animation(i).CommandAux = 14 Or Animation(i).CommandAux = 2 Then
                     SetReferenceAux = "DOa" & Format(Animation(i).ModuleAddAux) & "c" & Format(Animation(i).ModuleChannelAux) & "p" & Format(Animation(i).ModulePointAux)
                 ElseIf Animation(i).CommandAux = 5 Or Animation(i).CommandAux = 6 Or Animation(i).CommandAux = 7 Or Animation(i).CommandAux = 8 Or Animation(i).CommandAux = 9 Then

@@ -85,12 +85,12 @@ Partial Module modHTML
                         ' Momentary command: ON is sent on press and OFF on release, separately
                         ' for mouse and touch events. onmouseout only clears the highlight and
                         ' sends nothing.
-                        onclk = "           onmousedown = ""className='hili';" & SetOnClickArgument(2, i, "'mouse',", arg) & """" & vbCrLf
-                        onclk = onclk & "           onTouchStart = ""className='hili';" & SetOnClickArgument(2, i, "'touch',", arg) & """" & vbCrLf
+                        onclk = "           onmousedown = ""className='hili';" & SetOnClickArgument(ONCLK_TEMP, i, "'mouse',", arg) & """" & vbCrLf
+                        onclk = onclk & "           onTouchStart = ""className='hili';" & SetOnClickArgument(ONCLK_TEMP, i, "'touch',", arg) & """" & vbCrLf
                         
                         arg = "'/DO_OFF" & ext & "?" & LeftStr(refId, 2) & "=" & RightStr(refId, Len(refId) - 2) & "'"
-                        onclk = onclk & "           onmouseup = ""className='none';" & SetOnClickArgument(2, i, "'mouse',", arg) & """" & vbCrLf
-                        onclk = onclk & "           onTouchEnd = ""className='none';" & SetOnClickArgument(2, i, "'touch',", arg) & """" & vbCrLf
+                        onclk = onclk & "           onmouseup = ""className='none';" & SetOnClickArgument(ONCLK_TEMP, i, "'mouse',", arg) & """" & vbCrLf
+                        onclk = onclk & "           onTouchEnd = ""className='none';" & SetOnClickArgument(ONCLK_TEMP, i, "'touch',", arg) & """" & vbCrLf
                         onclk = onclk & "           onmouseout = ""className='none'"""
                         Exit Select
                         
@@ -99,23 +99,23 @@ Partial Module modHTML
                         ' Pulse, on, off and toggle each send a single request from onclick. The
                         ' press and release handlers only switch the highlight class.
                         onclk = "           onmousedown = ""className='hili'"" onmouseout = ""className='none'"" onmouseup = ""className='none'"" onTouchStart = ""className='hili'"" onTouchEnd = ""className='none'""" & vbCrLf & "           onclick = """ & _
-                                SetOnClickArgument(1, i, arg, "") & """"
+                                SetOnClickArgument(ONCLK_AJAX, i, arg, "") & """"
                         Exit Select
                         
                     Case 3
                         arg = "'/DO_ON" & ext & "?" & LeftStr(refId, 2) & "=" & RightStr(refId, Len(refId) - 2) & "'"
                         onclk = "           onmousedown = ""className='hili'"" onmouseout = ""className='none'"" onmouseup = ""className='none'"" onTouchStart = ""className='hili'"" onTouchEnd = ""className='none'""" & vbCrLf & "           onclick = """ & _
-                                SetOnClickArgument(1, i, arg, "") & """"
+                                SetOnClickArgument(ONCLK_AJAX, i, arg, "") & """"
                         Exit Select
                     Case 4
                         arg = "'/DO_OFF" & ext & "?" & LeftStr(refId, 2) & "=" & RightStr(refId, Len(refId) - 2) & "'"
                         onclk = "           onmousedown = ""className='hili'"" onmouseout = ""className='none'"" onmouseup = ""className='none'"" onTouchStart = ""className='hili'"" onTouchEnd = ""className='none'""" & vbCrLf & "           onclick = """ & _
-                                SetOnClickArgument(1, i, arg, "") & """"
+                                SetOnClickArgument(ONCLK_AJAX, i, arg, "") & """"
                         Exit Select
                     Case 1
                         arg = "'/DO_Toggle" & ext & "?" & LeftStr(refId, 2) & "=" & RightStr(refId, Len(refId) - 2) & "'"
                         onclk = "           onmousedown = ""className='hili'"" onmouseout = ""className='none'"" onmouseup = ""className='none'"" onTouchStart = ""className='hili'"" onTouchEnd = ""className='none'""" & vbCrLf & "           onclick = """ & _
-                                SetOnClickArgument(1, i, arg, "") & """"
+                                SetOnClickArgument(ONCLK_AJAX, i, arg, "") & """"
                         Exit Select
                 End Select
                 
@@ -131,12 +131,12 @@ Partial Module modHTML
                         val = zeroValv + (valp - zeroValp) * (valv - zeroValv) / (fullScaleValp - zeroValp)
                         arg = FormatPoint(val, "") & ",'" & LeftStr(refId, 2) & "=" & RightStr(refId, Len(refId) - 2) & "'," & mask
                         onclk = "          onmousedown = ""className='hili'"" onmouseout = ""className='none'"" onmouseup = ""className='none'"" onTouchStart = ""className='hili'"" onTouchEnd = ""className='none'""" & vbCrLf & "          onclick = """ & _
-                                SetOnClickArgument(3, i, arg, "") & """"
+                                SetOnClickArgument(ONCLK_SEND2AO, i, arg, "") & """"
                         Exit Select
                     Case 13
                         arg = "'" & GetDescription(Animation(i)) & " (" & FormatPoint(zeroValp, "") & "÷" & FormatPoint(fullScaleValp, "") & ")','" & LeftStr(refId, 2) & "=" & RightStr(refId, Len(refId) - 2) & "'," & FormatPoint(zeroValp, "") & "," & FormatPoint(fullScaleValp, "") & "," & FormatPoint(zeroValv, "") & "," & FormatPoint(valv, "") & "," & mask
                         onclk = "          onmousedown = ""className='hili'"" onmouseout = ""className='none'"" onmouseup = ""className='none'"" onTouchStart = ""className='hili'"" onTouchEnd = ""className='none'""" & vbCrLf & "          onclick = """ & _
-                                SetOnClickArgument(4, i, arg, "") & """"
+                                SetOnClickArgument(ONCLK_PROMPT4SEND2AO, i, arg, "") & """"
                         Exit Select
                     Case 10
                         ' A step scales only the span, with no offset. With range 0..100, field
@@ -145,13 +145,13 @@ Partial Module modHTML
                         val = valp * (valv - zeroValv) / (fullScaleValp - zeroValp)
                         arg = "+" & FormatPoint(val, "") & ", '" & LeftStr(refId, 2) & "=" & RightStr(refId, Len(refId) - 2) & "'," & mask & "," & CStr(zeroValv) & "," & CStr(valv)
                         onclk = "          onmousedown = ""className='hili'"" onmouseout = ""className='none'"" onmouseup = ""className='none'"" onTouchStart = ""className='hili'"" onTouchEnd = ""className='none'""" & vbCrLf & "          onclick = """ & _
-                                SetOnClickArgument(5, i, arg, "") & """"
+                                SetOnClickArgument(ONCLK_INCAO, i, arg, "") & """"
                         Exit Select
                     Case 11
                         val = valp * (valv - zeroValv) / (fullScaleValp - zeroValp)
                         arg = "-" & FormatPoint(val, "") & ", '" & LeftStr(refId, 2) & "=" & RightStr(refId, Len(refId) - 2) & "'," & mask & "," & CStr(zeroValv) & "," & CStr(valv)
                         onclk = "          onmousedown = ""className='hili'"" onmouseout = ""className='none'"" onmouseup = ""className='none'"" onTouchStart = ""className='hili'"" onTouchEnd = ""className='none'""" & vbCrLf & "          onclick = """ & _
-                                SetOnClickArgument(5, i, arg, "") & """"
+                                SetOnClickArgument(ONCLK_INCAO, i, arg, "") & """"
                         Exit Select
                     Case 16
                         ' Finds the 1-based position of the lowest set bit of mask. For example,
@@ -169,7 +169,7 @@ Partial Module modHTML
                         refId = refId.Replace("c1p1", "c1p" & Format(idAux))
                         arg = "'/DO_Toggle" & ext & "?" & LeftStr(refId, 2) & "=" & RightStr(refId, Len(refId) - 2) & "'"
                         onclk = "           onmousedown = ""className='hili'"" onmouseout = ""className='none'"" onmouseup = ""className='none'"" onTouchStart = ""className='hili'"" onTouchEnd = ""className='none'""" & vbCrLf & "           onclick = """ & _
-                                SetOnClickArgument(1, i, arg, "") & """"
+                                SetOnClickArgument(ONCLK_AJAX, i, arg, "") & """"
                         Exit Select
                 End Select
                 
@@ -185,24 +185,24 @@ Partial Module modHTML
                         ' number is appended. For example, idAux 3 gives outputs 5 (2*3-1) and 6
                         ' (2*3).
                         arg = "'/DO_ON" & ext & "?DO=" & Mid(refId, 3, Len(refId) - 3) & Format(2 * idAux - 1) & "'"
-                        onclk = "           onmousedown = ""className='hili';" & SetOnClickArgument(2, i, "'mouse',", arg) & """" & vbCrLf
-                        onclk = onclk & "           onTouchStart = ""className='hili';" & SetOnClickArgument(2, i, "'touch',", arg) & """" & vbCrLf
+                        onclk = "           onmousedown = ""className='hili';" & SetOnClickArgument(ONCLK_TEMP, i, "'mouse',", arg) & """" & vbCrLf
+                        onclk = onclk & "           onTouchStart = ""className='hili';" & SetOnClickArgument(ONCLK_TEMP, i, "'touch',", arg) & """" & vbCrLf
                         
                         arg = "'/DO_OFF" & ext & "?DO=" & Mid(refId, 3, Len(refId) - 3) & Format(2 * idAux - 1) & "'"
                         arg1 = "'/DO_OFF" & ext & "?DO=" & Mid(refId, 3, Len(refId) - 3) & Format(2 * idAux) & "'"
-                        onclk = onclk & "           onmouseup = ""className='none';" & SetOnClickArgument(2, i, "'mouse',", arg) & SetOnClickArgument(2, i, "'mouse',", arg1) & """" & vbCrLf
-                        onclk = onclk & "           onTouchEnd = ""className='none';" & SetOnClickArgument(2, i, "'touch',", arg) & SetOnClickArgument(2, i, "'touch',", arg1) & """" & vbCrLf
+                        onclk = onclk & "           onmouseup = ""className='none';" & SetOnClickArgument(ONCLK_TEMP, i, "'mouse',", arg) & SetOnClickArgument(ONCLK_TEMP, i, "'mouse',", arg1) & """" & vbCrLf
+                        onclk = onclk & "           onTouchEnd = ""className='none';" & SetOnClickArgument(ONCLK_TEMP, i, "'touch',", arg) & SetOnClickArgument(ONCLK_TEMP, i, "'touch',", arg1) & """" & vbCrLf
                         onclk = onclk & "           onmouseout = ""className='none'"""
                         Exit Select
                     Case 9
                         arg = "'/DO_ON" & ext & "?DO=" & Mid(refId, 3, Len(refId) - 3) & Format(2 * idAux) & "'"
-                        onclk = "           onmousedown = ""className='hili';" & SetOnClickArgument(2, i, "'mouse',", arg) & """" & vbCrLf
-                        onclk = onclk & "           onTouchStart = ""className='hili';" & SetOnClickArgument(2, i, "'touch',", arg) & """" & vbCrLf
+                        onclk = "           onmousedown = ""className='hili';" & SetOnClickArgument(ONCLK_TEMP, i, "'mouse',", arg) & """" & vbCrLf
+                        onclk = onclk & "           onTouchStart = ""className='hili';" & SetOnClickArgument(ONCLK_TEMP, i, "'touch',", arg) & """" & vbCrLf
                         
                         arg = "'/DO_OFF" & ext & "?DO=" & Mid(refId, 3, Len(refId) - 3) & Format(2 * idAux - 1) & "'"
                         arg1 = "'/DO_OFF" & ext & "?DO=" & Mid(refId, 3, Len(refId) - 3) & Format(2 * idAux) & "'"
-                        onclk = onclk & "           onmouseup = ""className='none';" & SetOnClickArgument(2, i, "'mouse',", arg) & SetOnClickArgument(2, i, "'mouse',", arg1) & """" & vbCrLf
-                        onclk = onclk & "           onTouchEnd = ""className='none';" & SetOnClickArgument(2, i, "'touch',", arg) & SetOnClickArgument(2, i, "'touch',", arg1) & """" & vbCrLf
+                        onclk = onclk & "           onmouseup = ""className='none';" & SetOnClickArgument(ONCLK_TEMP, i, "'mouse',", arg) & SetOnClickArgument(ONCLK_TEMP, i, "'mouse',", arg1) & """" & vbCrLf
+                        onclk = onclk & "           onTouchEnd = ""className='none';" & SetOnClickArgument(ONCLK_TEMP, i, "'touch',", arg) & SetOnClickArgument(ONCLK_TEMP, i, "'touch',", arg1) & """" & vbCrLf
                         onclk = onclk & "           onmouseout = ""className='none'"""
                         Exit Select
                     ' Commands 5 and 6 switch on the odd or even output of the pair on click.
@@ -210,18 +210,18 @@ Partial Module modHTML
                     Case 5
                         arg = "'/DO_ON" & ext & "?DO=" & Mid(refId, 3, Len(refId) - 3) & Format(2 * idAux - 1) & "'"
                         onclk = "           onmousedown = ""className='hili'"" onmouseout = ""className='none'"" onmouseup = ""className='none'"" onTouchStart = ""className='hili'"" onTouchEnd = ""className='none'""" & vbCrLf & "           onclick = """ & _
-                                SetOnClickArgument(1, i, arg, "") & """"
+                                SetOnClickArgument(ONCLK_AJAX, i, arg, "") & """"
                         Exit Select
                     Case 6
                         arg = "'/DO_ON" & ext & "?DO=" & Mid(refId, 3, Len(refId) - 3) & Format(2 * idAux) & "'"
                         onclk = "           onmousedown = ""className='hili'"" onmouseout = ""className='none'"" onmouseup = ""className='none'"" onTouchStart = ""className='hili'"" onTouchEnd = ""className='none'""" & vbCrLf & "           onclick = """ & _
-                                SetOnClickArgument(1, i, arg, "") & """"
+                                SetOnClickArgument(ONCLK_AJAX, i, arg, "") & """"
                         Exit Select
                     Case 7
                         arg = "'/DO_OFF" & ext & "?DO=" & Mid(refId, 3, Len(refId) - 3) & Format(2 * idAux - 1) & "'"
                         arg1 = "'/DO_OFF" & ext & "?DO=" & Mid(refId, 3, Len(refId) - 3) & Format(2 * idAux) & "'"
                         onclk = "           onmousedown = ""className='hili'"" onmouseout = ""className='none'"" onmouseup = ""className='none'"" onTouchStart = ""className='hili'"" onTouchEnd = ""className='none'""" & vbCrLf & "           onclick = """ & _
-                                SetOnClickArgument(1, i, arg, "") & SetOnClickArgument(1, i, arg1, "") & """"
+                                SetOnClickArgument(ONCLK_AJAX, i, arg, "") & SetOnClickArgument(ONCLK_AJAX, i, arg1, "") & """"
                         Exit Select
                     Case 12
                         val = zeroValv + (valp - zeroValp) * (valv - zeroValv) / (fullScaleValp - zeroValp)
@@ -229,12 +229,12 @@ Partial Module modHTML
                         ' example, val 10 with idAux 2 sends 522. The mask is fixed at 65535.
                         arg = FormatPoint(val + 256 * idAux, "") & ", '" & LeftStr(refId, 2) & "=" & RightStr(refId, Len(refId) - 2) & "', 65535"
                         onclk = "          onmousedown = ""className='hili'"" onmouseout = ""className='none'"" onmouseup = ""className='none'"" onTouchStart = ""className='hili'"" onTouchEnd = ""className='none'""" & vbCrLf & "          onclick = """ & _
-                                SetOnClickArgument(3, i, arg, "") & """"
+                                SetOnClickArgument(ONCLK_SEND2AO, i, arg, "") & """"
                         Exit Select
                     Case 13
                         arg = "'" & GetDescription(Animation(i)) & " (" & FormatPoint(zeroValp, "") & "÷" & FormatPoint(fullScaleValp, "") & ")', '" & LeftStr(refId, 2) & "=" & RightStr(refId, Len(refId) - 2) & "'," & FormatPoint(zeroValv, "") & "," & FormatPoint(valv, "") & "," & Format(idAux) & ", 65535"
                         onclk = "          onmousedown = ""className='hili'"" onmouseout = ""className='none'"" onmouseup = ""className='none'"" onTouchStart = ""className='hili'"" onTouchEnd = ""className='none'""" & vbCrLf & "          onclick = """ & _
-                                SetOnClickArgument(6, i, arg, "") & """"
+                                SetOnClickArgument(ONCLK_PROMPT4SEND2TP, i, arg, "") & """"
                         Exit Select
                 End Select
         End Select
@@ -270,13 +270,13 @@ Partial Module modHTML
                 End If
                 
                 onclk = "           onmousedown = ""className='hili'"" onmouseout = ""className='none'"" onmouseup = ""className='none'"" onTouchStart = ""className='hili'"" onTouchEnd = ""className='none'""" & vbCrLf & "           onclick = """ & _
-                        SetOnClickArgument(8, i, ref, "") & """"
+                        SetOnClickArgument(ONCLK_SETSCENE, i, ref, "") & """"
                 
             Case 15
                 ref = "'" & GetDescription(Animation(i)) & " (" & FormatPoint(Animation(i).ZeroValue, "") & "÷" & FormatPoint(Animation(i).FullScaleValue, "") & ")', '" & LeftStr(refId, 2) & "=" & RightStr(refId, Len(refId) - 2) & "'," & FormatPoint(Animation(i).ZeroValue, "") & "," & FormatPoint(Animation(i).FullScaleValue, "") & "," & _
                       FormatPoint(Animation(i).FieldZeroValue, "") & "," & FormatPoint(Animation(i).FieldFullScaleValue, "") & "," & Animation(i).Mask
                 onclk = "           onmousedown = ""className='hili'"" onmouseout = ""className='none'"" onmouseup = ""className='none'"" onTouchStart = ""className='hili'"" onTouchEnd = ""className='none'""" & vbCrLf & "           onclick = """ & _
-                        SetOnClickArgument(7, i, ref, "") & """"
+                        SetOnClickArgument(ONCLK_PROMPT4SEND2SV, i, ref, "") & """"
                 
             Case Else
                 onclk = SetOnClick(0, id, refId, command, i)
@@ -333,7 +333,7 @@ Partial Module modHTML
                                 SetOnClickArgument(ONCLK_WNDWOPEN, i, "'" & ref & "'", "") & """" & vbCrLf
                     Else
                         onclk = "           onmousedown = ""className='hili'"" onmouseout = ""className='none'"" onmouseup = ""className='none'"" onTouchStart = ""className='hili'"" onTouchEnd = ""className='none'""" & vbCrLf & "           onclick = """ & _
-                                SetOnClickArgument(9, i, "'" & ref & "'", "") & """" & vbCrLf
+                                SetOnClickArgument(ONCLK_LOCATION, i, "'" & ref & "'", "") & """" & vbCrLf
                     End If
                 End If
                 
@@ -350,7 +350,7 @@ Partial Module modHTML
                 End If
                 
                 onclk = "           onmousedown = ""className='hili'"" onmouseout = ""className='none'"" onmouseup = ""className='none'"" onTouchStart = ""className='hili'"" onTouchEnd = ""className='none'""" & vbCrLf & "           onclick = """ & _
-                        SetOnClickArgument(8, i, scene, "") & """"
+                        SetOnClickArgument(ONCLK_SETSCENE, i, scene, "") & """"
                 
             Case Else
                 onclk = SetOnClick(15, id, ref, command, i)
@@ -373,13 +373,13 @@ Partial Module modHTML
             If (Animation(i).Flag And 64) <> 0 Then
                 oncmd = "           onmousedown = ""className='hili'"" onmouseout = ""className='none'"" onmouseup = ""className='none'"" onTouchStart = ""className='hili'"" onTouchEnd = ""className='none'""" & vbCrLf
             Else
-                ' NewWindow selects ONCLK_WNDWOPEN; otherwise the same-window handler 9 is used.
+                ' NewWindow selects ONCLK_WNDWOPEN; otherwise the same-window ONCLK_LOCATION is used.
                 If NewWindow Then
                     oncmd = "           onmousedown = ""className='hili'"" onmouseout = ""className='none'"" onmouseup = ""className='none'"" onTouchStart = ""className='hili'"" onTouchEnd = ""className='none'""" & vbCrLf & "           onclick = """ & _
                             SetOnClickArgument(ONCLK_WNDWOPEN, i, "'" & refId & "?" & cmd & "'", "") & """"
                 Else
                     oncmd = "           onmousedown = ""className='hili'"" onmouseout = ""className='none'"" onmouseup = ""className='none'"" onTouchStart = ""className='hili'"" onTouchEnd = ""className='none'""" & vbCrLf & "           onclick = """ & _
-                            SetOnClickArgument(9, i, "'" & refId & "?" & cmd & "'", "") & """"
+                            SetOnClickArgument(ONCLK_LOCATION, i, "'" & refId & "?" & cmd & "'", "") & """"
                 End If
             End If
         Else
@@ -391,7 +391,7 @@ Partial Module modHTML
                             SetOnClickArgument(ONCLK_WNDWOPEN, i, "'" & refId & "'", "") & """"
                 Else
                     oncmd = "           onmousedown = ""className='hili'"" onmouseout = ""className='none'"" onmouseup = ""className='none'"" onTouchStart = ""className='hili'"" onTouchEnd = ""className='none'""" & vbCrLf & "           onclick = """ & _
-                            SetOnClickArgument(9, i, "'" & refId & "'", "") & """"
+                            SetOnClickArgument(ONCLK_LOCATION, i, "'" & refId & "'", "") & """"
                 End If
             End If
         End If

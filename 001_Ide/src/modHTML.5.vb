@@ -59,7 +59,7 @@ Partial Module modHTML
                         Else
                             Tempo = "DOa" & Format(Animation(i).ModuleAdd) & "c1p3"
                         End If
-                    Case ONCLK_WNDWOPEN
+                    Case 10
                         If Animation(i).Command = 0 Or Animation(i).Command = 1 Or Animation(i).Command = 3 Or Animation(i).Command = 4 Or Animation(i).Command = 14 Or Animation(i).Command = 2 Then
                             Tempo = "DOa" & Format(Animation(i).ModuleAdd) & "c" & Format(Animation(i).ModuleChannel) & "p" & Format(Animation(i).ModulePoint)
                         ElseIf Animation(i).Command = 5 Or Animation(i).Command = 6 Or Animation(i).Command = 7 Or Animation(i).Command = 8 Or Animation(i).Command = 9 Then
@@ -108,7 +108,7 @@ Partial Module modHTML
                         Else
                             Tempo = "DOa" & Format(Animation(i).ModuleAddAux) & "c1p3"
                         End If
-                    Case ONCLK_WNDWOPEN
+                    Case 10
                         If Animation(i).CommandAux = 0 Or Animation(i).CommandAux = 1 Or Animation(i).CommandAux = 3 Or Animation(i).CommandAux = 4 Or Animation(i).CommandAux = 14 Or Animation(i).CommandAux = 2 Then
                             Tempo = "DOa" & Format(Animation(i).ModuleAddAux) & "c" & Format(Animation(i).ModuleChannelAux) & "p" & Format(Animation(i).ModulePointAux)
                         ElseIf Animation(i).CommandAux = 5 Or Animation(i).CommandAux = 6 Or Animation(i).CommandAux = 7 Or Animation(i).CommandAux = 8 Or Animation(i).CommandAux = 9 Then
@@ -204,7 +204,7 @@ Partial Module modHTML
                         Tempo = "DOa" & Format(Animation(i).ModuleAdd) & "c1p3"
                         mask = 4
                     End If
-                Case ONCLK_WNDWOPEN
+                Case 10
                     If Animation(i).Command = 0 Or Animation(i).Command = 1 Or Animation(i).Command = 3 Or Animation(i).Command = 4 Or Animation(i).Command = 14 Or Animation(i).Command = 2 Then
                         Tempo = "DOa" & Format(Animation(i).ModuleAdd) & "c" & Format(Animation(i).ModuleChannel) & "p" & Format(Animation(i).ModulePoint)
                         mask = 2 ^ (Animation(i).ModulePoint - 1)
