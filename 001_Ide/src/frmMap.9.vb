@@ -45,15 +45,15 @@ Partial Public Class frmMap
             ' Command packs two bytes: the high byte is the subtype and the low byte (And &HFF) is
             ' the command type. Example: &H0305 gives subtype 3, command type 5.
             .SetModuleSubType(NewAnimation.Command \ 256)
-            If NewAnimation.BuiltInID <> eBuiltInEventTypes.None Then
+            If NewAnimation.BuiltInID <> clsProperty.eBuiltInIDList.None Then
                 Select Case NewAnimation.BuiltInID
-                    Case eBuiltInEventTypes.Arrows, eBuiltInEventTypes.MoveSelection
+                    Case clsProperty.eBuiltInIDList.VerticalBar, clsProperty.eBuiltInIDList.HorizontalBar
                         ' FunctionsButtons and FunctionButton get no assignment, so CommandType
                         ' keeps whatever value the dialog already held.
                         .CommandType = (NewAnimation.Command And &HFF)
-                    Case eBuiltInEventTypes.HorizontalSlider, eBuiltInEventTypes.HorizontalBarGraph, eBuiltInEventTypes.HorizontalBiDirectionalBarGraph, eBuiltInEventTypes.LinearColorPicker, eBuiltInEventTypes.CircularColorPicker, eBuiltInEventTypes.AutoAdvance, eBuiltInEventTypes.LoopAdvance, eBuiltInEventTypes.VerticalSlider, eBuiltInEventTypes.VerticalBarGraph, eBuiltInEventTypes.VerticalBiDirectionalBarGraph, eBuiltInEventTypes.HorizontalGauge, eBuiltInEventTypes.VerticalGauge
+                    Case clsProperty.eBuiltInIDList.HorizontalSliderX1, clsProperty.eBuiltInIDList.HorizontalSliderX2, clsProperty.eBuiltInIDList.HorizontalSliderX4, clsProperty.eBuiltInIDList.LinearPickerX1, clsProperty.eBuiltInIDList.CircularPickerX1, clsProperty.eBuiltInIDList.LinearPickerX2, clsProperty.eBuiltInIDList.CirculaPickerX2, clsProperty.eBuiltInIDList.VerticalSliderX2, clsProperty.eBuiltInIDList.VerticalSliderX1, clsProperty.eBuiltInIDList.VerticalSliderX4, clsProperty.eBuiltInIDList.HorizontalSliderX3, clsProperty.eBuiltInIDList.VerticalSliderX3
                         .CommandType = 0
-                    Case eBuiltInEventTypes.WebFrame
+                    Case clsProperty.eBuiltInIDList.Frame
                         .CommandType = (NewAnimation.Command And &HFF)
                     Case eBuiltInEventTypes.FunctionsButtons, eBuiltInEventTypes.FunctionButton
                 End Select
@@ -237,21 +237,21 @@ Partial Public Class frmMap
             End If
 
 
-            If NewAnimation.BuiltInID <> eBuiltInEventTypes.None Then
+            If NewAnimation.BuiltInID <> clsProperty.eBuiltInIDList.None Then
                 Select Case NewAnimation.BuiltInID
-                    Case eBuiltInEventTypes.Arrows
+                    Case clsProperty.eBuiltInIDList.VerticalBar
                         .lblBuiltin.Text = LMsg(70)
-                    Case eBuiltInEventTypes.MoveSelection
+                    Case clsProperty.eBuiltInIDList.HorizontalBar
                         .lblBuiltin.Text = LMsg(71)
-                    Case eBuiltInEventTypes.HorizontalSlider, eBuiltInEventTypes.HorizontalBarGraph, eBuiltInEventTypes.HorizontalBiDirectionalBarGraph, eBuiltInEventTypes.HorizontalGauge
+                    Case clsProperty.eBuiltInIDList.HorizontalSliderX1, clsProperty.eBuiltInIDList.HorizontalSliderX2, clsProperty.eBuiltInIDList.HorizontalSliderX4, clsProperty.eBuiltInIDList.HorizontalSliderX3
                         .lblBuiltin.Text = LMsg(82)
-                    Case eBuiltInEventTypes.VerticalSlider, eBuiltInEventTypes.VerticalBarGraph, eBuiltInEventTypes.VerticalBiDirectionalBarGraph, eBuiltInEventTypes.VerticalGauge
+                    Case clsProperty.eBuiltInIDList.VerticalSliderX2, clsProperty.eBuiltInIDList.VerticalSliderX1, clsProperty.eBuiltInIDList.VerticalSliderX4, clsProperty.eBuiltInIDList.VerticalSliderX3
                         .lblBuiltin.Text = LMsg(83)
-                    Case eBuiltInEventTypes.LinearColorPicker, eBuiltInEventTypes.AutoAdvance
+                    Case clsProperty.eBuiltInIDList.LinearPickerX1, clsProperty.eBuiltInIDList.LinearPickerX2
                         .lblBuiltin.Text = LMsg(84)
-                    Case eBuiltInEventTypes.CircularColorPicker, eBuiltInEventTypes.LoopAdvance
+                    Case clsProperty.eBuiltInIDList.CircularPickerX1, clsProperty.eBuiltInIDList.CirculaPickerX2
                         .lblBuiltin.Text = LMsg(85)
-                    Case eBuiltInEventTypes.WebFrame
+                    Case clsProperty.eBuiltInIDList.Frame
                         .lblBuiltin.Text = LMsg(98)
                 End Select
             End If
@@ -301,24 +301,24 @@ Partial Public Class frmMap
 
             ' Slider, bar graph, gauge, color picker and advance types always show 0. The function
             ' button types leave txtValue untouched.
-            If NewAnimation.BuiltInID <> eBuiltInEventTypes.None Then
+            If NewAnimation.BuiltInID <> clsProperty.eBuiltInIDList.None Then
                 Select Case NewAnimation.BuiltInID
-                    Case eBuiltInEventTypes.Arrows, eBuiltInEventTypes.MoveSelection
+                    Case clsProperty.eBuiltInIDList.VerticalBar, clsProperty.eBuiltInIDList.HorizontalBar
                         .txtValue.Text = NewAnimation.Value
-                    Case eBuiltInEventTypes.HorizontalBarGraph, _
-                         eBuiltInEventTypes.HorizontalBiDirectionalBarGraph, _
-                         eBuiltInEventTypes.VerticalBarGraph, _
-                         eBuiltInEventTypes.VerticalBiDirectionalBarGraph, _
-                         eBuiltInEventTypes.HorizontalSlider, _
-                         eBuiltInEventTypes.VerticalSlider, _
-                         eBuiltInEventTypes.LinearColorPicker, _
-                         eBuiltInEventTypes.CircularColorPicker, _
-                         eBuiltInEventTypes.AutoAdvance, _
-                         eBuiltInEventTypes.LoopAdvance, _
-                         eBuiltInEventTypes.HorizontalGauge, _
-                         eBuiltInEventTypes.VerticalGauge
+                    Case clsProperty.eBuiltInIDList.HorizontalSliderX2, _
+                         clsProperty.eBuiltInIDList.HorizontalSliderX4, _
+                         clsProperty.eBuiltInIDList.VerticalSliderX1, _
+                         clsProperty.eBuiltInIDList.VerticalSliderX4, _
+                         clsProperty.eBuiltInIDList.HorizontalSliderX1, _
+                         clsProperty.eBuiltInIDList.VerticalSliderX2, _
+                         clsProperty.eBuiltInIDList.LinearPickerX1, _
+                         clsProperty.eBuiltInIDList.CircularPickerX1, _
+                         clsProperty.eBuiltInIDList.LinearPickerX2, _
+                         clsProperty.eBuiltInIDList.CirculaPickerX2, _
+                         clsProperty.eBuiltInIDList.HorizontalSliderX3, _
+                         clsProperty.eBuiltInIDList.VerticalSliderX3
                         .txtValue.Text = 0
-                    Case eBuiltInEventTypes.WebFrame
+                    Case clsProperty.eBuiltInIDList.Frame
                         .txtValue.Text = NewAnimation.Value
                     Case eBuiltInEventTypes.FunctionsButtons, eBuiltInEventTypes.FunctionButton
                 End Select
@@ -341,31 +341,31 @@ Partial Public Class frmMap
     ''' </summary>
     Public Sub UpdateAnimation(ByVal i As Integer)
         ' cancella il builtin precedente
-        If Animation(i).BuiltInID <> eBuiltInEventTypes.None Then
+        If Animation(i).BuiltInID <> clsProperty.eBuiltInIDList.None Then
             ' Each case assumes the built-in control is pctAnimation(i).Controls(0) and is of the
             ' cast type. With no child control the index fails, and with another type DirectCast
-            ' throws InvalidCastException. Arrows, MoveSelection and the function button types
+            ' throws InvalidCastException. The bars and the function button types
             ' have no handlers to remove here.
             Select Case Animation(i).BuiltInID
-                Case eBuiltInEventTypes.HorizontalSlider, eBuiltInEventTypes.HorizontalBarGraph, eBuiltInEventTypes.HorizontalBiDirectionalBarGraph, eBuiltInEventTypes.HorizontalGauge
+                Case clsProperty.eBuiltInIDList.HorizontalSliderX1, clsProperty.eBuiltInIDList.HorizontalSliderX2, clsProperty.eBuiltInIDList.HorizontalSliderX4, clsProperty.eBuiltInIDList.HorizontalSliderX3
                     RemoveHandler DirectCast(pctAnimation(i).Controls(0), ucHSlider).MouseDown, AddressOf HSlider_MouseDown
                     RemoveHandler DirectCast(pctAnimation(i).Controls(0), ucHSlider).MouseMove, AddressOf HSlider_MouseMove
                     RemoveHandler DirectCast(pctAnimation(i).Controls(0), ucHSlider).MouseUp, AddressOf HSlider_MouseUp
                     RemoveHandler DirectCast(pctAnimation(i).Controls(0), ucHSlider).KnobPosition, AddressOf HSlider_KnobPosition
-                Case eBuiltInEventTypes.VerticalSlider, eBuiltInEventTypes.VerticalBarGraph, eBuiltInEventTypes.VerticalBiDirectionalBarGraph, eBuiltInEventTypes.VerticalGauge
+                Case clsProperty.eBuiltInIDList.VerticalSliderX2, clsProperty.eBuiltInIDList.VerticalSliderX1, clsProperty.eBuiltInIDList.VerticalSliderX4, clsProperty.eBuiltInIDList.VerticalSliderX3
                     RemoveHandler DirectCast(pctAnimation(i).Controls(0), ucVSlider).MouseDown, AddressOf VSlider_MouseDown
                     RemoveHandler DirectCast(pctAnimation(i).Controls(0), ucVSlider).MouseMove, AddressOf VSlider_MouseMove
                     RemoveHandler DirectCast(pctAnimation(i).Controls(0), ucVSlider).MouseUp, AddressOf VSlider_MouseUp
                     RemoveHandler DirectCast(pctAnimation(i).Controls(0), ucVSlider).KnobPosition, AddressOf VSlider_KnobPosition
-                Case eBuiltInEventTypes.LinearColorPicker, eBuiltInEventTypes.AutoAdvance
+                Case clsProperty.eBuiltInIDList.LinearPickerX1, clsProperty.eBuiltInIDList.LinearPickerX2
                     RemoveHandler DirectCast(pctAnimation(i).Controls(0), ucLinearColorPicker).MouseDown, AddressOf LinearColorPicker_MouseDown
                     RemoveHandler DirectCast(pctAnimation(i).Controls(0), ucLinearColorPicker).MouseMove, AddressOf LinearColorPicker_MouseMove
                     RemoveHandler DirectCast(pctAnimation(i).Controls(0), ucLinearColorPicker).MouseUp, AddressOf LinearColorPicker_MouseUp
-                Case eBuiltInEventTypes.CircularColorPicker, eBuiltInEventTypes.LoopAdvance
+                Case clsProperty.eBuiltInIDList.CircularPickerX1, clsProperty.eBuiltInIDList.CirculaPickerX2
                     RemoveHandler DirectCast(pctAnimation(i).Controls(0), ucCircularColorPicker).MouseDown, AddressOf CircularColorPicker_MouseDown
                     RemoveHandler DirectCast(pctAnimation(i).Controls(0), ucCircularColorPicker).MouseMove, AddressOf CircularColorPicker_MouseMove
                     RemoveHandler DirectCast(pctAnimation(i).Controls(0), ucCircularColorPicker).MouseUp, AddressOf CircularColorPicker_MouseUp
-                Case eBuiltInEventTypes.WebFrame
+                Case clsProperty.eBuiltInIDList.Frame
                     RemoveHandler DirectCast(pctAnimation(i).Controls(0), ucWebFrame).MouseDown, AddressOf Frame_MouseDown
                     RemoveHandler DirectCast(pctAnimation(i).Controls(0), ucWebFrame).MouseMove, AddressOf Frame_MouseMove
                     RemoveHandler DirectCast(pctAnimation(i).Controls(0), ucWebFrame).MouseUp, AddressOf Frame_MouseUp

@@ -74,26 +74,10 @@ Public Module modPublic
         tScenarioT4 = &HB0
     End Enum
 
-    ' Built-in element codes (BuiltInID), as frmBuiltIn sets them.
+    ' Built-in codes that no dialog sets (the others are clsProperty.eBuiltInIDList).
     Public Enum eBuiltInEventTypes
-        None = 0
-        Arrows = 1
-        MoveSelection = 2
-        HorizontalBarGraph = 3
-        LinearColorPicker = 4
-        CircularColorPicker = 5
-        HorizontalSlider = 6
-        HorizontalBiDirectionalBarGraph = 7
-        AutoAdvance = 8
-        LoopAdvance = 9
-        VerticalBarGraph = 10
-        VerticalSlider = 11
-        VerticalBiDirectionalBarGraph = 12
-        WebFrame = 13
         FunctionsButtons = 14
         FunctionButton = 15
-        HorizontalGauge = 16
-        VerticalGauge = 17
     End Enum
 
 #End Region
