@@ -70,7 +70,7 @@ Partial Public Class frmMap
                     ' Lookup order: the project's button folder first, then the application folder
                     ' chosen by IconOffPtr. If neither file exists, the control's ErrorImage is
                     ' shown.
-                    Path = GetProjectDir(FilePathName) & ImageLocation(eFolderName.ButtonFolderName) & Path
+                    Path = GetProjectDir(FilePathName) & ImageLocation(clsProperty.ePtrList.img) & Path
                     If FileIO.FileSystem.FileExists(Path) Then
                         Icon = New Bitmap(PictureFile(Path))
                         ' Magenta is made transparent only for the MAP target.
@@ -97,7 +97,7 @@ Partial Public Class frmMap
 
                 Path = ByteArrayToString(NewAnimation.IconOnName)
                 If Path <> "" Then
-                    Path = GetProjectDir(FilePathName) & ImageLocation(eFolderName.ButtonFolderName) & Path
+                    Path = GetProjectDir(FilePathName) & ImageLocation(clsProperty.ePtrList.img) & Path
                     If FileIO.FileSystem.FileExists(Path) Then
                         Icon = New Bitmap(PictureFile(Path))
                         If ProjectTarget = Target.DFTOUCH2 Then Icon.MakeTransparent(Color.Magenta)
@@ -121,7 +121,7 @@ Partial Public Class frmMap
 
                 Path = ByteArrayToString(NewAnimation.IconAltName)
                 If Path <> "" Then
-                    Path = GetProjectDir(FilePathName) & ImageLocation(eFolderName.ButtonFolderName) & Path
+                    Path = GetProjectDir(FilePathName) & ImageLocation(clsProperty.ePtrList.img) & Path
                     If FileIO.FileSystem.FileExists(Path) Then
                         Icon = New Bitmap(PictureFile(Path))
                         If ProjectTarget = Target.DFTOUCH2 Then Icon.MakeTransparent(Color.Magenta)
@@ -257,10 +257,10 @@ Partial Public Class frmMap
             End If
             .txtDescription.Text = modPublic.GetDescription(NewAnimation)
             Dim moduleID As Byte
-            ' For a scenario with the Execute flag, the module type used to format the address is
+            ' For a map link with the Execute flag, the module type used to format the address is
             ' the high byte of Command, not ModuleID. Example: Command &H1203 gives &H12. The
             ' result must fit in a Byte.
-            If NewAnimation.ModuleID = eModuleID.tScenario And (NewAnimation.Flag And eAnimationFlags.Execute) <> 0 Then
+            If NewAnimation.ModuleID = ID_MAP And (NewAnimation.Flag And eAnimationFlags.Execute) <> 0 Then
                 moduleID = NewAnimation.Command \ 256
             Else
                 moduleID = NewAnimation.ModuleID
@@ -268,19 +268,19 @@ Partial Public Class frmMap
 
 
             Select Case moduleID
-                Case eModuleID.tDimmerT4
-                    ' T4 dimmers fold module and point into one address, so channel and point are
+                Case ID_VIRT
+                    ' Virtual points fold module and point into one address, so channel and point are
                     ' fixed to "1". Example: ModuleAdd 3, ModulePoint 5 gives 16*2+5 = 37.
                     .txtAddress.Text = 16 * (NewAnimation.ModuleAdd - 1) + NewAnimation.ModulePoint
                     .txtChannel.Text = "1"
                     .txtPoint.Text = "1"
-                Case eModuleID.tDimmerVntT4
-                    ' Unlike tDimmerT4, there is no -1 offset. Example: ModuleAdd 3, ModulePoint 5
+                Case ID_REGS
+                    ' Unlike virtual points, registers have no -1 offset. Example: ModuleAdd 3, ModulePoint 5
                     ' gives 53.
                     .txtAddress.Text = 16 * (NewAnimation.ModuleAdd) + NewAnimation.ModulePoint
                     .txtChannel.Text = "1"
                     .txtPoint.Text = "1"
-                Case eModuleID.tScenarioT4
+                Case ID_WORD
                     ' Example: ModuleAdd 2, ModulePoint 10 gives 256*2+10 = 522.
                     .txtAddress.Text = 256 * NewAnimation.ModuleAdd + NewAnimation.ModulePoint
                     .txtChannel.Text = "1"

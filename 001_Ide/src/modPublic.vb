@@ -54,10 +54,6 @@ Public Module modPublic
         DFCP4 = 3
     End Enum
 
-    Public Enum eFolderName
-        ButtonFolderName = 6
-    End Enum
-
     Public Enum eFontOptions
         Bold = &H1
         Italic = &H2
@@ -65,13 +61,6 @@ Public Module modPublic
 
     Public Enum eAnimationFlags
         Execute = &H8
-    End Enum
-
-    Public Enum eModuleID
-        tScenario = &H60
-        tDimmerT4 = &H70
-        tDimmerVntT4 = &H80
-        tScenarioT4 = &HB0
     End Enum
 
     ' Built-in codes that no dialog sets (the others are clsProperty.eBuiltInIDList).
