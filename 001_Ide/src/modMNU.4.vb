@@ -28,19 +28,19 @@ Partial Module modMNU
 
         For i = 0 To AnimationNum - 1
 
-            ' Elements with a command take their rectangle from the image area when fullscreen and
-            ' from the text area when FULLBOX. Otherwise they go straight to the built-in check
+            ' Elements with a command take their rectangle from the image area when they show images
+            ' and from the text area when they show text. Otherwise they go straight to the built-in check
             ' and skip the button module test.
             If Animation(i).Command <> 0 Then
 
                 ''''''''''''''''''''''''''''''''''''''''''''
                 '
-                'Fullscreen button
+                'Button on the images
                 '
                 ''''''''''''''''''''''''''''''''''''''''''''
-                If (Animation(i).Flag And FLAG_FULLSCREEN) <> 0 Then GoTo imageArea
+                If (Animation(i).Flag And FLAG_IMAGES) <> 0 Then GoTo imageArea
 
-                If (Animation(i).Flag And FLAG_FULLBOX) = 0 Then GoTo checkBuiltIn
+                If (Animation(i).Flag And FLAG_TEXT) = 0 Then GoTo checkBuiltIn
 
                 'resolution
 
@@ -53,9 +53,9 @@ Partial Module modMNU
 
             End If
 
-            ' Without a command, only basic and push buttons get handlers, using the image area.
+            ' Without a command, only map links and scenes get handlers, using the image area.
             Select Case Animation(i).ModuleID
-                Case MODULE_BASIC_BUTTON_BUTTON, MODULE_BASIC_PUSH_BUTTON
+                Case ID_MAP, ID_SCENE
                     GoTo imageArea
             End Select
 
@@ -158,18 +158,18 @@ keyFunc:
             If SkipUpdate(i) Then Continue For
             If SkipFunction(i) Then Continue For
 
-            ' Peripheral, DMX, Modbus, CENELEC and special-function modules add no Update line.
+            ' Virtual points, registers, words, DFCC and clock modules add no Update line.
             Select Case Animation(i).ModuleID
 
                 'Array - INT
 
-                Case MODULE_BASIC_INTEGER, MODULE_ADDITIONAL_FUNC
+                Case ID_DIGINP, ID_ANAINP
                     SetFUNC = SetFUNC & "    RUN(" & title & "IVar" & Format(Animation(i).ModuleAdd) & "_" & Format(i) & ");" & vbCrLf
 
-                Case 32, 175, MODULE_RS232_232, 36, 52, MODULE_ADVANCED_PROCESS
+                Case 32, 175, ID_DF8RIT, 36, 52, ID_DFDV
                     SetFUNC = SetFUNC & "    RUN(" & title & "OVar" & Format(Animation(i).ModuleAdd) & "_" & Format(i) & ");" & vbCrLf
 
-                Case MODULE_SPECIAL_COMMAND
+                Case ID_ANAOUT
                     Select Case Animation(i).BuiltInID
                         Case 5
                             Continue For
@@ -177,9 +177,9 @@ keyFunc:
                             SetFUNC = SetFUNC & "    RUN(" & title & "OVar" & Format(Animation(i).ModuleAdd) & "_" & Format(i) & ");" & vbCrLf
                     End Select
 
-                Case MODULE_ADVANCED_PERIPHERAL, MODULE_ADVANCED_DMX, MODULE_EXPERIMENTAL_MODBUS
+                Case ID_VIRT, ID_REGS, ID_WORD
 
-                Case MODULE_ADVANCED_CENELEC_LIGHT, MODULE_SPECIAL_FUNCTIONS
+                Case ID_DFCC, ID_CLOCK
 
             End Select
 
@@ -215,16 +215,16 @@ keyFunc:
 
                 'Array - INT
 
-                Case MODULE_BASIC_INTEGER, MODULE_ADDITIONAL_FUNC
+                Case ID_DIGINP, ID_ANAINP
                     ' In Refresh an element's routine runs only when its variable is nonzero.
                     SetFUNC = SetFUNC & "    IF(IVar." & Format(Animation(i).ModuleAdd) & " != 0 ? [RUN(" & title & "IVar" & Format(Animation(i).ModuleAdd) & "_" & Format(i) & ");] );" & vbCrLf
 
                     'Elements
 
-                Case 32, 175, MODULE_RS232_232, 36, 52, MODULE_ADVANCED_PROCESS
+                Case 32, 175, ID_DF8RIT, 36, 52, ID_DFDV
                     SetFUNC = SetFUNC & "    IF(OVar." & Format(Animation(i).ModuleAdd) & " != 0 ? [RUN(" & title & "OVar" & Format(Animation(i).ModuleAdd) & "_" & Format(i) & ");] );" & vbCrLf
 
-                Case MODULE_SPECIAL_COMMAND
+                Case ID_ANAOUT
 
                     Select Case Animation(i).BuiltInID
 
@@ -242,9 +242,9 @@ keyFunc:
 
                     End Select
 
-                Case MODULE_ADVANCED_PERIPHERAL, MODULE_ADVANCED_DMX, MODULE_EXPERIMENTAL_MODBUS
+                Case ID_VIRT, ID_REGS, ID_WORD
 
-                Case MODULE_ADVANCED_CENELEC_LIGHT
+                Case ID_DFCC
 
                     Select Case Animation(i).ModulePoint
 
@@ -282,7 +282,7 @@ keyFunc:
 
                     SetFUNC = SetFUNC & RefreshList(i)
 
-                Case MODULE_SPECIAL_FUNCTIONS
+                Case ID_CLOCK
 
                     Select Case Animation(i).ModulePoint
 
@@ -341,17 +341,17 @@ keyFunc:
 
                 'Array - INT
 
-                Case MODULE_BASIC_INTEGER, MODULE_ADDITIONAL_FUNC
+                Case ID_DIGINP, ID_ANAINP
                     SetFUNC = SetFUNC & "    LOAD(IVar." & Format(Animation(i).ModuleAdd) & ",0);" & vbCrLf
                     bolRefElement(Animation(i).ModuleAdd) = True
 
                     'Elements
 
-                Case 32, 175, MODULE_RS232_232, 36, 52, MODULE_ADVANCED_PROCESS
+                Case 32, 175, ID_DF8RIT, 36, 52, ID_DFDV
                     SetFUNC = SetFUNC & "    LOAD(OVar." & Format(Animation(i).ModuleAdd) & ",0);" & vbCrLf
                     bolRefElement(Animation(i).ModuleAdd) = True
 
-                Case MODULE_SPECIAL_COMMAND
+                Case ID_ANAOUT
 
                     Select Case Animation(i).BuiltInID
 
@@ -364,9 +364,9 @@ keyFunc:
 
                     End Select
 
-                Case MODULE_ADVANCED_PERIPHERAL, MODULE_ADVANCED_DMX, MODULE_EXPERIMENTAL_MODBUS
+                Case ID_VIRT, ID_REGS, ID_WORD
 
-                Case MODULE_ADVANCED_CENELEC_LIGHT, MODULE_SPECIAL_FUNCTIONS
+                Case ID_DFCC, ID_CLOCK
 
             End Select
 
@@ -399,7 +399,7 @@ nextFunc2:
 
                 'Array - INT
 
-                Case MODULE_BASIC_INTEGER
+                Case ID_DIGINP
 
                     SetFUNC = SetFUNC & "FUNC(" & title & "IVar" & Format(Animation(i).ModuleAdd) & "_" & Format(i) & ") {" & vbCrLf
 
@@ -411,7 +411,7 @@ nextFunc2:
 
                     SetFUNC = SetFUNC & "    CALC(sVal" & title & ",IMap." & Format(Animation(i).ModuleAdd) & ",sVal" & title & "," & DQ & "&" & DQ & ");" & vbCrLf
 
-                Case MODULE_ADDITIONAL_FUNC
+                Case ID_ANAINP
 
                     SetFUNC = SetFUNC & "FUNC(" & title & "IVar" & Format(Animation(i).ModuleAdd) & "_" & Format(i) & ") {" & vbCrLf
 
@@ -429,7 +429,7 @@ calcElement:
 
                     SetFUNC = SetFUNC & "    CALC(sVal" & title & ",OMap." & Format(Animation(i).ModuleAdd) & ",sVal" & title & "," & DQ & "&" & DQ & ");" & vbCrLf
 
-                Case MODULE_SPECIAL_COMMAND
+                Case ID_ANAOUT
 
                     Select Case Animation(i).BuiltInID
 
@@ -511,7 +511,7 @@ calcSend:
                     'Return the value
                     SetFUNC = SetFUNC & "    CALC(sVal" & title & ",fVal" & title & ",0.0," & DQ & "+" & DQ & ");" & vbCrLf
 
-                Case MODULE_ADVANCED_PERIPHERAL, MODULE_ADVANCED_DMX, MODULE_EXPERIMENTAL_MODBUS
+                Case ID_VIRT, ID_REGS, ID_WORD
 
                 Case 36
 calcCells:
@@ -542,7 +542,7 @@ calcCells:
                     SetFUNC = SetFUNC & "FUNC(" & title & "OVar" & Format(Animation(i).ModuleAdd) & "_" & Format(i) & ") {" & vbCrLf
                     SetFUNC = SetFUNC & "    CALC(sVal" & title & ",OMap." & Format(Animation(i).ModuleAdd) & ",4," & DQ & "&" & DQ & ");" & vbCrLf
 
-                Case MODULE_ADVANCED_PROCESS
+                Case ID_DFDV
                     ' Point 1 keeps the low 7 bits and is scaled; other points test bit 7 (value
                     ' 128).
                     If (Animation(i).ModulePoint = 1) Then
@@ -559,11 +559,11 @@ calcCells:
 
                     End If
 
-                Case MODULE_RS232_232
+                Case ID_DF8RIT
 
-                    ' When Command is FLAG_RS_232 the real command is in CommandAux. Receive
-                    ' commands use the single-bit test and send commands use the two-bit cells.
-                    If Animation(i).Command = FLAG_RS_232 Then
+                    ' When Command is CMD_AUX the real command is in CommandAux. The on/off
+                    ' commands use the single-bit test and the valve commands use the two-bit cells.
+                    If Animation(i).Command = CMD_AUX Then
                         cmd = Animation(i).CommandAux
                     Else
                         cmd = Animation(i).Command
@@ -571,11 +571,11 @@ calcCells:
 
                     Select Case cmd
 
-                        Case RS_232_RCV_NOSIZE, RS_232_RCV_SIZE, RS_232_RCV_TERMINATOR, RS_232_RCV_HEADER_LEN, RS_232_RCV_GROUP
+                        Case CMD_TOGGLE, CMD_TEMPORARY, CMD_SET, CMD_RESET, CMD_PULSE
 
                             GoTo calcElement
 
-                        Case RS_232_SEND_FB, RS_232_SEND_MB, RS_232_SEND_MR, RS_232_SEND_SRP, RS_232_SEND_HEX
+                        Case CMD_OPEN, CMD_CLOSE, CMD_STOP, CMD_MANUAL_OPEN, CMD_MANUAL_CLOSE
 
                             GoTo calcCells
 
@@ -587,7 +587,7 @@ calcCells:
 
                     End Select
 
-                Case MODULE_ADVANCED_CENELEC_LIGHT, MODULE_SPECIAL_FUNCTIONS
+                Case ID_DFCC, ID_CLOCK
 
             End Select
 
@@ -597,19 +597,19 @@ nextID:
             ' above, or the script gets unbalanced braces.
             Select Case Animation(i).ModuleID
 
-                Case MODULE_BASIC_INTEGER, MODULE_ADDITIONAL_FUNC
+                Case ID_DIGINP, ID_ANAINP
 
                     SetFUNC = SetFUNC & RefreshList(i)
                     SetFUNC = SetFUNC & "}" & vbCrLf
 
-                Case 32, 175, MODULE_SPECIAL_COMMAND, MODULE_RS232_232, 36, 52, MODULE_ADVANCED_PROCESS
+                Case 32, 175, ID_ANAOUT, ID_DF8RIT, 36, 52, ID_DFDV
 
                     SetFUNC = SetFUNC & RefreshList(i)
                     SetFUNC = SetFUNC & "}" & vbCrLf
 
-                Case MODULE_ADVANCED_PERIPHERAL, MODULE_ADVANCED_DMX, MODULE_EXPERIMENTAL_MODBUS
+                Case ID_VIRT, ID_REGS, ID_WORD
 
-                Case MODULE_ADVANCED_CENELEC_LIGHT, MODULE_SPECIAL_FUNCTIONS
+                Case ID_DFCC, ID_CLOCK
 
             End Select
 

@@ -13,38 +13,22 @@ Public Module modPublic
     ' Command record size: ADDID = SIZECMDADD - 1, ADDOK = SIZECMDADD (modCommon).
     Public Const SIZECMDADD = 15
 
-    ' Flag bits of an MNU key (modMNU.4).
-    Public Const FLAG_FULLSCREEN As Integer = &H1
-    Public Const FLAG_FULLBOX As Integer = &H2
-    ' Command value meaning "the real RS232 command is in CommandAux".
-    Public Const FLAG_RS_232 As Integer = &HF
+    ' Flag bits of an element: it shows images, it shows text.
+    Public Const FLAG_IMAGES As Integer = &H1
+    Public Const FLAG_TEXT As Integer = &H2
 
-    ' Module codes (ModuleID) as the MNU export names them.
-    Public Const MODULE_BASIC_INTEGER As Byte = &H10
-    Public Const MODULE_ADDITIONAL_FUNC As Byte = &H30
-    Public Const MODULE_SPECIAL_COMMAND As Byte = &H40
-    Public Const MODULE_RS232_232 As Byte = &HA
-    Public Const MODULE_ADVANCED_PROCESS As Byte = &HF3
-    Public Const MODULE_ADVANCED_PERIPHERAL As Byte = &H70
-    Public Const MODULE_ADVANCED_DMX As Byte = &H80
-    Public Const MODULE_EXPERIMENTAL_MODBUS As Byte = &HB0
-    Public Const MODULE_ADVANCED_CENELEC_LIGHT As Byte = &H5F
-    Public Const MODULE_SPECIAL_FUNCTIONS As Byte = &HF
-    Public Const MODULE_BASIC_BUTTON_BUTTON As Byte = &H60
-    Public Const MODULE_BASIC_PUSH_BUTTON As Byte = &H90
-
-    ' RS232 module commands (CommandAux): receive commands with a single state, send commands with
-    ' a two-bit cell.
-    Public Const RS_232_RCV_NOSIZE = 1
-    Public Const RS_232_RCV_SIZE = 2
-    Public Const RS_232_RCV_TERMINATOR = 3
-    Public Const RS_232_RCV_HEADER_LEN = 4
-    Public Const RS_232_RCV_GROUP = 14
-    Public Const RS_232_SEND_FB = 5
-    Public Const RS_232_SEND_MB = 6
-    Public Const RS_232_SEND_MR = 7
-    Public Const RS_232_SEND_SRP = 8
-    Public Const RS_232_SEND_HEX = 9
+    ' Commands as frmIconCfg's command buttons set them; with CMD_AUX the command is in CommandAux.
+    Public Const CMD_TOGGLE = 1
+    Public Const CMD_TEMPORARY = 2
+    Public Const CMD_SET = 3
+    Public Const CMD_RESET = 4
+    Public Const CMD_PULSE = 14
+    Public Const CMD_OPEN = 5
+    Public Const CMD_CLOSE = 6
+    Public Const CMD_STOP = 7
+    Public Const CMD_MANUAL_OPEN = 8
+    Public Const CMD_MANUAL_CLOSE = 9
+    Public Const CMD_AUX As Integer = &HF
 
     ' ProjectTarget values, named as the status bar shows the target (0 is WEBS/DFWEB).
     Public Enum Target
