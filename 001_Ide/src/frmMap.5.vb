@@ -413,11 +413,11 @@ Partial Public Class frmMap
         '   v = new current value
 
         Dim s As Single, AddI As Byte, m As Integer
-        Dim A As Byte, B As Integer, f As Single, fo As Single, fs As Single, ff As Single, T As Byte
+        Dim A As Byte, B As Integer, fFull As Single, fFieldZero As Single, fZero As Single, fFieldFull As Single, T As Byte
         ' Indexes 0 to 7 are valid, and index 0 and index 7 show the same text. Larger day values
         ' are clamped to 7 before lookup.
         Dim d() As String = {LMsg(17), LMsg(11), LMsg(12), LMsg(13), LMsg(14), LMsg(15), LMsg(16), LMsg(17)}
-        Dim SingleToTextField As Boolean = False, r As String
+        Dim Negative As Boolean = False, r As String
         Dim Update As Boolean = False
 
         ' this routine is invoked when defined module changes for the event associated with it for any used element in view
@@ -435,10 +435,10 @@ Partial Public Class frmMap
             T = Animation(i).ModuleID                               ' set the element type for the evaluation of the element as the initial
         End If
 
-        fs = Animation(i).ZeroValue
-        f = Animation(i).FullScaleValue
-        fo = Animation(i).FieldZeroValue
-        ff = Animation(i).FieldFullScaleValue
+        fZero = Animation(i).ZeroValue
+        fFull = Animation(i).FullScaleValue
+        fFieldZero = Animation(i).FieldZeroValue
+        fFieldFull = Animation(i).FieldFullScaleValue
         B = Animation(i).Mask
 
         Select Case T
@@ -503,10 +503,10 @@ Multiplex:
                 ' A 16-bit raw value is read as two's complement only when the field zero is
                 ' negative. The magnitude is taken here (65535 becomes 1), and the sign is put
                 ' back on the scaled result.
-                If fo < 0 AndAlso v >= 32768 Then
+                If fFieldZero < 0 AndAlso v >= 32768 Then
                     v = v Xor 65535
                     v = v + 1
-                    SingleToTextField = True
+                    Negative = True
                 End If
                 ' Shift the value and the mask right together until the mask's lowest set bit
                 ' reaches bit 0. For example, mask &HF0 and value &HA5 shift four times to mask
@@ -518,14 +518,14 @@ Multiplex:
                     If B = 0 Then Exit Do
                 Loop
                 v = v And B
-                ' Linear map from the field range fo..ff to the display range fs..f (fs holds
-                ' ZeroValue and f holds FullScaleValue). For example, fo=0, ff=255, fs=0, f=100
-                ' and v=51 give s=20.
-                s = fs + (v - fo) * (f - fs) / (ff - fo)
-                ' 0/0 happens when v equals fo and the field range is empty; the result then falls
+                ' Linear map from the field range fFieldZero..fFieldFull to the display range
+                ' fZero..fFull. For example, fFieldZero=0, fFieldFull=255, fZero=0, fFull=100 and v=51
+                ' give s=20.
+                s = fZero + (v - fFieldZero) * (fFull - fZero) / (fFieldFull - fFieldZero)
+                ' 0/0 happens when v equals fFieldZero and the field range is empty; the result then falls
                 ' back to the field zero.
-                If Double.IsNaN(s) Then s = fo
-                If SingleToTextField Then s = -s
+                If Double.IsNaN(s) Then s = fFieldZero
+                If Negative Then s = -s
                 ' here i must updatebar in the tag, if i'm manage bar slider or thermometer
                 ' control, in the 2 case is necessare to update the % value and not the
                 '

@@ -12,9 +12,9 @@ Partial Class frmMap
     Public Sub SetAnimation(ByVal n As Integer)
         Dim aux2 As String, ModuleAdd As Byte, ModulePoint As Byte, ModuleID As Byte
         Dim v As ucVBarGraph, h As ucHBarGraph, hs As ucHSlider, vs As ucVSlider, rp As ucLinearColorPicker, rc As ucCircularColorPicker, fr As ucWebFrame
-        Dim flx As Boolean, fTimerVarCst As Boolean
+        Dim fBold As Boolean, fItalic As Boolean
         Dim ffam() As System.Drawing.FontFamily
-        Dim flagnrrofonts As Boolean, auxstr As String
+        Dim fFontFound As Boolean, auxstr As String
         Dim auxn As Single
         Dim allfonts As InstalledFontCollection
         Dim fontfamy As FontFamily
@@ -220,35 +220,35 @@ Partial Class frmMap
         End If
 
         If (NewAnimation.Flag And &H2) <> 0 Then
-            flx = False
-            fTimerVarCst = False
+            fBold = False
+            fItalic = False
             auxn = NewAnimation.TextFontSize
             auxstr = ByteArrayToString(NewAnimation.TextFontName)
             ' Bit 1 of TextFontFlag selects bold and bit 2 selects italic. Both set gives bold
             ' italic.
-            If (NewAnimation.TextFontFlag And &H1) <> 0 Then flx = True
-            If (NewAnimation.TextFontFlag And &H2) <> 0 Then fTimerVarCst = True
+            If (NewAnimation.TextFontFlag And &H1) <> 0 Then fBold = True
+            If (NewAnimation.TextFontFlag And &H2) <> 0 Then fItalic = True
 
             allfonts = New System.Drawing.Text.InstalledFontCollection
             ffam = allfonts.Families
-            flagnrrofonts = False
+            fFontFound = False
             For i = 0 To ffam.Length - 1
                 If ffam(i).Name = auxstr Then
-                    flagnrrofonts = True
+                    fFontFound = True
                     Exit For
                 End If
             Next i
             ' A font name that is not installed falls back to the first installed family rather
             ' than failing.
-            If Not flagnrrofonts Then auxstr = ffam(0).Name
+            If Not fFontFound Then auxstr = ffam(0).Name
             For i = 0 To ffam.Length - 1
                 ffam(i).Dispose()
             Next i
             allfonts.Dispose()
 
             fontfamy = New System.Drawing.FontFamily(auxstr)
-            If flx Then
-                If fTimerVarCst Then
+            If fBold Then
+                If fItalic Then
                     ' If the family cannot supply the requested style, the Font constructor throws
                     ' and the label keeps its previous font.
                     Try
@@ -264,7 +264,7 @@ Partial Class frmMap
                     End Try
                 End If
             Else
-                If fTimerVarCst Then
+                If fItalic Then
                     Try
                         italicfont = New System.Drawing.Font(fontfamy, auxn, Drawing.FontStyle.Italic, System.Drawing.GraphicsUnit.Point)
                         lblAnimation(n).Font = italicfont

@@ -8,13 +8,13 @@ Partial Module modHTML
    Private Function SetCommandUrl(ByVal id As Byte, ByVal ref As String, ByVal Command As Byte, ByVal i As Integer) As String
       Dim value As Single
       Dim point As Byte = Animation(i).ModulePoint
-      Dim Source = Animation(i).Value
-      Dim target = Animation(i).ZeroValue
-      Dim command_range = Animation(i).FullScaleValue
-      Dim command_target = Animation(i).FieldZeroValue
-      Dim range = Animation(i).FieldFullScaleValue
+      Dim rawValue = Animation(i).Value
+      Dim zero = Animation(i).ZeroValue
+      Dim fullScale = Animation(i).FullScaleValue
+      Dim fieldZero = Animation(i).FieldZeroValue
+      Dim fieldFullScale = Animation(i).FieldFullScaleValue
       Dim Mask = Animation(i).Mask
-      Dim [type] = Animation(i).Command
+      Dim fullCommand = Animation(i).Command
       Dim ext As String
       Dim CgiName As String = ""
 
@@ -52,18 +52,18 @@ ANALOG_COMMAND:
                   ' the FieldZeroValue..FieldFullScaleValue span. With zero 0, full scale 100,
                   ' field 4..20 and value 50, this sends 4 + 50 * 16 / 100 = 12. Equal zero and
                   ' full scale give an infinite or NaN value.
-                  value = command_target + (Source - target) * (range - command_target) / (command_range - target)
+                  value = fieldZero + (rawValue - zero) * (fieldFullScale - fieldZero) / (fullScale - zero)
                   CgiName = "AO_SET" & ext & "?" & LeftStr(ref, 2) & "=" & RightStr(ref, Len(ref) - 2) & "=" & FormatPoint(value, "") & ";" & Format$(Mask)
                Case 13
 
                Case 10
                   ' The step is scaled by the ratio of the two spans, without any offset. With
                   ' spans 100 and 16, a step of 5 becomes 0.8.
-                  value = Source * (range - command_target) / (command_range - target)
-                  CgiName = "AO_INC" & ext & "?" & LeftStr(ref, 2) & "=" & RightStr(ref, Len(ref) - 2) & "=+" & FormatPoint(value, "") & ";" & Format$(Mask) & ";" & Format$(command_target) & ";" & Format$(range)
+                  value = rawValue * (fieldFullScale - fieldZero) / (fullScale - zero)
+                  CgiName = "AO_INC" & ext & "?" & LeftStr(ref, 2) & "=" & RightStr(ref, Len(ref) - 2) & "=+" & FormatPoint(value, "") & ";" & Format$(Mask) & ";" & Format$(fieldZero) & ";" & Format$(fieldFullScale)
                Case 11
-                  value = Source * (range - command_target) / (command_range - target)
-                  CgiName = "AO_INC" & ext & "?" & LeftStr(ref, 2) & "=" & RightStr(ref, Len(ref) - 2) & "=-" & FormatPoint(value, "") & ";" & Format$(Mask) & ";" & Format$(command_target) & ";" & Format$(range)
+                  value = rawValue * (fieldFullScale - fieldZero) / (fullScale - zero)
+                  CgiName = "AO_INC" & ext & "?" & LeftStr(ref, 2) & "=" & RightStr(ref, Len(ref) - 2) & "=-" & FormatPoint(value, "") & ";" & Format$(Mask) & ";" & Format$(fieldZero) & ";" & Format$(fieldFullScale)
                Case 16
                   point = 1
                   ' Point becomes the 1-based position of the lowest set bit of Mask, so a mask of
@@ -82,7 +82,7 @@ ANALOG_COMMAND:
 
          Case 36
 STATE_COMMAND:
-            Select Case [type]
+            Select Case fullCommand
                Case 8
                Case 9
                Case 5
@@ -98,10 +98,10 @@ STATE_COMMAND:
             GoTo STATE_COMMAND
 
          Case 10
-            If ([type] = 0 Or [type] = 1 Or [type] = 3 Or [type] = 4 Or [type] = 14 Or [type] = 2) Then
+            If (fullCommand = 0 Or fullCommand = 1 Or fullCommand = 3 Or fullCommand = 4 Or fullCommand = 14 Or fullCommand = 2) Then
                GoTo DIGITAL_COMMAND
             End If
-            If ([type] = 5 Or [type] = 6 Or [type] = 7 Or [type] = 8 Or [type] = 9) Then
+            If (fullCommand = 5 Or fullCommand = 6 Or fullCommand = 7 Or fullCommand = 8 Or fullCommand = 9) Then
                ' This maps points 1, 2, 3 and 4 to 1, 2, 2 and 3.
                point = point \ 2 + 1
                GoTo STATE_COMMAND

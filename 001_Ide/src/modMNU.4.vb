@@ -5,7 +5,7 @@ Partial Module modMNU
     Private Function SetFUNC() As String
 
         Dim mskBand As UShort
-        Dim zVar, fScale, fzero, fieldSpan As Single
+        Dim zeroVal, fScale, fzero, fieldFull As Single
         Dim msk, n As Integer
         Dim cmd As UShort
         Dim tmp As String
@@ -389,10 +389,10 @@ nextFunc2:
             If SkipUpdate(i) Then Continue For
             If SkipFormula(i) Then Continue For
 
-            zVar = Animation(i).ZeroValue
+            zeroVal = Animation(i).ZeroValue
             fScale = Animation(i).FullScaleValue
             fzero = Animation(i).FieldZeroValue
-            fieldSpan = Animation(i).FieldFullScaleValue
+            fieldFull = Animation(i).FieldFullScaleValue
             mskBand = Animation(i).Mask
 
             Select Case Animation(i).ModuleID
@@ -479,32 +479,32 @@ calcSend:
                     'Calculate the value
 
                     SetFUNC = SetFUNC & "    CALC(fValA" & title & ",sVal" & title & "," & FormatPoint(fzero, "0.0") & "," & DQ & "-" & DQ & ");" & vbCrLf
-                    SetFUNC = SetFUNC & "    CALC(fValB" & title & "," & FormatPoint(fScale, "0.0") & "," & FormatPoint(zVar, "0.0") & "," & DQ & "-" & DQ & ");" & vbCrLf
+                    SetFUNC = SetFUNC & "    CALC(fValB" & title & "," & FormatPoint(fScale, "0.0") & "," & FormatPoint(zeroVal, "0.0") & "," & DQ & "-" & DQ & ");" & vbCrLf
 
                     SetFUNC = SetFUNC & "    CALC(fValA" & title & ",fValA" & title & ",fValB" & title & "," & DQ & "*" & DQ & ");" & vbCrLf
 
-                    SetFUNC = SetFUNC & "    CALC(fValB" & title & "," & FormatPoint(fieldSpan, "0.0") & "," & FormatPoint(fzero, "0.0") & "," & DQ & "-" & DQ & ");" & vbCrLf
+                    SetFUNC = SetFUNC & "    CALC(fValB" & title & "," & FormatPoint(fieldFull, "0.0") & "," & FormatPoint(fzero, "0.0") & "," & DQ & "-" & DQ & ");" & vbCrLf
 
                     ' Guards the division when the field span is zero (FieldFullScaleValue equals
                     ' FieldZeroValue).
                     SetFUNC = SetFUNC & "    IF(fValB" & title & " != 0.0 ? [CALC(fValA" & title & ",fValA" & title & ",fValB" & title & "," & DQ & "/" & DQ & ");] : [LOAD(fValA" & title & "," & FormatPoint(fScale, "0.0") & ");] );" & vbCrLf
 
-                    SetFUNC = SetFUNC & "    CALC(fVal" & title & ",fValA" & title & "," & FormatPoint(zVar, "0.0") & "," & DQ & "+" & DQ & ");" & vbCrLf
+                    SetFUNC = SetFUNC & "    CALC(fVal" & title & ",fValA" & title & "," & FormatPoint(zeroVal, "0.0") & "," & DQ & "+" & DQ & ");" & vbCrLf
 
                     If (fzero < 0) Then
                         SetFUNC = SetFUNC & "    IF(iVal" & title & " != 0 ? [CALC(fVal" & title & ",0.0,fVal" & title & "," & DQ & "-" & DQ & ");] );" & vbCrLf
                     End If
 
-                    ' Clamp to the display range whichever end is larger. For example, zVar 100
+                    ' Clamp to the display range whichever end is larger. For example, zeroVal 100
                     ' with fScale 0 still limits the result to 0..100.
-                    If (zVar < fScale) Then
+                    If (zeroVal < fScale) Then
 
-                        SetFUNC = SetFUNC & "    IF(fVal" & title & " < " & FormatPoint(zVar, "0.0") & " ? [LOAD(fVal" & title & "," & FormatPoint(zVar, "0.0") & ");] );" & vbCrLf
+                        SetFUNC = SetFUNC & "    IF(fVal" & title & " < " & FormatPoint(zeroVal, "0.0") & " ? [LOAD(fVal" & title & "," & FormatPoint(zeroVal, "0.0") & ");] );" & vbCrLf
                         SetFUNC = SetFUNC & "    IF(fVal" & title & " > " & FormatPoint(fScale, "0.0") & " ? [LOAD(fVal" & title & "," & FormatPoint(fScale, "0.0") & ");] );" & vbCrLf
 
                     Else
 
-                        SetFUNC = SetFUNC & "    IF(fVal" & title & " > " & FormatPoint(zVar, "0.0") & " ? [LOAD(fVal" & title & "," & FormatPoint(zVar, "0.0") & ");] );" & vbCrLf
+                        SetFUNC = SetFUNC & "    IF(fVal" & title & " > " & FormatPoint(zeroVal, "0.0") & " ? [LOAD(fVal" & title & "," & FormatPoint(zeroVal, "0.0") & ");] );" & vbCrLf
                         SetFUNC = SetFUNC & "    IF(fVal" & title & " < " & FormatPoint(fScale, "0.0") & " ? [LOAD(fVal" & title & "," & FormatPoint(fScale, "0.0") & ");] );" & vbCrLf
 
                     End If

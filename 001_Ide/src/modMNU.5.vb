@@ -14,7 +14,7 @@ Partial Module modMNU
         Dim fullVal As Single
         Dim fieldZero As Single, fieldFull As Single
         Dim mask As UShort
-        Dim CurrentNormState As Single
+        Dim zeroVal As Single
         Dim cmd As UShort
 
         For q = 0 To AnimationNum - 1
@@ -122,12 +122,12 @@ Partial Module modMNU
                 If Animation(q).BuiltInID Then
                     ' Any nonzero BuiltInID enters here. The zero, full-scale, field values and
                     ' mask must all equal the chosen entry's before it is marked.
-                    CurrentNormState = Animation(q).ZeroValue
+                    zeroVal = Animation(q).ZeroValue
                     fullVal = Animation(q).FullScaleValue
                     fieldZero = Animation(q).FieldZeroValue
                     fieldFull = Animation(q).FieldFullScaleValue
                     mask = Animation(q).Mask
-                    If (CurrentNormState = Animation(index).ZeroValue) And (fullVal = Animation(index).FullScaleValue) And (fieldZero = Animation(index).FieldZeroValue) And (fieldFull = Animation(index).FieldFullScaleValue) And (mask = Animation(index).Mask) Then
+                    If (zeroVal = Animation(index).ZeroValue) And (fullVal = Animation(index).FullScaleValue) And (fieldZero = Animation(index).FieldZeroValue) And (fieldFull = Animation(index).FieldFullScaleValue) And (mask = Animation(index).Mask) Then
                         Select Case Animation(q).BuiltInID
                             Case 1
                                 SkipFunction(q) = True

@@ -24,7 +24,7 @@ Partial Module modMNU
 		Dim Module_Id As Byte
 		Dim ModuleAddress As Byte
 		Dim ModulePoint As Byte
-		Dim SlideMin, SlideMax As Single
+		Dim fValue As Single
 		Dim fZeroVal, fFullScale As Single
 		Dim fFieldZero, fFieldFS As Single
 		Dim Mask As UShort
@@ -39,7 +39,7 @@ Partial Module modMNU
 			Cmd = Animation(i).CommandAux
 			ModuleAddress = Animation(i).ModuleAddAux
 			ModulePoint = Animation(i).ModulePointAux
-			SlideMin = Animation(i).ValueAux
+			fValue = Animation(i).ValueAux
 			fZeroVal = Animation(i).ZeroValueAux
 			fFullScale = Animation(i).FullScaleValueAux
 			fFieldZero = Animation(i).FieldZeroValueAux
@@ -50,7 +50,7 @@ Partial Module modMNU
 			Cmd = Animation(i).Command
 			ModuleAddress = Animation(i).ModuleAdd
 			ModulePoint = Animation(i).ModulePoint
-			SlideMin = Animation(i).Value
+			fValue = Animation(i).Value
 			fZeroVal = Animation(i).ZeroValue
 			fFullScale = Animation(i).FullScaleValue
 			fFieldZero = Animation(i).FieldZeroValue
@@ -180,11 +180,11 @@ resetDOUT:
 		Dim Module_Id As Byte
 		Dim ModuleAddress As Byte
 		Dim ModulePoint As Byte
-		Dim SlideMin, SlideMax As Single
+		Dim fValue As Single
 		Dim fZeroVal, fFullScale As Single
 		Dim fFieldZero, fFieldFS As Single
 		Dim Mask As UShort
-		Dim Warns As String
+		Dim PageName As String
 		Dim BuiltIn As Byte
 		SetCommandUp = ""
 		Dim aux() As String
@@ -195,7 +195,7 @@ resetDOUT:
 			Cmd = Animation(i).CommandAux
 			ModuleAddress = Animation(i).ModuleAddAux
 			ModulePoint = Animation(i).ModulePointAux
-			SlideMin = Animation(i).ValueAux
+			fValue = Animation(i).ValueAux
 			fZeroVal = Animation(i).ZeroValueAux
 			fFullScale = Animation(i).FullScaleValueAux
 			fFieldZero = Animation(i).FieldZeroValueAux
@@ -206,7 +206,7 @@ resetDOUT:
 			Cmd = Animation(i).Command
 			ModuleAddress = Animation(i).ModuleAdd
 			ModulePoint = Animation(i).ModulePoint
-			SlideMin = Animation(i).Value
+			fValue = Animation(i).Value
 			fZeroVal = Animation(i).ZeroValue
 			fFullScale = Animation(i).FullScaleValue
 			fFieldZero = Animation(i).FieldZeroValue
@@ -293,7 +293,7 @@ resetANA:
 					Case Else
 						' Every analog command except 13 sends the fixed Value instead of typed
 						' input.
-						SetCommandUp = SetCommandUp & "    LOAD(fOperV," & Replace(Format(SlideMin, "0.0000"), ",", ".") & ");" & vbCrLf
+						SetCommandUp = SetCommandUp & "    LOAD(fOperV," & Replace(Format(fValue, "0.0000"), ",", ".") & ");" & vbCrLf
 				End Select
 				SetCommandUp = SetCommandUp & "    LOAD(fOperZ," & Replace(Format(fZeroVal, "0.0000"), ",", ".") & ");" & vbCrLf
 				SetCommandUp = SetCommandUp & "    LOAD(fOperFS," & Replace(Format(fFullScale, "0.0000"), ",", ".") & ");" & vbCrLf
@@ -361,16 +361,16 @@ resetDOUT:
 				GoTo resetDOUT
 
 			Case 96
-				Warns = GetDescription(Animation(i))
+				PageName = GetDescription(Animation(i))
 				' A description starting with "sys" may carry a zone number after a space. For
-				' "sysdfct 5", Warns becomes "sysdfct", DFCTZone is loaded with 4 and the jump
+				' "sysdfct 5", PageName becomes "sysdfct", DFCTZone is loaded with 4 and the jump
 				' runs Showsysdfct.
-				If LCase(LeftStr(LCase(Warns), 3)) = "sys" Then
-					aux = Warns.Split()
+				If LCase(LeftStr(LCase(PageName), 3)) = "sys" Then
+					aux = PageName.Split()
 					If UBound(aux) > 0 Then
-						Warns = aux(0)
+						PageName = aux(0)
 						Cmd = CUShort(Val(aux(1)))
-						Select Case LCase(LeftStr(LCase(Warns), 7))
+						Select Case LCase(LeftStr(LCase(PageName), 7))
 							Case "sysdfct"
 								' Zones are entered 1-based and loaded 0-based; numbers outside
 								' 1–32 (or 1–15 for DFCK) load no zone but still jump.
@@ -391,9 +391,9 @@ resetDOUT:
 				' a password check; level 0 jumps directly.
 				ModuleAddress = CByte((Animation(i).Flag \ 256) And 255)
 				If ModuleAddress = 0 Then
-					SetCommandUp = SetCommandUp & "    RUN(Show" & Warns & ");" & vbCrLf
+					SetCommandUp = SetCommandUp & "    RUN(Show" & PageName & ");" & vbCrLf
 				Else
-					SetCommandUp = SetCommandUp & "    LOAD(pShow>" & Chr(34) & "Show" & Warns & Chr(34) & ");" & vbCrLf
+					SetCommandUp = SetCommandUp & "    LOAD(pShow>" & Chr(34) & "Show" & PageName & Chr(34) & ");" & vbCrLf
 					SetCommandUp = SetCommandUp & "    LOAD(Authorization," & Format((Animation(i).Flag \ 256) And 255) & ");" & vbCrLf
 					SetCommandUp = SetCommandUp & "    RUN(CheckPassword);" & vbCrLf
 				End If
