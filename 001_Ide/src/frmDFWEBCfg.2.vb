@@ -170,17 +170,17 @@ Partial Public Class frmDFWEBCfg
         Dim pos As Integer
         Dim FrameAddress As Byte
         Dim ModuleType As Byte
-        Dim KeyName As String
-        Dim chari As Integer
+        Dim sxml As String
+        Dim addr As Integer
 
         ' Read the whole configuration file
         Dim fileReader = New StreamReader(fName)
         ' The whole file is held as one string, and every check below searches it with InStr.
-        KeyName = fileReader.ReadToEnd()
+        sxml = fileReader.ReadToEnd()
         fileReader.Close()
 
         ' Check if DFWEB master or slave
-        If InStr(KeyName, "<DFWEB>~Master~</DFWEB>") <> 0 Then
+        If InStr(sxml, "<DFWEB>~Master~</DFWEB>") <> 0 Then
             ' Only this exact text selects master. A missing or differently written tag selects
             ' slave.
             optMaster.Checked = True
@@ -189,7 +189,7 @@ Partial Public Class frmDFWEBCfg
         End If
 
         ' Check for existing DFCCx
-        If InStr(KeyName, "<DFCC1>") <> 0 Then
+        If InStr(sxml, "<DFCC1>") <> 0 Then
             ' Each coordinator box is set both ways, so it reflects only this file and not an
             ' earlier state.
             chkDFCC1.Checked = True
@@ -197,13 +197,13 @@ Partial Public Class frmDFWEBCfg
             chkDFCC1.Checked = False
         End If
 
-        If InStr(KeyName, "<DFCC2>") <> 0 Then
+        If InStr(sxml, "<DFCC2>") <> 0 Then
             chkDFCC2.Checked = True
         Else
             chkDFCC2.Checked = False
         End If
 
-        If InStr(KeyName, "<DFCC3>") <> 0 Then
+        If InStr(sxml, "<DFCC3>") <> 0 Then
             chkDFCC3.Checked = True
         Else
             chkDFCC3.Checked = False
@@ -213,37 +213,37 @@ Partial Public Class frmDFWEBCfg
         pos = 0
         Do
             ' Find position of beginning of I/O description
-            pos = InStr(pos + 1, KeyName, "<DF")
+            pos = InStr(pos + 1, sxml, "<DF")
             If pos = 0 Then
                 Exit Do
             End If
 
-            Dim bInput As Byte
+            Dim bOutput As Byte
             ' Other tags that also begin with "<DF", such as <DFWEB> and <DFCCx>, fall through to
             ' Continue Do and are skipped.
-            If Mid$(KeyName, pos + 3, 2) = "IN" Then
-                bInput = 0
+            If Mid$(sxml, pos + 3, 2) = "IN" Then
+                bOutput = 0
                 ' Val reads at most three characters and stops at the first non-digit, so
                 ' "<DFIN7>" gives 7. A value above 255 does not fit the Byte and raises
                 ' OverflowException.
-                FrameAddress = Val(Mid$(KeyName, pos + 5, 3))
-            ElseIf Mid$(KeyName, pos + 3, 3) = "OUT" Then
-                bInput = 1
-                FrameAddress = Val(Mid$(KeyName, pos + 6, 3))
+                FrameAddress = Val(Mid$(sxml, pos + 5, 3))
+            ElseIf Mid$(sxml, pos + 3, 3) = "OUT" Then
+                bOutput = 1
+                FrameAddress = Val(Mid$(sxml, pos + 6, 3))
             Else
                 ' Get next tag
                 Continue Do
             End If
 
             ' Find position of beginning of card start
-            pos = InStr(pos, KeyName, ">")
+            pos = InStr(pos, sxml, ">")
 
             ' Get card number
-            ModuleType = Val(Mid$(KeyName, pos + 1, 3))
+            ModuleType = Val(Mid$(sxml, pos + 1, 3))
 
             ' As a worked example, "<DFIN012>065" stores 65 in ConfInp(12) and shows "DF4I" in row
             ' 11, column 0.
-            If bInput = 0 Then
+            If bOutput = 0 Then
                 ConfInp(FrameAddress) = ModuleType
 
                 ' Grid rows are zero-based, so address 1 is row 0. The grid must have at least
@@ -271,26 +271,26 @@ Partial Public Class frmDFWEBCfg
 
             ' The next "<DF" search starts after this closing tag. With no closing tag, parsing
             ' stops here.
-            pos = InStr(pos, KeyName, "</DF")
+            pos = InStr(pos, sxml, "</DF")
             If pos = 0 Then
                 Exit Do
             End If
         Loop While pos <> 0
 
-        For chari = 1 To 255
+        For addr = 1 To 255
             ' SetCellBackground returns a value that, plus one, becomes the loop address, and Next
             ' then adds one more. If it returns the row it was given, the loop goes on to the next
-            ' address: chari 5 passes row 4, gets 4 back, becomes 5, then 6. A return of 6 gives
-            ' chari 7, then 8, so addresses 6 and 7 are never checked.
-            If ConfInp(chari) Then
-                chari = SetCellBackground(chari - 1, 0, ConfInp(chari)) + 1
+            ' address: addr 5 passes row 4, gets 4 back, becomes 5, then 6. A return of 6 gives
+            ' addr 7, then 8, so addresses 6 and 7 are never checked.
+            If ConfInp(addr) Then
+                addr = SetCellBackground(addr - 1, 0, ConfInp(addr)) + 1
             End If
         Next
 
         ' The output column uses the same skip rule, applied to ConfOut.
-        For chari = 1 To 255
-            If ConfOut(chari) Then
-                chari = SetCellBackground(chari - 1, 1, ConfOut(chari)) + 1
+        For addr = 1 To 255
+            If ConfOut(addr) Then
+                addr = SetCellBackground(addr - 1, 1, ConfOut(addr)) + 1
             End If
         Next
 

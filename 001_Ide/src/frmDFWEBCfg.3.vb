@@ -11,9 +11,9 @@ Partial Public Class frmDFWEBCfg
         Dim sxml As String
 
         Dim index As Integer
-        Dim TmpConf As Byte
+        Dim bOutput As Byte
         Dim Address As Byte
-        Dim Variab As Byte
+        Dim ModuleType As Byte
         Dim Start As Integer
 
         ptrF = New System.IO.StreamReader(fName)
@@ -52,12 +52,12 @@ Partial Public Class frmDFWEBCfg
             ' "LOAD(ICfg.12,34);", Mid at Start + 10 gives "12,", and Val stops at the comma,
             ' giving 12.
             If Mid(sxml, Start + 5, 5) = "ICfg." Then
-                TmpConf = 0
+                bOutput = 0
                 ' Val returns a Double, so a slot number above 255 raises an OverflowException on
                 ' the conversion to Byte.
                 Address = Val(Mid(sxml, Start + 10, 3))
             ElseIf Mid(sxml, Start + 5, 5) = "OCfg." Then
-                TmpConf = 1
+                bOutput = 1
                 Address = Val(Mid(sxml, Start + 10, 3))
             ElseIf Mid(sxml, Start + 5, 8) = "DFCCCfg," Then
                 Address = Val(Mid(sxml, Start + 13, 3))
@@ -97,30 +97,30 @@ Partial Public Class frmDFWEBCfg
             ' Moving Start to the comma after the slot number makes the next search continue past
             ' this entry. The event code follows the comma.
             Start = InStr(Start, sxml, ",")
-            Variab = Val(Mid(sxml, Start + 1, 3))
+            ModuleType = Val(Mid(sxml, Start + 1, 3))
 
-            If TmpConf = 0 Then 'Input
-                ConfInp(Address) = Variab
+            If bOutput = 0 Then 'Input
+                ConfInp(Address) = ModuleType
                 ' Grid rows are zero-based while slots start at 1, so slot N is row N - 1.
-                dgvConf.Item(0, Address - 1).Value = DFName(Variab)
+                dgvConf.Item(0, Address - 1).Value = DFName(ModuleType)
                 ' For input codes 69, 133 and 149 the output column takes the same code. Both save
                 ' routines leave out output entries with these codes in some slots, so loading
                 ' restores that side from the input entry.
                 If ConfInp(Address) = 69 Then 'RaisePod 
-                    ConfOut(Address) = Variab
-                    dgvConf.Item(1, Address - 1).Value = DFName(Variab)
+                    ConfOut(Address) = ModuleType
+                    dgvConf.Item(1, Address - 1).Value = DFName(ModuleType)
                 End If
                 If ConfInp(Address) = 133 Then 'RaisePod 
-                    ConfOut(Address) = Variab
-                    dgvConf.Item(1, Address - 1).Value = DFName(Variab)
+                    ConfOut(Address) = ModuleType
+                    dgvConf.Item(1, Address - 1).Value = DFName(ModuleType)
                 End If
                 If ConfInp(Address) = 149 Then 'ActivationPod 
-                    ConfOut(Address) = Variab
-                    dgvConf.Item(1, Address - 1).Value = DFName(Variab)
+                    ConfOut(Address) = ModuleType
+                    dgvConf.Item(1, Address - 1).Value = DFName(ModuleType)
                 End If
             Else 'Output
-                ConfOut(Address) = Variab
-                dgvConf.Item(1, Address - 1).Value = DFName(Variab)
+                ConfOut(Address) = ModuleType
+                dgvConf.Item(1, Address - 1).Value = DFName(ModuleType)
             End If
 
 NexStart:
