@@ -26,7 +26,7 @@ Public Class frmDatabase
                                         ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) _
                 Handles dgvProperties.CellEnter
         Dim filename As String
-        Dim templates As Integer
+        Dim index As Integer
         Dim map As frmMap
 
         EditCol = e.ColumnIndex  'reset
@@ -35,15 +35,15 @@ Public Class frmDatabase
         filename = Format$(dgvProperties.Item(4, e.RowIndex).Value)
         ' Column 0 holds a one-based number, so "3" selects Database(2); a blank or non-numeric
         ' cell gives 0 and an index of -1.
-        templates = CInt(Val(dgvProperties.Item(0, e.RowIndex).Value)) - 1
-        filename = Database(templates).FileName
+        index = CInt(Val(dgvProperties.Item(0, e.RowIndex).Value)) - 1
+        filename = Database(index).FileName
 
         'find the maps holding the template and highlight it
         For Each map In mdiGraphics.MdiChildren
-            If map.FileName = Database(templates).FileName Then
+            If map.FileName = Database(index).FileName Then
                 ' Clear first so each map shows only the current row's element.
                 map.DeHiLight()
-                map.HiLight(Database(templates).AnimationNum, True)
+                map.HiLight(Database(index).AnimationNum, True)
                 map.BringToFront()
             End If
         Next map

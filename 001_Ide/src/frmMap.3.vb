@@ -12,7 +12,7 @@ Partial Public Class frmMap
     '=== MAP OPEN =============================================
     Function OpenMAPFile(ByVal fName As String, Optional ByVal CheckExt As Boolean = True) As Boolean
         ' The picture name is a fixed 32-byte field with no length prefix.
-        Dim Sign(31) As Byte
+        Dim pname(31) As Byte
         Dim buff As Byte
         Dim buff2 As Byte
         Dim I As Short
@@ -25,12 +25,12 @@ Partial Public Class frmMap
         FileOpen(Z, fName, OpenMode.Binary, OpenAccess.Read)
         On Error GoTo lHeaderErr
         'Read Background Picture Name
-		For I = 0 To UBound(Sign)
+		For I = 0 To UBound(pname)
 			' Reading byte by byte always consumes exactly 32 bytes, so the header that follows
 			' stays aligned.
-			FileGet(Z, Sign(I))
+			FileGet(Z, pname(I))
 		Next I
-		BackGroundPicture = ByteArrayToString(Sign)
+		BackGroundPicture = ByteArrayToString(pname)
 
 		'Read numbers of animations
 		FileGet(Z, AnimationNum)

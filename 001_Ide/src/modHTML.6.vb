@@ -10,7 +10,7 @@ Partial Module modHTML
         Dim n As Integer
         Dim gName As String
         Dim fField As String
-        Dim bAbEx As Boolean
+        Dim bNewWindow As Boolean
         Dim aspect As Double
         Dim FNameSelF As String = ""
         Dim Label As String = ""
@@ -570,12 +570,12 @@ Switch_Text_:                   If UseWaitImage = True Then
                     GoTo NextImg
                 Case 96
                     ' A leading "/n/" is matched in any case, stripped from the target and
-                    ' recorded only in bAbEx, which is passed to SetNewURL.
+                    ' recorded only in bNewWindow, which is passed to SetNewURL.
                     If LCase(LeftStr(FNameSelF, 3)) = "/n/" Then
-                        bAbEx = True
+                        bNewWindow = True
                         FNameSelF = RightStr(FNameSelF, Len(FNameSelF) - 3)
                     Else
-                        bAbEx = False
+                        bNewWindow = False
                     End If
 
                     ' Local targets are reduced to "name." by dropping the extension or adding a
@@ -638,7 +638,7 @@ Switch_Text_:                   If UseWaitImage = True Then
                         Else
                             fField = ""
                         End If
-                        PageData &= SetNewURL(n, bAbEx, fField, FNameSelF) & vbCrLf
+                        PageData &= SetNewURL(n, bNewWindow, fField, FNameSelF) & vbCrLf
                         PageData &= "           style=""cursor:pointer""/>" & vbCrLf
                         If (Animation(n).Flag And 64) Then
                             PageData &= "      </a>" & vbCrLf
@@ -655,7 +655,7 @@ Switch_Text_:                   If UseWaitImage = True Then
                         Else
                             fField = ""
                         End If
-                        PageData &= SetNewURL(n, bAbEx, fField, FNameSelF)
+                        PageData &= SetNewURL(n, bNewWindow, fField, FNameSelF)
                         PageData &= ">" & ByteArrayToString(Animation(n).IconOffText) & "</span>" & vbCrLf
                         If (Animation(n).Flag And 64) Then
                             PageData &= "      </a>" & vbCrLf

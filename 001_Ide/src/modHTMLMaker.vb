@@ -13,8 +13,8 @@ Partial Module modHTML
 
     ' creates the script lines for the file being created
     Public Function Scripts(fName As String) As String
-        Dim Myscripts As String, len As Integer
-        Dim Change_y As String
+        Dim Myscripts As String, Pos As Integer
+        Dim RotationMapName As String
 
         Myscripts = ""
         indent = "    "
@@ -56,24 +56,24 @@ Partial Module modHTML
         ' to change the orientation
         Myscripts = Myscripts & "function SetOrientation() {" & vbNewLine
 
-        Change_y = modPublic.ByteArrayToString(Info.RotationMap)
+        RotationMapName = modPublic.ByteArrayToString(Info.RotationMap)
         ' With no rotation map, SetOrientation is still emitted, but with an empty body, so the
         ' handler set in LoadCompleted does nothing.
-        If Change_y = "" Then GoTo Cont_Scripts
+        If RotationMapName = "" Then GoTo Cont_Scripts
 
         ' Everything from the first "." on is cut and ".htm" is appended below, e.g. "room2.htm"
         ' becomes "room2.htm" and "room2.x.htm" becomes "room2.htm". InStr returns 0 when there is
         ' no dot, leaving the name whole.
-        len = InStr(Change_y, ".")
-        If len Then Change_y = LeftStr(Change_y, len - 1)
+        Pos = InStr(RotationMapName, ".")
+        If Pos Then RotationMapName = LeftStr(RotationMapName, Pos - 1)
 
         Myscripts = Myscripts & "    ChangeOrientation('"
 
         ' Bit 0 of MapFlag swaps which page goes first in the ChangeOrientation call.
         If (Info.MapFlag And 1) Then
-            Myscripts = Myscripts & Change_y & ".htm', '" & title & ".htm');" & vbNewLine
+            Myscripts = Myscripts & RotationMapName & ".htm', '" & title & ".htm');" & vbNewLine
         Else
-            Myscripts = Myscripts & title & ".htm', '" & Change_y & ".htm');" & vbNewLine
+            Myscripts = Myscripts & title & ".htm', '" & RotationMapName & ".htm');" & vbNewLine
         End If
 
 Cont_Scripts:
