@@ -258,7 +258,7 @@ Partial Public Class frmIconCfg
 
     Private Sub btnControls_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnBuiltIn.Click
 
-        Dim Answer As Boolean = False
+        Dim BuiltInChanged As Boolean = False
 
         Dim ucBuiltIn As frmBuiltIn = frmBuiltIn
         ' BuiltInAnimation is the exchange buffer for the widget dialog: it receives a copy here
@@ -275,8 +275,8 @@ Partial Public Class frmIconCfg
                 EnableAllControls(Me)
 
                 ' This must run before NewAnimation is overwritten on the next line, because
-                ' afterwards both IDs are equal and Answer would never become True.
-                If BuiltInAnimation.BuiltInID <> NewAnimation.BuiltInID Then Answer = True
+                ' afterwards both IDs are equal and BuiltInChanged would never become True.
+                If BuiltInAnimation.BuiltInID <> NewAnimation.BuiltInID Then BuiltInChanged = True
                 NewAnimation = BuiltInAnimation
                 Select Case NewAnimation.BuiltInID
                     Case 0
@@ -296,7 +296,7 @@ Partial Public Class frmIconCfg
                         txtPoint.Text = "1"
                     Case 3, 6, 7, 16
                         Dim hSlider As ucHSlider = ucBuiltIn.ucHSlider
-                        If EditMode = False Or Answer = True Then
+                        If EditMode = False Or BuiltInChanged = True Then
                             ' The widget's size is set from the control only for a new animation
                             ' or a changed widget type, so an edited widget keeps its bounds. For
                             ' example, ImageX0 = 100 with a slider 200 wide gives ImageX1 = 300.
@@ -308,7 +308,7 @@ Partial Public Class frmIconCfg
                         txtPoint.Text = "1"
                     Case 10, 11, 12, 17
                         Dim vSlider As ucVSlider = ucBuiltIn.ucVSlider
-                        If EditMode = False Or Answer = True Then
+                        If EditMode = False Or BuiltInChanged = True Then
                             NewAnimation.ImageX1 = NewAnimation.ImageX0 + CShort(vSlider.Width + 0)
                             NewAnimation.ImageY1 = NewAnimation.ImageY0 + CShort(vSlider.Height + 0)
                         End If
@@ -317,7 +317,7 @@ Partial Public Class frmIconCfg
                         txtPoint.Text = "1"
                     Case 4, 8
                         Dim ucLinearPicker As ucLinearColorPicker = ucBuiltIn.ucLinearPicker
-                        If EditMode = False Or Answer = True Then
+                        If EditMode = False Or BuiltInChanged = True Then
                             NewAnimation.ImageX1 = NewAnimation.ImageX0 + CShort(ucLinearPicker.Width + 0)
                             NewAnimation.ImageY1 = NewAnimation.ImageY0 + CShort(ucLinearPicker.Height + 0)
                         End If
@@ -327,7 +327,7 @@ Partial Public Class frmIconCfg
                         If optAO.Checked Then txtPoint.Enabled = True
                     Case 5, 9
                         Dim ucCircularPicker As ucCircularColorPicker = ucBuiltIn.ucCircularPicker
-                        If EditMode = False Or Answer = True Then
+                        If EditMode = False Or BuiltInChanged = True Then
                             NewAnimation.ImageX1 = NewAnimation.ImageX0 + CShort(ucCircularPicker.Width + 0)
                             NewAnimation.ImageY1 = NewAnimation.ImageY0 + CShort(ucCircularPicker.Height + 0)
                         End If

@@ -115,10 +115,10 @@ Partial Public Class frmMap
                             RemoveHandler ucc.MouseMove, AddressOf Me.CircularColorPicker_MouseMove
                             RemoveHandler ucc.MouseUp, AddressOf Me.CircularColorPicker_MouseUp
                         Case 13
-                            Dim teste As ucWebFrame = CType(pctAnimation(i).Controls.Item(0), ucWebFrame)
-                            RemoveHandler teste.MouseDown, AddressOf Me.Frame_MouseDown
-                            RemoveHandler teste.MouseMove, AddressOf Me.Frame_MouseMove
-                            RemoveHandler teste.MouseUp, AddressOf Me.Frame_MouseUp
+                            Dim ucf As ucWebFrame = CType(pctAnimation(i).Controls.Item(0), ucWebFrame)
+                            RemoveHandler ucf.MouseDown, AddressOf Me.Frame_MouseDown
+                            RemoveHandler ucf.MouseMove, AddressOf Me.Frame_MouseMove
+                            RemoveHandler ucf.MouseUp, AddressOf Me.Frame_MouseUp
                     End Select
                 End If
                 ' The entry is written back only after its handlers are detached, so the old

@@ -8,10 +8,10 @@ Partial Module modHTML
     Public Sub PHPFile(ByVal fName As String)
         Dim PHPLine, address, mask As String
         Dim i As Integer, k As Byte, strModuleMask As String
-        Dim gTitulo As String, gModulo As String
+        Dim strModuleId As String, PHPText As String
 
         mask = ""
-        gModulo = ""
+        PHPText = ""
         PHPLine = ""
 
         Do Until InStr(fName, "/") = 0
@@ -56,10 +56,10 @@ Partial Module modHTML
         ' come before the opening PHP tag.
         With New System.IO.StreamWriter(fName)
 
-            gModulo = "<?php" & vbNewLine
-            gModulo = gModulo & "include 'database.php';" & vbNewLine
-            gModulo = gModulo & "$array = array(" & vbNewLine
-            gTitulo = "    ""id"" => array(" & vbNewLine
+            PHPText = "<?php" & vbNewLine
+            PHPText = PHPText & "include 'database.php';" & vbNewLine
+            PHPText = PHPText & "$array = array(" & vbNewLine
+            strModuleId = "    ""id"" => array(" & vbNewLine
             strModuleMask = "    ""mask"" => array(" & vbNewLine
 
             For i = 0 To AnimationNum - 1
@@ -93,7 +93,7 @@ Partial Module modHTML
                     ' SetPHPLine leaves the point out of both lists.
                     mask = SetPHPLine(PHPLine, i, Animation(i).MaskAux)
                     If mask <> "" Then
-                        gTitulo = gTitulo + "        '" + PHPLine + "'," & vbNewLine
+                        strModuleId = strModuleId + "        '" + PHPLine + "'," & vbNewLine
                         strModuleMask = strModuleMask + "        " & CStr(Animation(i).MaskAux) & "," + vbNewLine
                     End If
                 Else
@@ -106,7 +106,7 @@ Partial Module modHTML
                             If mask = "" Then
                                 Continue For
                             End If
-                            gTitulo = gTitulo + "        '" + PHPLine + "'," & vbNewLine
+                            strModuleId = strModuleId + "        '" + PHPLine + "'," & vbNewLine
                             strModuleMask = strModuleMask + "        " & Format$(2 ^ (Animation(i).ModulePoint - 1)) & "," + vbNewLine
                             Continue For
                         Case &H70
@@ -115,7 +115,7 @@ Partial Module modHTML
                             If mask = "" Then
                                 Continue For
                             End If
-                            gTitulo = gTitulo + "        '" + PHPLine + "'," & vbNewLine
+                            strModuleId = strModuleId + "        '" + PHPLine + "'," & vbNewLine
                             strModuleMask = strModuleMask + "        " & Format$(2 ^ (Animation(i).ModulePoint - 1)) & "," + vbNewLine
                             Continue For
                         Case &H80 'Rele's
@@ -124,7 +124,7 @@ Partial Module modHTML
                             If mask = "" Then
                                 Continue For
                             End If
-                            gTitulo = gTitulo + "        '" + PHPLine + "'," & vbNewLine
+                            strModuleId = strModuleId + "        '" + PHPLine + "'," & vbNewLine
                             strModuleMask = strModuleMask + "        " & CStr(Animation(i).Mask) & "," + vbNewLine
                             If Animation(i).BuiltInID = 4 Or Animation(i).BuiltInID = 5 Or Animation(i).BuiltInID = 8 Or Animation(i).BuiltInID = 9 Then 'BOTAO1 ou BOTAO2 ou caixa set
                                 ' For BuiltInIDs 4, 5, 8 and 9, the next two relay numbers are
@@ -132,10 +132,10 @@ Partial Module modHTML
                                 ' RAa18, RAa19 and RAa20. These extra ids skip SetPHPLine and are
                                 ' added only when the first one was kept.
                                 PHPLine = "RAa" & Format$(16 * Animation(i).ModuleAdd + Animation(i).ModulePoint + 1) & "c1p1"
-                                gTitulo = gTitulo + "        '" + PHPLine + "'," & vbNewLine
+                                strModuleId = strModuleId + "        '" + PHPLine + "'," & vbNewLine
                                 strModuleMask = strModuleMask + "        " & CStr(Animation(i).Mask) & "," + vbNewLine
                                 PHPLine = "RAa" & Format$(16 * Animation(i).ModuleAdd + Animation(i).ModulePoint + 2) & "c1p1"
-                                gTitulo = gTitulo + "        '" + PHPLine + "'," & vbNewLine
+                                strModuleId = strModuleId + "        '" + PHPLine + "'," & vbNewLine
                                 strModuleMask = strModuleMask + "        " & CStr(Animation(i).Mask) & "," + vbNewLine
                             End If
                             Continue For
@@ -145,16 +145,16 @@ Partial Module modHTML
                             If mask = "" Then
                                 Continue For
                             End If
-                            gTitulo = gTitulo + "        '" + PHPLine + "'," & vbNewLine
+                            strModuleId = strModuleId + "        '" + PHPLine + "'," & vbNewLine
                             strModuleMask = strModuleMask + "        " & CStr(Animation(i).Mask) & "," + vbNewLine
                             If Animation(i).BuiltInID = 4 Or Animation(i).BuiltInID = 5 Or Animation(i).BuiltInID = 8 Or Animation(i).BuiltInID = 9 Then 'BOTAO1 ou BOTAO2 ou caixa set
                                 ' Same three-entry rule as the relay case, with the 256 * address
                                 ' + point numbering.
                                 PHPLine = "MWa" & Format$(256 * Animation(i).ModuleAdd + Animation(i).ModulePoint + 1) & "c1p1"
-                                gTitulo = gTitulo + "        '" + PHPLine + "'," & vbNewLine
+                                strModuleId = strModuleId + "        '" + PHPLine + "'," & vbNewLine
                                 strModuleMask = strModuleMask + "        " & CStr(Animation(i).Mask) & "," + vbNewLine
                                 PHPLine = "MWa" & Format$(256 * Animation(i).ModuleAdd + Animation(i).ModulePoint + 2) & "c1p1"
-                                gTitulo = gTitulo + "        '" + PHPLine + "'," & vbNewLine
+                                strModuleId = strModuleId + "        '" + PHPLine + "'," & vbNewLine
                                 strModuleMask = strModuleMask + "        " & CStr(Animation(i).Mask) & "," + vbNewLine
                             End If
                             Continue For
@@ -166,7 +166,7 @@ Partial Module modHTML
                                 PHPLine = "AOa" & Format$(Animation(i).ModuleAdd) & "c" & Format$(Animation(i).ModuleChannel) & "p1"
                                 mask = SetPHPLine(PHPLine, i, Animation(i).Mask)
                                 If mask <> "" Then
-                                    gTitulo = gTitulo + "        '" + PHPLine + "'," & vbNewLine
+                                    strModuleId = strModuleId + "        '" + PHPLine + "'," & vbNewLine
                                     strModuleMask = strModuleMask + "        " & CStr(Animation(i).Mask) & "," + vbNewLine
                                 End If
                             End If
@@ -177,7 +177,7 @@ Partial Module modHTML
                             If mask = "" Then
                                 Continue For
                             End If
-                            gTitulo = gTitulo + "        '" + PHPLine + "'," & vbNewLine
+                            strModuleId = strModuleId + "        '" + PHPLine + "'," & vbNewLine
                             strModuleMask = strModuleMask + "        " & Format$(2 ^ (Animation(i).ModulePoint - 1)) & "," + vbNewLine
                             Continue For
                         Case &H40 'Saida analgica
@@ -187,7 +187,7 @@ Partial Module modHTML
                                 PHPLine = "AOa" & Format$(Animation(i).ModuleAdd) & "c" & Format$(Animation(i).ModuleChannel) & "p1"
                                 mask = SetPHPLine(PHPLine, i, Animation(i).Mask)
                                 If mask <> "" Then
-                                    gTitulo = gTitulo + "        '" + PHPLine + "'," & vbNewLine
+                                    strModuleId = strModuleId + "        '" + PHPLine + "'," & vbNewLine
                                     strModuleMask = strModuleMask + "        " & CStr(Animation(i).Mask) & "," + vbNewLine
                                 End If
                                 Continue For
@@ -200,7 +200,7 @@ Partial Module modHTML
                             If mask = "" Then
                                 Continue For
                             End If
-                            gTitulo = gTitulo + "        '" + PHPLine + "'," & vbNewLine
+                            strModuleId = strModuleId + "        '" + PHPLine + "'," & vbNewLine
                             strModuleMask = strModuleMask + "        " & Format$(3 * 2 ^ (Animation(i).ModulePoint - 1)) & "," & vbNewLine
                             Continue For
                         Case &H34 'Saida analgica 7 pontos
@@ -212,14 +212,14 @@ Partial Module modHTML
                                 If mask = "" Then
                                     Continue For
                                 End If
-                                gTitulo = gTitulo + "        '" + PHPLine + "'," & vbNewLine
+                                strModuleId = strModuleId + "        '" + PHPLine + "'," & vbNewLine
                                 strModuleMask = strModuleMask + "        " & Format$(3 * 2 ^ (Animation(i).ModulePoint - 1)) & "," & vbNewLine
                                 Continue For
                             Else
                                 PHPLine = "DOa" & Format$(Animation(i).ModuleAdd) & "c1p3"
                                 mask = SetPHPLine(PHPLine, i, 4)
                                 If mask <> "" Then
-                                    gTitulo = gTitulo + "        '" + PHPLine + "'," & vbNewLine
+                                    strModuleId = strModuleId + "        '" + PHPLine + "'," & vbNewLine
                                     strModuleMask = strModuleMask + "        4," & vbNewLine
                                 End If
                             End If
@@ -232,7 +232,7 @@ Partial Module modHTML
                                 If mask = "" Then
                                     Continue For
                                 End If
-                                gTitulo = gTitulo + "        '" + PHPLine + "'," & vbNewLine
+                                strModuleId = strModuleId + "        '" + PHPLine + "'," & vbNewLine
                                 strModuleMask = strModuleMask + "        " & Format$(2 ^ (Animation(i).ModulePoint - 1)) & "," & vbNewLine
                                 Continue For
                             ElseIf Animation(i).Command = &H5 Or Animation(i).Command = &H6 Or Animation(i).Command = &H7 Or Animation(i).Command = &H8 Or Animation(i).Command = &H9 Then
@@ -242,7 +242,7 @@ Partial Module modHTML
                                 ' 4 and 5 give 12.
                                 mask = SetPHPLine(PHPLine, i, 3 * CInt(2 ^ ((Animation(i).ModulePoint \ 2 + 1) - 1)))
                                 If mask <> "" Then
-                                    gTitulo = gTitulo + "        '" + PHPLine + "'," & vbNewLine
+                                    strModuleId = strModuleId + "        '" + PHPLine + "'," & vbNewLine
                                     strModuleMask = strModuleMask + "        " & Format$(3 * 2 ^ ((Animation(i).ModulePoint \ 2 + 1) - 1)) & "," & vbNewLine
                                 End If
                             End If
@@ -254,7 +254,7 @@ Partial Module modHTML
                                     PHPLine = "AOa" & Format$(Animation(i).ModuleAdd) & "c" & Format$(Animation(i).ModuleChannel) & "p1"
                                     mask = SetPHPLine(PHPLine, i, Animation(i).Mask)
                                     If mask <> "" Then
-                                        gTitulo = gTitulo + "        '" + PHPLine + "'," & vbNewLine
+                                        strModuleId = strModuleId + "        '" + PHPLine + "'," & vbNewLine
                                         strModuleMask = strModuleMask + "        " & CStr(Animation(i).Mask) & "," + vbNewLine
                                     End If
                                 End If
@@ -262,7 +262,7 @@ Partial Module modHTML
                                 PHPLine = "DOa" & Format$(Animation(i).ModuleAdd) & "c1p8"
                                 mask = SetPHPLine(PHPLine, i, 128)
                                 If mask <> "" Then
-                                    gTitulo = gTitulo + "        '" + PHPLine + "'," & vbNewLine
+                                    strModuleId = strModuleId + "        '" + PHPLine + "'," & vbNewLine
                                     strModuleMask = strModuleMask + "        128," & vbNewLine
                                 End If
                             End If
@@ -271,7 +271,7 @@ Partial Module modHTML
                             PHPLine = "SVa" & Format$(Animation(i).ModulePoint - 1) & "c1p1"
                             mask = SetPHPLine(PHPLine, i, 65535)
                             If mask <> "" Then
-                                gTitulo = gTitulo + "        '" + PHPLine + "'," & vbNewLine
+                                strModuleId = strModuleId + "        '" + PHPLine + "'," & vbNewLine
                                 strModuleMask = strModuleMask + "        65535," & vbNewLine
                             End If
                         Case &H5F
@@ -281,7 +281,7 @@ Partial Module modHTML
                             PHPLine = "SVa" & Format$(&H10 + 8 * (Animation(i).ModuleAdd - &H1) + Animation(i).ModulePoint) & "c1p1"
                             mask = SetPHPLine(PHPLine, i, 65535)
                             If mask <> "" Then
-                                gTitulo = gTitulo + "        '" + PHPLine + "'," & vbNewLine
+                                strModuleId = strModuleId + "        '" + PHPLine + "'," & vbNewLine
                                 strModuleMask = strModuleMask + "        65535," & vbNewLine
                             End If
                         Case Else
@@ -294,15 +294,15 @@ Partial Module modHTML
 
             ' The two lists close the PHP array as "id" then "mask". Every element line ends with
             ' a comma, which PHP accepts after the last element.
-            gModulo = gModulo + gTitulo
-            gModulo = gModulo + "    )," & vbNewLine
-            gModulo = gModulo + strModuleMask
-            gModulo = gModulo + "    )" & vbNewLine
-            gModulo = gModulo + ");" & vbNewLine
-            gModulo = gModulo + "echo DRQ($array);" & vbNewLine
-            gModulo = gModulo + "?>" & vbNewLine
+            PHPText = PHPText + strModuleId
+            PHPText = PHPText + "    )," & vbNewLine
+            PHPText = PHPText + strModuleMask
+            PHPText = PHPText + "    )" & vbNewLine
+            PHPText = PHPText + ");" & vbNewLine
+            PHPText = PHPText + "echo DRQ($array);" & vbNewLine
+            PHPText = PHPText + "?>" & vbNewLine
 
-            .Write(gModulo)
+            .Write(PHPText)
             .Close()
 
         End With
