@@ -20,6 +20,7 @@ Public Class PanelTests
     Private Prog As frmDFTouchProgram
     Private Answer As MsgBoxResult
     Private Asked As Integer
+    Private CancelWhen As String = ""
     Private WithEvents Answerer As New Windows.Forms.Timer With {.Interval = 200}
     Private ReadOnly T0 As New Date(2024, 3, 5, 10, 20, 30)
 
@@ -79,6 +80,10 @@ Public Class PanelTests
             Asked += 1
             f.DialogResult = CType(Answer, DialogResult)
         End If
+        If CancelWhen <> "" AndAlso File.Exists(CancelWhen) Then
+            CancelWhen = ""
+            Run(Prog, "btnCancel_Click", Nothing, EventArgs.Empty)
+        End If
     End Sub
 
     Private Shared Function Put(ByVal dir As String, ByVal name As String, ByVal data() As Byte, ByVal t As Date) As String
@@ -121,6 +126,23 @@ Public Class PanelTests
         Assert.IsFalse(Prog.spCom.IsOpen)                       ' Reset System closed it
     End Sub
 
+    ''' <summary>Cancel after the first file: the run stops without a reset and says so; the next run
+    ''' writes the rest.</summary>
+    <Test()> _
+    Public Sub Program_CancelledStopsWithoutReset()
+        Dim dir As String = Project("Cancel")
+        Put(Path.Combine(dir, "DFTouch2"), "a.mnu", Bytes("PAGE(1);"), T0)
+        Put(Path.Combine(dir, "DFTouch2"), "b.mnu", Bytes("PAGE(2);"), T0)
+        CancelWhen = Path.Combine(Mem, "NANDLIB", "a.mnu")
+        Prog.btnProgram_Click(Nothing, Nothing)
+        Assert.AreEqual(LMsg(122), Prog.lblStatus.Text)
+        Assert.IsFalse(File.Exists(Path.Combine(Mem, "NANDLIB", "b.mnu")))
+        Assert.IsTrue(Prog.spCom.IsOpen)
+        Prog.btnProgram_Click(Nothing, Nothing)
+        Assert.AreEqual(LMsg(121), Prog.lblStatus.Text)
+        Assert.IsTrue(File.Exists(Path.Combine(Mem, "NANDLIB", "b.mnu")))
+    End Sub
+
     <Test()> _
     Public Sub Upload_BringsPanelFilesBackWithTheirTimes()
         Dim page(4999) As Byte
@@ -128,6 +150,7 @@ Public Class PanelTests
         Put(Path.Combine(Mem, "NANDLIB"), "page1.mnu", page, T0)
         Put(Path.Combine(Mem, "NANDLIB"), "logo.bmp", Bytes("BM logo"), T0.AddDays(1))
         Put(Path.Combine(Mem, "NANDLIB"), "index.bdm", Bytes("map"), T0)
+        Put(Path.Combine(Mem, "NANDLIB"), "empty.mnu", {}, T0)
         Put(Path.Combine(Mem, "NANDMNU"), "sysvars.mnu", Bytes("VAR(a,0,U8);"), T0)
         Prog.txtDir.Text = Path.Combine(Root, "Up").Replace("/", "\")
 
@@ -140,6 +163,7 @@ Public Class PanelTests
         Assert.AreEqual(T0.AddDays(1), File.GetLastWriteTime(Path.Combine(up, "DFTouch2", "logo.bmp")))
         Assert.AreEqual("map", File.ReadAllText(Path.Combine(up, "Maps", "index.bdm")))
         Assert.IsFalse(File.Exists(Path.Combine(up, "DFTouch2", "sysvars.mnu")))
+        Assert.AreEqual(0, New FileInfo(Path.Combine(up, "DFTouch2", "empty.mnu")).Length)   ' no answer: its time-out ends it
         Assert.IsEmpty(Directory.GetFiles(Path.Combine(Mem, "SDHC")))
     End Sub
 

@@ -822,8 +822,8 @@ Partial Public Class frmDFTouchProgram
     ''' <summary>
     ''' Full programming run: check the folder, port and referenced images, then repeat read
     ''' listing, Check, write. Standby is sent only before the first write, and the panel is reset
-    ''' only if a write happened. A missing listing or Cancel shows LMsg(122) and stops without a
-    ''' reset.
+    ''' only if a write happened. A missing listing, an unanswered write or Cancel shows LMsg(122)
+    ''' and stops without a reset.
     ''' </summary>
     Public Sub btnProgram_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnProgram.Click
         Dim FirstRun As Boolean = True
@@ -844,7 +844,7 @@ Partial Public Class frmDFTouchProgram
 
             btnCheck_Click(Nothing, Nothing)
 
-            If lstProject.SelectedIndices.Count = 0 Then Exit Do
+            If lstProject.SelectedIndices.Count = 0 And Not UserAbort Then Exit Do
             If DataReady And Not UserAbort Then
                 If FirstRun Then
                     btnStandBy_Click(Nothing, Nothing)
@@ -856,6 +856,7 @@ Partial Public Class frmDFTouchProgram
                 CheckNewFile = False
             Else
                 lblStatus.Text = LMsg(122)
+                CheckNewFile = True
                 EnableButtons()
                 Return
             End If
@@ -922,7 +923,6 @@ Partial Public Class frmDFTouchProgram
                 Do
                     GetFileBlock(NANDList(i).fName, NANDList(i).fLen - RxLen)
                     If UserAbort Then Exit Do
-                    sBuffer = ByteArrayToString(RxBuffer)
                     If sBuffer = LMsg(140) Then
                         lblStatus.Text = LMsg(140)
                         Exit Do
@@ -1090,6 +1090,7 @@ Partial Public Class frmDFTouchProgram
                 GetAck = False
                 WaitForAnswer = False
                 lblStatus.Text = LMsg(122)
+                UserAbort = True
                 Exit Do
             End If
         Loop
@@ -1530,6 +1531,7 @@ EndSub:
             RX()
         ElseIf GetSDFile Then
             GetSDFile = False
+            sBuffer = ByteArrayToString(RxBuffer)
             RX()
         ElseIf GetVar Then
             GetVar = False
