@@ -187,7 +187,11 @@ Public Class MapTests
         Dim again As frmMap = Ide.My.MyProject.Forms.mdiGraphics.LoadMap(Root & "\Maps\page.bdm")
         Maps.Add(again)
         Assert.AreEqual("page.bdm", again.Text)
-        again.SaveMAPFile(Root & "\Maps\again.bdm")
+        ' Saved under a name with another extension: that file stays, an older longer map is replaced.
+        File.WriteAllBytes((Root & "\Maps\again.bdm").Replace("\", "/"), New Byte(9999) {})
+        File.WriteAllText((Root & "\Maps\again.htm").Replace("\", "/"), "page")
+        again.SaveMAPFile(Root & "\Maps\again.htm")
+        Assert.IsTrue(File.Exists((Root & "\Maps\again.htm").Replace("\", "/")))
         CollectionAssert.AreEqual(File.ReadAllBytes((Root & "\Maps\page.bdm").Replace("\", "/")), File.ReadAllBytes((Root & "\Maps\again.bdm").Replace("\", "/")))
         Dim r() As t_ANIMATION = Recs(again)
         Assert.AreEqual(4, r.Length)
@@ -367,7 +371,8 @@ Public Class MapTests
     End Sub
 
     ''' <summary>
-    ''' A polled output value moves a bar and a slider on the map: 250 of 0..1000 is 25 percent.
+    ''' A polled output value moves a bar and a slider on the map: 250 of 0..1000 is 25 percent. A
+    ''' valve's blinking text, its state read through the auxiliary command, hides while its pair is on.
     ''' </summary>
     <Test()> _
     Public Sub BarsAndSlidersDrawTheirValue()
@@ -376,7 +381,16 @@ Public Class MapTests
         bar.BuiltInID = 1 : bar.ImageX1 = 20 : bar.ImageY1 = 101
         slider.ModuleID = 64 : slider.ModuleAdd = 6 : slider.Flag = &H1F1F0000 : slider.FullScaleValue = 100 : slider.FieldFullScaleValue = 1000
         slider.BuiltInID = 3 : slider.ImageX1 = 272 : slider.ImageY1 = 232
-        Dim m As frmMap = NewMap(bar, slider)
+        Dim valve As t_ANIMATION = El("valve", 0, 300)
+        valve.ModuleID = 10 : valve.ModuleAdd = 9 : valve.Command = 15 : valve.CommandAux = 5 : valve.Flag = &H1F1F0022
+        Dim m As frmMap = NewMap(bar, slider, valve)
+        Map(9).Out.Status = 1
+        Dim lbl As Label = CType(Field(m, "lblAnimation"), Label())(2)
+        Assert.IsTrue(lbl.Visible)
+        SetField(m, "Blinking", False)
+        Run(m, "tmrBlink_Tick", Nothing, EventArgs.Empty)
+        Assert.IsFalse(lbl.Visible)
+        Map(9).Out.Status = 0
         Map(6).Out.Status = 250
         m.UpdateMap(6, 0, 1)
         Dim v As ucVBarGraph = CType(Pct(m, 0).Controls(0), ucVBarGraph)

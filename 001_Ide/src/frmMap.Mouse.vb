@@ -1193,7 +1193,7 @@ Partial Public Class frmMap
 
                                                 Case 1, 4, 16, 64
 
-                                                    If Animation(n).Command = 5 Or Animation(n).Command = 8 Then
+                                                    If Animation(n).CommandAux = 5 Or Animation(n).CommandAux = 8 Then
 
                                                         If (Animation(n).Flag And 1) <> 0 And (Animation(n).Flag And 16) <> 0 Then pctAnimation(n).Visible = False
                                                         If (Animation(n).Flag And 2) <> 0 And (Animation(n).Flag And 32) <> 0 Then lblAnimation(n).Visible = False
@@ -1202,7 +1202,7 @@ Partial Public Class frmMap
 
                                                 Case 2, 8, 32, 128
 
-                                                    If Animation(n).Command = 6 Or Animation(n).Command = 9 Then
+                                                    If Animation(n).CommandAux = 6 Or Animation(n).CommandAux = 9 Then
 
                                                         If (Animation(n).Flag And 1) <> 0 And (Animation(n).Flag And 16) <> 0 Then pctAnimation(n).Visible = False
                                                         If (Animation(n).Flag And 2) <> 0 And (Animation(n).Flag And 32) <> 0 Then lblAnimation(n).Visible = False

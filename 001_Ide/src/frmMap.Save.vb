@@ -13,11 +13,10 @@ Partial Public Class frmMap
         Dim mapdir As String
         Dim fnum As Int32
         fnum = FreeFile()
-        ' Binary mode writes over an existing file without shortening it, so an older, longer file
-        ' would keep its trailing bytes. Deleting first avoids that when the passed name already
-        ' ends in ".bdm".
-        If System.IO.File.Exists(fName) Then System.IO.File.Delete(fName)
         fName = LeftStr(fName, InStrRev(fName, ".")) & "bdm"
+        ' Binary mode writes over an existing file without shortening it, so an older, longer file
+        ' would keep its trailing bytes. Deleting the map file first avoids that.
+        If System.IO.File.Exists(fName) Then System.IO.File.Delete(fName)
         FileName = fName
         FilePathName = LeftStr(FileName, InStrRev(FileName, "\") - 1)
         FileOpen(fnum, fName, OpenMode.Binary)
