@@ -92,7 +92,8 @@ Public Class ExportTests
     ''' <summary>
     ''' The page of a map holds each element with its command URL, names the site template's
     ''' scripts, polls its status file; the status file holds each point's token; the pictures go to
-    ''' Webs\img and the map to Webs\bdm. The polling time option goes into the page.
+    ''' Webs\img and the map to Webs\bdm. The polling time option goes into the page. A switch's
+    ''' text that takes its click from the auxiliary command keeps its text.
     ''' </summary>
     <Test()> _
     Public Sub ExportedPageHoldsElementsCommandsAndStatus()
@@ -121,6 +122,14 @@ Public Class ExportTests
         For Each f As String In {"Webs\img\back.png", "Webs\img\lampoff.png", "Webs\img\lampon.png", "Webs\bdm\index.bdm"}
             Assert.IsTrue(Exists(f), f)
         Next
+
+        ' A switch's text whose click comes from its auxiliary command keeps its text and closes.
+        Dim sw As t_ANIMATION = El(36, 4, 1, 15, 2, "Switch", text:="Sw")
+        sw.ModuleIDAux = 32 : sw.ModuleAddAux = 7 : sw.ModuleChannelAux = 1 : sw.ModulePointAux = 1 : sw.CommandAux = 1
+        map = NewMap("switch.bdm", "back.png", sw)
+        map.SaveHTMFile(Root & "\Webs\switch.htm")
+        map.Dispose()
+        StringAssert.Contains("onclick = ""ProcessOnClick(1,520093696,'/DO_Toggle.cgi?DO=a7c1p1');"">Sw</span>", Read("Webs\switch.htm"))
     End Sub
 
     ''' <summary>
@@ -171,6 +180,7 @@ Public Class ExportTests
     ''' <summary>
     ''' The panel page of a map, its pictures as .bmp and the three user files; the text font is
     ''' forced to Arial at a panel size, with the two messages. A picture's older LIB line is replaced.
+    ''' A whole-number text with a digit count shows the value in its on-text too.
     ''' </summary>
     <Test()> _
     Public Sub PanelPageAndItsFiles()
@@ -180,7 +190,9 @@ Public Class ExportTests
         txt.TextFontSize = 14
         Dim temp As t_ANIMATION = El(48, 5, 1, 0, 2, "", text:="In <> C")
         StringToByteArray("Out <> C", temp.IconOnText) : temp.Decimals = 1
-        Dim map As frmMap = NewMap("index.bdm", "homebg.png", El(32, 3, 2, 1, 1, "Light", "lampoff.png", "lampon.png"), txt, temp)
+        Dim count As t_ANIMATION = El(48, 7, 1, 0, 2, "", text:="N <>")
+        StringToByteArray("M <>", count.IconOnText) : count.Digits = 3
+        Dim map As frmMap = NewMap("index.bdm", "homebg.png", El(32, 3, 2, 1, 1, "Light", "lampoff.png", "lampon.png"), txt, temp, count)
         IO.File.WriteAllText((Root & "\DFTouch2\usrimage.mnu").Replace("\", "/"), "LIB(lampon,""NAND/lampon.png"");" & vbCrLf)
         map.SaveMNUFile(Root & "\DFTouch2\index.mnu")
         map.Dispose()
@@ -190,6 +202,7 @@ Public Class ExportTests
         StringAssert.Contains("RUN(Toggle);", page)
         StringAssert.Contains("TEXT(indexTxt1,""Hello"",styT", page)
         StringAssert.Contains("""Out "",%f1%fVal", page)
+        StringAssert.IsMatch("CALC\(txtOn(\w+),txtOff\1,sVal\1,""DEL""\);\r\n    LOAD\(txtOff\1,""N "",txtOn\1,""""\);\r\n    CALC\(sVal\1,fVal\1,0\.0,""\+""\);\r\n    IF\(sVal\1 >= 0", page)
         StringAssert.Contains("LIB(lampon,""NAND/lampon.bmp?back=\\FF00FF"");", Read("DFTouch2\usrimage.mnu"))
         StringAssert.DoesNotContain("lampon.png", Read("DFTouch2\usrimage.mnu"))
         StringAssert.Contains("INC(""NAND/index.mnu"");", Read("DFTouch2\usrpages.mnu"))
@@ -282,8 +295,8 @@ Public Class ExportTests
     End Sub
 
     ''' <summary>
-    ''' Panel names: at most 8 characters, not a script word or function name, not a variable of
-    ''' the shipped sysvars.mnu; texts are snapped to Arial 12, 16 or 24.
+    ''' Panel names (pictures and the page): at most 8 characters, not a script word or function
+    ''' name, not a variable of the shipped sysvars.mnu; texts are snapped to Arial 12, 16 or 24.
     ''' </summary>
     <Test()> _
     Public Sub PanelNameAndFontChecks()
@@ -296,6 +309,11 @@ Public Class ExportTests
         map.Dispose()
         Assert.IsFalse(Exists("DFTouch2\long.mnu"))
         CollectionAssert.AreEqual({LMsg(129) & "lampoffXY.png"}, Messages)
+        map = NewMap("mainpage1.bdm", "homebg.png")
+        map.SaveMNUFile(Root & "\DFTouch2\mainpage1.mnu")
+        map.Dispose()
+        Assert.IsFalse(Exists("DFTouch2\mainpage1.mnu"))
+        Assert.AreEqual(LMsg(129) & "mainpage1", Messages.Last)
 
         Dim t As Type = GetType(frmMap).Assembly.GetType("Ide.modMNU")
         RunShared(t, "SetMNUEnvironment", Root & "\Maps", "", "homebg.png", CShort(0), New t_INFO, New t_ANIMATION(99) {})

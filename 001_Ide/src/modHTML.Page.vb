@@ -497,23 +497,20 @@ Switch_Text:
                         If Animation(n).Command = 15 Then
                             fField = SetCommandStringAux(Animation(n).ModuleIDAux, Animation(n).CommandAux And &HFFS, n)
                             If fField <> "" Then
-                                PageData &= vbCrLf
-                                PageData &= fField
-                                PageData &= "           style=""cursor:pointer""/>" & vbCrLf
-                                PageData &= "    </div>" & vbCrLf
-                            Else
                                 PageData &= "; cursor:pointer""" & vbCrLf
-                                PageData &= fField
-                                If UseWaitImage = True Then
-                                    PageData &= "></span>" & vbCrLf
-                                Else
-                                    PageData &= ">" & ByteArrayToString(Animation(n).IconOffText) & "</span>" & vbCrLf
-                                End If
-                                If (Animation(n).Flag And 64) <> 0 Then
-                                    PageData &= "      </a>" & vbCrLf
-                                End If
-                                PageData &= "    </div>" & vbCrLf
+                            Else
+                                PageData &= """"
                             End If
+                            PageData &= fField
+                            If UseWaitImage = True Then
+                                PageData &= "></span>" & vbCrLf
+                            Else
+                                PageData &= ">" & ByteArrayToString(Animation(n).IconOffText) & "</span>" & vbCrLf
+                            End If
+                            If (Animation(n).Flag And 64) <> 0 Then
+                                PageData &= "      </a>" & vbCrLf
+                            End If
+                            PageData &= "    </div>" & vbCrLf
                         Else
                             Select Case Animation(n).Command
                                 Case 5, 6, 7, 8, 9

@@ -430,7 +430,7 @@ resetDOUT:
 		' It prefixes every object and function name in the script.
 		title = LeftStr(title, InStrRev(title, ".") - 1)
 
-		If (Len(LeftStr(title, InStr(title, ".") - 1))) > 8 Then
+		If Len(title) > 8 Then
 			MsgBox(LMsg(129) & title, vbCritical, "BDGraph")
 			MNUPage = buffer
 			Exit Function

@@ -352,6 +352,9 @@ NextVarRepeated:
                                             End If
                                         Else
                                             If Digits <> 0 Then
+                                                ' The off-text lines may have left a length count
+                                                ' in sVal, so it is read again from fVal.
+                                                End_Renamed = End_Renamed & "    CALC(sVal" & title & ",fVal" & title & ",0.0,""+"");" & vbCrLf
                                                 End_Renamed = End_Renamed & "    IF(sVal" & title & " >= 0 ? [LOAD(txtOn" & title & ",""" & StrDup(Digits, "0") & """,sVal" & title & ");] : [CALC(sVal" & title & ",0,sVal" & title & ",""-""); LOAD(txtOn" & title & ",""-" & StrDup(Digits, "0") & """,sVal" & title & ");] );" & vbCrLf
                                                 End_Renamed = End_Renamed & "    CALC(sVal" & title & ",txtOn" & title & ",0,""LEN"");" & vbCrLf
                                                 End_Renamed = End_Renamed & "    CALC(sVal" & title & ",sVal" & title & "," & Format(Digits, "") & ",""-"");" & vbCrLf
@@ -450,6 +453,9 @@ NextVarRepeated:
                                                 End If
                                             Else
                                                 If Digits <> 0 Then
+                                                    ' As for types 48 and 64, sVal is read again
+                                                    ' from fVal.
+                                                    End_Renamed = End_Renamed & "    CALC(sVal" & title & ",fVal" & title & ",0.0,""+"");" & vbCrLf
                                                     End_Renamed = End_Renamed & "    IF(sVal" & title & " >= 0 ? [LOAD(txtOn" & title & ",""" & StrDup(Digits, "0") & """,sVal" & title & ");] : [CALC(sVal" & title & ",0,sVal" & title & ",""-""); LOAD(txtOn" & title & ",""-" & StrDup(Digits, "0") & """,sVal" & title & ");] );" & vbCrLf
                                                     End_Renamed = End_Renamed & "    CALC(sVal" & title & ",txtOn" & title & ",0,""LEN"");" & vbCrLf
                                                     End_Renamed = End_Renamed & "    CALC(sVal" & title & ",sVal" & title & "," & Format(Digits, "") & ",""-"");" & vbCrLf
